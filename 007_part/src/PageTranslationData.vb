@@ -1,0 +1,20 @@
+Class PageTranslationData : Inherits System.Windows.Forms.Form
+    Public Shared _pagePrev As System.Windows.Forms.Form
+    Public Sub New()
+
+    End Sub
+
+    Public Sub PrevPageDispose(ByVal disposePage As System.Windows.Forms.Form)
+        If _pagePrev Is Nothing Then
+        Else
+
+            ' This matches by Form.Name, not by reference. disposePage must not be Nothing once
+            ' _pagePrev is set.
+            If disposePage.Name = _pagePrev.Name Then
+                _pagePrev.Dispose()
+            End If
+
+        End If
+    End Sub
+
+End Class

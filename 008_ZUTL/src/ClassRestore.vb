@@ -1,0 +1,5 @@
+''' <summary>
+''' Declares no members, so it holds no state or behaviour.
+''' </summary>
+Public Class ClassRestore
+End Class
