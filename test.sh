@@ -1,0 +1,25 @@
+#!/bin/bash
+# Installs what is missing, builds the whole suite and runs every test under Mono;
+# ends with one line "N passed, N failed".
+set -o pipefail
+cd "$(dirname "$0")"
+need=""
+for p in mono-complete xvfb sqlite3 fonts-ipafont-gothic; do
+  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
+done
+if [ -n "$need" ]; then
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null || exit 1
+fi
+dotnet build Suite.sln -nologo -v q -clp:ErrorsOnly || exit 1
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+export MONO_IOMAP=all
+xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml | tee tests/bin/results.txt
+python3 - <<'PY'
+import xml.etree.ElementTree as E
+r = E.parse("tests/bin/results.xml").getroot()
+p = f = 0
+for a in r.iter("assembly"):
+    p += int(a.get("passed")); f += int(a.get("failed")) + int(a.get("errors", 0))
+print(f"{p} passed, {f} failed")
+raise SystemExit(1 if f or not p else 0)
+PY
