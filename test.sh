@@ -4,7 +4,7 @@
 set -o pipefail
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb sqlite3 fonts-ipafont-gothic; do
+for p in mono-complete xvfb sqlite3 gcc fonts-ipafont-gothic; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
