@@ -1,0 +1,19 @@
+' Stands in for the VB6 compatibility library (Microsoft.VisualBasic.Compatibility): ListBoxItem, the
+' list entry that carries VB6's ItemData beside its text.
+Namespace Microsoft.VisualBasic.Compatibility.VB6
+
+    Public Class ListBoxItem
+        Public ItemString As String
+        Public ItemData As Integer
+
+        Public Sub New(ByVal ItemString As String, ByVal ItemData As Integer)
+            Me.ItemString = ItemString
+            Me.ItemData = ItemData
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return ItemString
+        End Function
+    End Class
+
+End Namespace
