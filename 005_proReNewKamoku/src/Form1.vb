@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Friend Class Form1
+Partial Friend Class Form1
 	Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -1056,7 +1056,8 @@ Friend Class Form1
 
                         Label1.Text = "残高の再計算中..."
                         Label1.Refresh()
-                        ReCalculation(KeiriKubun, ProgressBar1, Label1)
+                        BusinessType = KeiriKubun.Code
+                        ReCalculation(ProgressBar1, Label1)
                         DB.CommitTrans()
                     Catch ex As Exception
                         DB.RollbackTrans()
@@ -1411,10 +1412,10 @@ Friend Class Form1
         Dim i As Integer
         Dim NewID As Integer
 
-        ' IDs continue after the value GetID returns for M_科目, and the account row and its amount
+        ' IDs continue after the value GetMaxID returns for M_科目, and the account row and its amount
         ' row get the same ID. NewID also advances on skipped lines, so IDs can have gaps: 100
         ' lines with 3 skipped use up 100 IDs for 97 rows.
-        NewID = GetID("M_科目")
+        NewID = GetMaxID("M_科目", "ID")
 
         ' The same CSV recordset is reused for every unit, so it is rewound on each call.
         RS_CSV.MoveFirst()
@@ -1530,6 +1531,7 @@ Friend Class Form1
 
         Dim SelectPath As String = ""
 
+        DB = New ADODB.Connection
         Label1.Text = ""
 
         With ProgressBar1

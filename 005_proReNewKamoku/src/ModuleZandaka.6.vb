@@ -17,7 +17,7 @@ Partial Module ModuleZandaka
         SQL.AppendLine(TableName)
 
         rs = New Recordset
-        rs.Open(SQL.ToString, proReNew_Kamoku.Module1.DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockReadOnly)
+        rs.Open(SQL.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockReadOnly)
 
         Try
             If (rs.EOF = False) Then

@@ -2,7 +2,6 @@ Imports AdvanceSoftware.VBReport7.Xls
 Imports AdvanceSoftware.VBReport7
 Imports HojinTotal.ModuleReport
 Imports HojinTotal.ModuleApplication
-Imports HojinTotal.ModuleText
 
 Public Class HonsokuBBunrui
     Private _viewerControl As PPLib.frmPreview

@@ -10,6 +10,11 @@ Module ModuleKeys
 	'             False = 処理を行わない
 	' 機能説明  : 数値データ、バックスペースなど必要キーの判定
 
+	' VB6 key codes used by frmSubMenu_KeyDown.
+	Public Const vbKeyD As Integer = 68
+	Public Const vbKeyK As Integer = 75
+	Public Const vbKeyZ As Integer = 90
+
 	Public dateChar() As Char = {"M"c, "T"c, "S"c, "H"c}
 
     ''' <summary>
@@ -92,6 +97,12 @@ Module ModuleKeys
 
         Return tmpKey
 
+    End Function
+
+    ' Returns key, or 0 when the typed character would take text past maxLength Shift_JIS bytes.
+    Public Function InputMaxLength(ByVal text As String, ByVal maxLength As Integer, ByVal key As Integer) As Integer
+        If maxLength > 0 AndAlso key >= 32 AndAlso LenB(text & ChrW(key)) > maxLength Then Return 0
+        Return key
     End Function
 
     ''' <summary>

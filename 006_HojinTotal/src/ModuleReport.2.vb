@@ -45,8 +45,8 @@ Partial Module ModuleReport
         Dim SisoToriTargetFlag As Boolean
 
         '科目条件用フィールド名配列設定
-        If repKamoku = 1 Then
-            ' The queries for repKamoku 1 select one table, so their field names carry no alias.
+        If BaseInfo.repKamoku = 1 Then
+            ' The queries for BaseInfo.repKamoku 1 select one table, so their field names carry no alias.
             TmpraryField(0) = ""
             TmpraryField(1) = ""
             TmpraryField(2) = ""
@@ -75,7 +75,7 @@ Partial Module ModuleReport
         KmkRS = New ADODB.Recordset
         KmkRS.Open(SqlBuilder.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
 
-        Select Case repKamoku
+        Select Case BaseInfo.repKamoku
 
             'ﾌｫｰﾑ or 科目別計算書[1]
             Case 1
@@ -385,11 +385,11 @@ Partial Module ModuleReport
             NotPrintFlag = False
 
             ' SisoToriTrs needs valid bounds even when no facility query runs. It is also passed
-            ' to Public_GetJigyouKoteiCodeArry when repUsed is True.
+            ' to Public_GetJigyouKoteiCodeArry when BaseInfo.repUsed is True.
             ReDim SisoToriTrs(0, 0)
             SisoToriEd = 0
 
-            If repUsed = False Then
+            If BaseInfo.repUsed = False Then
                 SisoToriSt = 0
 
                 Select Case PrintType
@@ -410,8 +410,8 @@ Partial Module ModuleReport
                         SisoToriNoTargetSql.AppendLine("  AND (M_残高.式内部取引_97差額<> 0)")
                         ' Balances are read for the report month only. The budget queries below
                         ' have no Year or Month condition.
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(repDate) & ")")
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(BaseInfo.repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(BaseInfo.repDate) & ")")
                         SisoToriNoTargetSql.AppendLine("GROUP BY")
                         SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                         SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
@@ -419,7 +419,7 @@ Partial Module ModuleReport
                         ' This gives room for 257 facility entries, indexes 0 to 256.
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -436,8 +436,8 @@ Partial Module ModuleReport
                         SisoToriNoTargetSql = New System.Text.StringBuilder()
                         SisoToriNoTargetSql.AppendLine("  )")
                         SisoToriNoTargetSql.AppendLine("  AND (M_残高.式内部取引_98差額<> 0)")
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(repDate) & ")")
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(BaseInfo.repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(BaseInfo.repDate) & ")")
                         SisoToriNoTargetSql.AppendLine("GROUP BY")
                         SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                         SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
@@ -445,9 +445,9 @@ Partial Module ModuleReport
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
                         ' With Kaiji, the facility list comes from KaijiGroupNo instead of
-                        ' repGroupNO.
+                        ' BaseInfo.repGroupNO.
                         If Kaiji = False Then
-                            getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                            getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
                         Else
                             getSisetuInformation(GetKaijiAllGroupData(KaijiGroupNo), SisetuInfoNext, True)
                         End If
@@ -470,8 +470,8 @@ Partial Module ModuleReport
                             SisoToriNoTargetSql = New System.Text.StringBuilder()
                             SisoToriNoTargetSql.AppendLine("  )")
                             SisoToriNoTargetSql.AppendLine("  AND (M_残高.式内部取引_99差額<> 0)")
-                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(repDate) & ")")
-                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(repDate) & ")")
+                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(BaseInfo.repDate) & ")")
+                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(BaseInfo.repDate) & ")")
                             SisoToriNoTargetSql.AppendLine("GROUP BY")
                             SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                             SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
@@ -491,8 +491,8 @@ Partial Module ModuleReport
                             SisoToriNoTargetSql = New System.Text.StringBuilder()
                             SisoToriNoTargetSql.AppendLine("  )")
                             SisoToriNoTargetSql.AppendLine("  AND (M_残高.残高 <> 0)")
-                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(repDate) & ")")
-                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(repDate) & ")")
+                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(BaseInfo.repDate) & ")")
+                            SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(BaseInfo.repDate) & ")")
                             SisoToriNoTargetSql.AppendLine("GROUP BY")
                             SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                             SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
@@ -502,7 +502,7 @@ Partial Module ModuleReport
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
                         If Kaiji = False Then
-                            getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                            getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
                         Else
                             getSisetuInformation(GetKaijiAllGroupData(KaijiGroupNo), SisetuInfoNext, True)
                         End If
@@ -522,8 +522,8 @@ Partial Module ModuleReport
                         SisoToriNoTargetSql = New System.Text.StringBuilder()
                         SisoToriNoTargetSql.AppendLine("  )")
                         SisoToriNoTargetSql.AppendLine("  AND (M_残高.残高 <> 0)")
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(repDate) & ")")
-                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Year = " & Year(BaseInfo.repDate) & ")")
+                        SisoToriNoTargetSql.AppendLine("  AND (M_残高.Month = " & Month(BaseInfo.repDate) & ")")
                         SisoToriNoTargetSql.AppendLine("GROUP BY")
                         SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                         SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
@@ -531,7 +531,7 @@ Partial Module ModuleReport
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
                         If Kaiji = False Then
-                            getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                            getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
                         Else
                             getSisetuInformation(GetKaijiAllGroupData(KaijiGroupNo), SisetuInfoNext, True)
                         End If
@@ -557,7 +557,7 @@ Partial Module ModuleReport
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -580,7 +580,7 @@ Partial Module ModuleReport
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -603,7 +603,7 @@ Partial Module ModuleReport
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -626,7 +626,7 @@ Partial Module ModuleReport
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -649,15 +649,15 @@ Partial Module ModuleReport
                         SisoToriNoTargetSql.AppendLine("    OR M_残高.内部取引_98 <> 0")
                         SisoToriNoTargetSql.AppendLine("    OR M_残高.内部取引_97 <> 0")
                         SisoToriNoTargetSql.AppendLine("  )")
-                        SisoToriNoTargetSql.AppendLine("  AND M_残高.Year = " & repDate.Year)
-                        SisoToriNoTargetSql.AppendLine("  AND M_残高.Month = " & repDate.Month)
+                        SisoToriNoTargetSql.AppendLine("  AND M_残高.Year = " & BaseInfo.repDate.Year)
+                        SisoToriNoTargetSql.AppendLine("  AND M_残高.Month = " & BaseInfo.repDate.Month)
                         SisoToriNoTargetSql.AppendLine("GROUP BY")
                         SisoToriNoTargetSql.AppendLine("  M_残高.固定コード,")
                         SisoToriNoTargetSql.AppendLine("  M_残高.施設Code")
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
 
@@ -686,7 +686,7 @@ Partial Module ModuleReport
 
                         SisetuInfoNext = New SISETU_KEIRI_CODE(256) {}
 
-                        getSisetuInformation(GetAllGroupData(repGroupNO), SisetuInfoNext, True)
+                        getSisetuInformation(GetAllGroupData(BaseInfo.repGroupNO), SisetuInfoNext, True)
 
                         Public_GetSisetuRecord(SisetuInfoNext, SisoToriTrs, SisoToriSql.ToString, SisoToriNoTargetSql.ToString, SisoToriSt, SisoToriEd)
                 End Select
@@ -766,11 +766,11 @@ Partial Module ModuleReport
                 GenkaList_Total1 = 0
                 While KmkSS.EOF = False
 
-                    If repKamoku <> 1 Then
+                    If BaseInfo.repKamoku <> 1 Then
 
                         HeadIndex = -1
 
-                        ' The queries for repKamoku 5 to 7 return only the M_科目 and M_科目_1
+                        ' The queries for BaseInfo.repKamoku 5 to 7 return only the M_科目 and M_科目_1
                         ' columns. A deeper level's field name is read only while the level above
                         ' is numeric. So walking them needs EndIndex 1, or a Null at level 1, to
                         ' stay inside the returned fields.
@@ -835,7 +835,7 @@ Partial Module ModuleReport
 
                     End If
 
-                    ' HeadIndex 0 means the top-level code changed, or repKamoku is 1. The section
+                    ' HeadIndex 0 means the top-level code changed, or BaseInfo.repKamoku is 1. The section
                     ' heading or subtotal rows are added at that point, before any item of the new
                     ' group. Setting HeadIndex to 1 keeps the grouping row itself out of the item
                     ' list for 2, 3, 4 and 6.
@@ -843,7 +843,7 @@ Partial Module ModuleReport
 
                         HeadIndex = 1
 
-                        Select Case repKamoku
+                        Select Case BaseInfo.repKamoku
 
                             Case 2, 3
                                 Public_GetSyuusiKoteiCodeArry(KamokuArrayCount, CurrentBunruiCode, 0)
@@ -852,7 +852,7 @@ Partial Module ModuleReport
                                 Public_GetJigyouKoteiCodeArry(KamokuArrayCount, CurrentBunruiCode, SisoToriTrs, Kaiji)
 
                             Case 1
-                                ' In repKamoku 1 every row is flat and is handled at level 0, so
+                                ' In BaseInfo.repKamoku 1 every row is flat and is handled at level 0, so
                                 ' HeadIndex goes back to 0. Here the helper is called only while
                                 ' CurrentBunruiCode is 0. Later category changes are handled by
                                 ' the band tests below.
@@ -887,15 +887,15 @@ Partial Module ModuleReport
 
                             SisoToriPrintFlag = False
 
-                            ' When repUsed is False, an account starts out hidden (flag True) and
-                            ' is shown once any source reports an amount for it. When repUsed is
+                            ' When BaseInfo.repUsed is False, an account starts out hidden (flag True) and
+                            ' is shown once any source reports an amount for it. When BaseInfo.repUsed is
                             ' True, the flag stays False and every reached account is added.
-                            If repUsed = False Then
+                            If BaseInfo.repUsed = False Then
 
                                 SisoToriPrintFlag = True
 
                                 ' Print types -1, -4 and -5 also show an account with a nonzero
-                                ' prior-year balance in TRS(4). For repKamoku 2 they use the
+                                ' prior-year balance in TRS(4). For BaseInfo.repKamoku 2 they use the
                                 ' execution budget instead. TRS(4) must be open with the fields
                                 ' 執行予算額の合計 and 前年度残高の合計.
                                 If PrintType = -1 OrElse PrintType = -4 OrElse PrintType = -5 Then
@@ -903,7 +903,7 @@ Partial Module ModuleReport
                                     TRS(4).Filter = "固定コード = " & KmkSS.Fields(TmpraryField(L2) & "固定コード").Value
 
                                     If TRS(4).EOF = False Then
-                                        If repKamoku = 2 Then
+                                        If BaseInfo.repKamoku = 2 Then
                                             If CLng(TRS(4).Fields("執行予算額の合計").Value) <> 0 Then
                                                 SisoToriPrintFlag = False
                                             End If
@@ -973,7 +973,7 @@ Partial Module ModuleReport
                             If SisoToriPrintFlag = False Then
                                 If L2 > -1 Then
 
-                                    If repKamoku = 1 Then
+                                    If BaseInfo.repKamoku = 1 Then
 
                                         ' Each band pairs a range of 固定コード with the value
                                         ' CurrentBunruiCode must hold. A heading is added only
@@ -1051,7 +1051,7 @@ Partial Module ModuleReport
                                         End If
 
                                         ' The six category codes are never added as items in
-                                        ' repKamoku 1. Only their headings come from the helper.
+                                        ' BaseInfo.repKamoku 1. Only their headings come from the helper.
                                         If CInt(KmkSS.Fields(TmpraryField(L2) & "固定コード").Value) <> KAMOKU_KOTEI.KOTEI_10000 AndAlso _
                                                 CInt(KmkSS.Fields(TmpraryField(L2) & "固定コード").Value) <> KAMOKU_KOTEI.KOTEI_50000 AndAlso _
                                                 CInt(KmkSS.Fields(TmpraryField(L2) & "固定コード").Value) <> KAMOKU_KOTEI.KOTEI_80000 AndAlso _
@@ -1107,7 +1107,7 @@ Partial Module ModuleReport
                                             ' NorsLB rules: PrintType 7 and 8 always use 1. For 12
                                             ' and 41 the value is 1 when 基準科目 or either 就労フラグ is
                                             ' 1. 13 uses 就労フラグ1, and 14 and rsA3Hori use 就労フラグ2.
-                                            ' Everything else uses 基準科目. The query for repKamoku 5
+                                            ' Everything else uses 基準科目. The query for BaseInfo.repKamoku 5
                                             ' has no 就労フラグ2, and those for 6 and 7 have no 就労フラグ1.
                                             NorsLB = 1
                                         ElseIf PrintType = 12 OrElse PrintType = 41 Then
@@ -1196,7 +1196,7 @@ Partial Module ModuleReport
                 End While
             End If
 
-            Select Case repKamoku
+            Select Case BaseInfo.repKamoku
                 Case 1
 
                     ' The closing call adds the headings and subtotals still due after the last
@@ -1251,8 +1251,8 @@ Partial Module ModuleReport
         End Try
 
         '施設残高をClose
-        If repUsed = False Then
-            ' Facility recordsets exist only when repUsed is False.
+        If BaseInfo.repUsed = False Then
+            ' Facility recordsets exist only when BaseInfo.repUsed is False.
             For SisoToriY = 1 To UBound(SisoToriTrs, 1)
                 For SisoToriZ = 1 To UBound(SisoToriTrs, 2)
                     SisoToriTrs(SisoToriY, SisoToriZ).Close()

@@ -5,7 +5,6 @@ Imports VB = Microsoft.VisualBasic
 Imports ADODB
 Imports System.Text
 Imports HojinTotal.ModuleApplication
-Imports HojinTotal.ModulePublic
 
 Partial Module ModuleReport
 

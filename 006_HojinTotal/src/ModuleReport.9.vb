@@ -282,5 +282,51 @@ Partial Module ModuleReport
 
     End Structure
 
+    ' SubMenuMode values set by MDIFormMain.cmdMenu_Click for the report menus.
+    Public Enum SubMenus
+        COMPANY = 1
+        SECTION = 2
+        BASE = 3
+        DETAIL = 4
+        SYUROU = 8
+        DETAIL_INTER = 9
+    End Enum
+
+    ' Report kinds of frmRptReady, one per optTotaleType_0..11 (6-8 are the budget reports).
+    Public Enum TotalTypes
+        TAISYAKU1 = 0
+        SYUUSI1 = 1
+        JIGYOU1 = 2
+        TAISYAKU_KESSAN = 3
+        SYUUSI2 = 4
+        JIGYOU2 = 5
+        YOSAN1 = 6
+        YOSAN2 = 7
+        YOSAN3 = 8
+        TAX1 = 9
+        TAX2 = 10
+        TAX3 = 11
+    End Enum
+
+    ' Fixed account codes (M_科目.固定コード / 集計先コード) named by their value.
+    Public Enum KAMOKU_KOTEI
+        KOTEI_10000 = 10000
+        KOTEI_50000 = 50000
+        KOTEI_60000 = 60000
+        KOTEI_70000 = 70000
+        KOTEI_80000 = 80000
+        KOTEI_90000 = 90000
+        KOTEI_100000 = 100000
+        KOTEI_110000 = 110000
+        KOTEI_120000 = 120000
+        KOTEI_300000 = 300000
+        KOTEI_600004 = 600004
+        KOTEI_600030 = 600030
+        KOTEI_600033 = 600033
+        KOTEI_600034 = 600034
+        KOTEI_600040 = 600040
+        KOTEI_660001 = 660001
+        KOTEI_660110 = 660110
+    End Enum
 
 End Module

@@ -12,6 +12,7 @@ Partial Module ModuleReport
     Public KeiriInfo() As REP_KEIRI_INFO '帳票用=====
 
     Public BaseInfo As REP_PUBLIC_INFO
+    Public DataDetailCount As Integer
 
     Public KamokuInfo() As kamokuKingaku
 

@@ -1,7 +1,4 @@
 Imports AdvanceSoftware.VBReport7.Xls
-Imports PPLib.PP
-Imports PPLib.FIPR
-Imports HojinTotal.siwake
 
 ''' <summary>
 ''' Builds the settlement statement of budget (ZenZan) against actual (ZanRuikei) and their

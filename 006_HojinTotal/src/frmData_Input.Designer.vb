@@ -1,5 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmData_Input
+    Inherits System.Windows.Forms.Form
 #Region "Windows フォーム デザイナによって生成されたコード "
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
         MyBase.New()

@@ -1,6 +1,3 @@
-Imports VBReport7.Document
-Imports VBReport7.Viewer
-Imports VBReport7.Xls.Report
 Imports ADODB
 Imports System.Text
 

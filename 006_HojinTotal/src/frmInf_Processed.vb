@@ -195,10 +195,11 @@ Friend Class frmInf_Processed
             dataGridViewStatus.Columns(12).HeaderText = "3月"
             dataGridViewStatus.Columns(12).Width = 43
             dataGridViewStatus.Columns(13).HeaderText = "施設Code"
-            dataGridViewStatus.Columns(13).Width = 0
+            ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+            dataGridViewStatus.Columns(13).Width = 5
             dataGridViewStatus.Columns(13).Visible = False
             dataGridViewStatus.Columns(14).HeaderText = "事業区分"
-            dataGridViewStatus.Columns(14).Width = 0
+            dataGridViewStatus.Columns(14).Width = 5
             dataGridViewStatus.Columns(14).Visible = False
         Finally
             '解除

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports ADODB
-Imports VBReport7
 
 Partial Friend Class frmKaijiKyoten
     Inherits System.Windows.Forms.Form

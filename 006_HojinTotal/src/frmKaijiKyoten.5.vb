@@ -256,9 +256,10 @@ Partial Friend Class frmKaijiKyoten
 		With EditGrid
             For Index As Integer = 0 To (.ColumnCount / 3) - 1
 
-                EditGrid.Columns(Index * 3 + 0).Width = 0
+                ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+                EditGrid.Columns(Index * 3 + 0).Width = 5
                 EditGrid.Columns(Index * 3 + 0).Visible = False
-                EditGrid.Columns(Index * 3 + 1).Width = 0
+                EditGrid.Columns(Index * 3 + 1).Width = 5
                 EditGrid.Columns(Index * 3 + 1).Visible = False
                 EditGrid.Columns(Index * 3 + 2).Width = ColWidth
                 EditGrid.Columns(Index * 3 + 2).Visible = True
@@ -286,7 +287,7 @@ Partial Friend Class frmKaijiKyoten
 
         Else
             ' InputMaxLength returning 0 rejects the key, which is then marked handled below.
-            KeyAscii = ClassStrings.InputMaxLength(ComboBox.Text, ComboBox.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(ComboBox.Text, ComboBox.MaxLength, KeyAscii)
         End If
 
         e.KeyChar = Chr(KeyAscii)
@@ -308,7 +309,7 @@ Partial Friend Class frmKaijiKyoten
             End If
 
         Else
-            KeyAscii = ClassStrings.InputMaxLength(ComboBox.Text, ComboBox.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(ComboBox.Text, ComboBox.MaxLength, KeyAscii)
         End If
 
         e.KeyChar = Chr(KeyAscii)
@@ -541,7 +542,7 @@ Err_:
             txtColTitle2.Focus()
             KeyAscii = 0
         Else
-            KeyAscii = ClassStrings.InputMaxLength(TitleBox.Text, TitleBox.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(TitleBox.Text, TitleBox.MaxLength, KeyAscii)
         End If
 
         e.KeyChar = Chr(KeyAscii)

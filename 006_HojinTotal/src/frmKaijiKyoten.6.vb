@@ -186,7 +186,7 @@ Partial Friend Class frmKaijiKyoten
             lMethod = Me.TreeView1.GetType().GetMethod("ForceScrollbarUpdate", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
 
             args = New Object() {True}
-            lMethod.Invoke(Me.TreeView1, args)
+            If lMethod IsNot Nothing Then lMethod.Invoke(Me.TreeView1, args)
 
             Me.cmbGroupName.Text = ""
             Me.ComboBoxKaijiBunrui.SelectedIndex = -1

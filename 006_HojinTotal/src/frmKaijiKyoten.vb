@@ -1,4 +1,3 @@
-Imports PopulationPyramid.PopPyramidUtil
 
 Partial Friend Class frmKaijiKyoten
 

@@ -287,10 +287,11 @@ Partial Friend Class frmMas_Group2
 
         With EditGrid
             For Col_i = 0 To .ColumnCount / 3 - 1
-                EditGrid.Columns(Col_i * 3 + COL_FIELD0).Width = 0
+                ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+                EditGrid.Columns(Col_i * 3 + COL_FIELD0).Width = 5
                 EditGrid.Columns(Col_i * 3 + COL_FIELD0).Visible = False
 
-                EditGrid.Columns(Col_i * 3 + COL_FIELD1).Width = 0
+                EditGrid.Columns(Col_i * 3 + COL_FIELD1).Width = 5
                 EditGrid.Columns(Col_i * 3 + COL_FIELD1).Visible = False
 
                 EditGrid.Columns(Col_i * 3 + COL_FIELD2).Width = ColWidth
@@ -339,7 +340,7 @@ Partial Friend Class frmMas_Group2
                 e.Handled = True
             End If
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
         End If
         e.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -359,7 +360,7 @@ Partial Friend Class frmMas_Group2
                 e.Handled = True
             End If
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
         End If
         e.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -660,7 +661,7 @@ L_PaperImage_ERR:
             txtColTitle2.Focus()
             KeyAscii = 0
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
         End If
         e.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -680,7 +681,7 @@ L_PaperImage_ERR:
             EditGrid.Focus()
             KeyAscii = 0
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(Box.Text, Box.MaxLength, KeyAscii)
         End If
         e.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then

@@ -286,10 +286,10 @@ Partial Friend Class frmMas_Group2
             Dim dgvPropertyInfo As System.Reflection.PropertyInfo = dgvType.GetProperty("DoubleBuffered", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
             dgvPropertyInfo.SetValue(EditGrid, True, Nothing)
 
-            ' ForceScrollbarUpdate is a non-public TreeView method called by name. It must exist
-            ' in the running framework, or Invoke is called on Nothing.
+            ' ForceScrollbarUpdate is a non-public TreeView method called by name; Mono's TreeView has
+            ' none, and then the call is skipped.
             Dim mi As System.Reflection.MethodInfo = Me.TreeView1.GetType().GetMethod("ForceScrollbarUpdate", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-            mi.Invoke(Me.TreeView1, New Object() {True})
+            If mi IsNot Nothing Then mi.Invoke(Me.TreeView1, New Object() {True})
 
             cmbGroupName.Text = ""
             cmbPrintTitle.Text = ""
@@ -570,7 +570,8 @@ Partial Friend Class frmMas_Group2
     Private Sub GroupGridTitle()
         GroupGrid.ColumnCount = 2
         With GroupGrid
-            GroupGrid.Columns(0).Width = 0
+            ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+            GroupGrid.Columns(0).Width = 5
             GroupGrid.Columns(0).Visible = False
             ' Column 1 fills the grid width less 20 px. Column 0 stays hidden and holds the type.
             GroupGrid.Columns(1).Width = GroupGrid.Width - 20

@@ -1,5 +1,4 @@
 Imports HojinTotal.ModuleApplication
-Imports HojinTotal.ModuleMessages
 Imports System.Text
 
 Partial Friend Class frmMas_Group2
@@ -341,6 +340,12 @@ Partial Friend Class frmMas_Group2
 	End Sub
 	
        '//	Del削除
+    ' .NET makes the first shown cell current once the grid has cells, and the code reads CurrentCell
+    ' from then on; Mono leaves it empty, so the title cell (2, 0) is made current here.
+    Private Sub EditGrid_CellsAdded(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditGrid.RowsAdded, EditGrid.ColumnAdded
+        If EditGrid.CurrentCell Is Nothing AndAlso EditGrid.RowCount > 0 AndAlso EditGrid.ColumnCount > 2 Then EditGrid.CurrentCell = EditGrid(2, 0)
+    End Sub
+
        Private Sub EditGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles EditGrid.KeyDown
 
 

@@ -104,6 +104,14 @@ Partial Friend Class frmMas_Group2
     Private Const EDIT_COL_BREAKEDOWN As Integer = 1
     ' 1, 2段、内訳の判定用
     Private Const EDIT_COL_NAME As Integer = 2
+    ' The same three columns of each group in EditGrid: code, breakdown flag, name.
+    Private Const COL_FIELD0 As Integer = 0
+    Private Const COL_FIELD1 As Integer = 1
+    Private Const COL_FIELD2 As Integer = 2
+    ' Mode_State 2 (MODE_VIEW) is the read-only state.
+    Private Enum ModeStateConstant
+        ModeStateOthers = 2
+    End Enum
 
     '=========================================================
     '   帳票印刷時の用紙設定

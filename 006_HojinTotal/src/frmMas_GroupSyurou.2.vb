@@ -1,7 +1,4 @@
 Imports System.Drawing.Printing
-Imports VBReport7
-Imports VBReport7.Report
-Imports PProcLib
 Imports Microsoft.VisualBasic.Compatibility
 Imports Microsoft.VisualBasic.Compatibility.VB6
 Partial Friend Class frmMas_GroupSyurou

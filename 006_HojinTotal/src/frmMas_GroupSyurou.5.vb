@@ -507,9 +507,10 @@ Partial Friend Class frmMas_GroupSyurou
 
         With EditGrid
             For Count = 0 To .ColumnCount / 3 - 1
-                EditGrid.Columns(Count * 3 + 0).Width = 0
+                ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+                EditGrid.Columns(Count * 3 + 0).Width = 5
                 EditGrid.Columns(Count * 3 + 0).Visible = False
-                EditGrid.Columns(Count * 3 + 1).Width = 0
+                EditGrid.Columns(Count * 3 + 1).Width = 5
                 EditGrid.Columns(Count * 3 + 1).Visible = False
                 EditGrid.Columns(Count * 3 + 2).Width = ColWidth
                 EditGrid.Columns(Count * 3 + 2).Visible = True
@@ -575,7 +576,7 @@ Partial Friend Class frmMas_GroupSyurou
                 e.Handled = True
             End If
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Cmb.Text, Cmb.MaxLength, KeyAscii)  'バイト数チェック
+            KeyAscii = ModuleKeys.InputMaxLength(Cmb.Text, Cmb.MaxLength, KeyAscii)  'バイト数チェック
         End If
         e.KeyChar = Chr(KeyAscii)
         ' A zero from the length check drops the key.
@@ -609,7 +610,7 @@ Partial Friend Class frmMas_GroupSyurou
                 e.Handled = True
             End If
         Else
-            KeyAscii = ClassStrings.InputMaxLength(Cmb.Text, Cmb.MaxLength, KeyAscii)  'バイト数チェック
+            KeyAscii = ModuleKeys.InputMaxLength(Cmb.Text, Cmb.MaxLength, KeyAscii)  'バイト数チェック
         End If
         e.KeyChar = Chr(KeyAscii)
         ' A zero from the length check drops the key.

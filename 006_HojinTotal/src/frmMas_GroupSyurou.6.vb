@@ -42,7 +42,7 @@ Partial Friend Class frmMas_GroupSyurou
             KeyAscii = 0
         Else
 
-            KeyAscii = ClassStrings.InputMaxLength(CType(Textbox, System.Windows.Forms.Control).Text, Textbox.MaxLength, KeyAscii)
+            KeyAscii = ModuleKeys.InputMaxLength(CType(Textbox, System.Windows.Forms.Control).Text, Textbox.MaxLength, KeyAscii)
         End If
         e.KeyChar = Microsoft.VisualBasic.Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -431,7 +431,7 @@ Partial Friend Class frmMas_GroupSyurou
             ' True.
             methodInfo = TreeView1.GetType().GetMethod("ForceScrollbarUpdate", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
 
-            methodInfo.Invoke(TreeView1, New Object() {True})
+            If methodInfo IsNot Nothing Then methodInfo.Invoke(TreeView1, New Object() {True})
 
             cmbGroupName.Text = ""
             cmbPrintTitle.Text = ""

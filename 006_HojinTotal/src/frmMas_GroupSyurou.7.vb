@@ -125,7 +125,8 @@ Partial Friend Class frmMas_GroupSyurou
         With GroupGrid
             ' Column 0 only carries the key and is kept hidden. Column 1's width is set again in
             ' the Shown handler once the panel has its final width.
-            GroupGrid.Columns(0).Width = 0
+            ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+            GroupGrid.Columns(0).Width = 5
             GroupGrid.Columns(0).Visible = False
             GroupGrid.Columns(1).Width = GroupGrid.Width - 20
 

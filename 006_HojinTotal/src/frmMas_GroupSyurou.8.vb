@@ -679,7 +679,7 @@ Partial Friend Class frmMas_GroupSyurou
             End If
         Else
             'Masterの文字数を取得　※文字数チェックはコントロール側で行っている
-            KeyAsc = ClassStrings.InputMaxLength(CmbBox.Text, CmbBox.MaxLength, KeyAsc)
+            KeyAsc = ModuleKeys.InputMaxLength(CmbBox.Text, CmbBox.MaxLength, KeyAsc)
         End If
         ' The key may be replaced, so it is written back before the rejection check.
         e.KeyChar = Chr(KeyAsc)

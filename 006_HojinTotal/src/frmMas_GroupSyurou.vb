@@ -1,4 +1,3 @@
-Imports VBReport7
 Imports SysKaiji
 Imports System.Math
 

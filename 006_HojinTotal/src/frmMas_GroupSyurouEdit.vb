@@ -290,7 +290,7 @@ Public Class frmMas_GroupSyurouEdit
         'テキストがTextBoxCellの最大Lengthを超えない時だけ入力できるようにする
         Dim tb As TextBox = DirectCast(sender, TextBox)
         ' The keypress is dropped whenever IsMaxLength returns False.
-        If ModuleKeys.IsMaxLength(tb, e.KeyChar) = False Then
+        If ModuleKeys.IsMaxLength(tb, e.KeyChar) = Chr(0) Then
             '入力された文字を破棄する
             e.Handled = True
         End If

@@ -1,7 +1,3 @@
-Imports PPLib.Voting
-Imports VBReport7
-Imports VBReport7.Xls.Report
-Imports TotalLib.Common
 Imports ADODB
 
 

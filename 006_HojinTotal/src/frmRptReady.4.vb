@@ -187,6 +187,30 @@ Partial Public Class frmRptReady
     End Sub
 
     ''' <summary>
+    ''' Shows the report buttons that comPrint_Click handles for the current SubMenuMode; called at load and when another report menu reuses this form.
+    ''' </summary>
+    Public Sub RefreshButton()
+        Dim shown() As Integer
+        Select Case SubMenuMode
+            Case SubMenus.SECTION
+                shown = {0, 1, 2, 6, 7, 8}
+            Case SubMenus.DETAIL
+                shown = {0, 1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11}
+            Case SubMenus.DETAIL_INTER
+                shown = {0, 1, 2, 3, 4, 5, 6, 7}
+            Case SubMenus.SYUROU
+                shown = {0, 1, 2, 4, 6, 7, 8}
+            Case Else
+                shown = {0, 1, 2, 3, 4, 5, 6, 7, 8}
+        End Select
+        For i As Integer = 0 To 11
+            If PrintButtonsGrp(i) IsNot Nothing Then
+                PrintButtonsGrp(i).Visible = Array.IndexOf(shown, i) >= 0
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The array has 13 slots (0 to 12), but only 0 to 11 are filled, three per group box, from
     ''' controls named optTotaleType_&lt;index&gt;. A control not found leaves its slot Nothing.
     ''' </summary>

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Imports VBReport7.Document
-Imports VBReport7.Report
 
 Partial Public Class frmRptReady
     Inherits System.Windows.Forms.Form

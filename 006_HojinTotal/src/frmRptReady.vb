@@ -1,6 +1,5 @@
 #Region "インポート"
 
-Imports VBReport7.Note
 #End Region
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Public Class frmRptReady

@@ -180,8 +180,7 @@ Friend Class MDIForm1
                     KazeiKubunUser = True
                 End If
 
-                ' This key is read from ModuleZaimu.IniFileName, not from INIFilePath.
-                Result = GetiniFile("CoData", "UseMibarai", ModuleZaimu.IniFileName, KubunStr)
+                Result = GetiniFile("CoData", "UseMibarai", INIFilePath, KubunStr)
 
                 Try
                     ' A value CInt cannot convert, such as blank, falls back to True.

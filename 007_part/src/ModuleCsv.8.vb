@@ -3,15 +3,6 @@ Option Explicit On
 
 Partial Module ModuleCsv
 
-    Public Structure stCsvFileName
-        Dim Ident As String
-        Dim IdentName As String
-        Public Sub New(_ident As String, _identName As String)
-            Ident = _ident
-            IdentName = _identName
-        End Sub
-    End Structure
-
     Private Structure stKeijouTaxIN
         Dim Year As Integer
         Dim Month As Integer

@@ -6,7 +6,7 @@ Imports System.Text
 Imports Microsoft.Win32
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
-Module ModuleZaimu
+Partial Module ModuleZaimu
 
     Public DBError As Boolean = False 'True:DBエラー
     Public DB_BankError As Boolean = False 'True:DBエラー

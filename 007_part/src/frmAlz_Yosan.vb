@@ -150,7 +150,7 @@ Friend Class frmAlz_Yosan
         '　　　：返値　＝　文字列
 
         If VB.IsNumeric(TargetPrice) Then
-            Divide_1000 = VB.CDec(TargetPrice) / 1000
+            Divide_1000 = CDec(TargetPrice) / 1000
         Else
             Divide_1000 = 0
         End If

@@ -106,7 +106,7 @@ Friend Class frmDeleteData
         Catch Ex As Exception
             DB.RollbackTrans()
             Me.Enabled = True
-            System.Windows.Forms.Cursor.Current = MousePoint
+            System.Windows.Forms.Cursor.Current = MousePoint_0
             System.Windows.Forms.MessageBox.Show(Me, Ex.Message, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
@@ -267,7 +267,7 @@ Friend Class frmDeleteData
         Catch Ex As Exception
             DB.RollbackTrans()
             Me.Enabled = True
-            System.Windows.Forms.Cursor.Current = MousePoint
+            System.Windows.Forms.Cursor.Current = MousePoint_0
             System.Windows.Forms.MessageBox.Show(Me, Ex.Message, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
@@ -351,7 +351,7 @@ Friend Class frmDeleteData
         Catch Ex As Exception
             DB.RollbackTrans()
             Me.Enabled = True
-            System.Windows.Forms.Cursor.Current = MousePoint
+            System.Windows.Forms.Cursor.Current = MousePoint_0
             System.Windows.Forms.MessageBox.Show(Me, Ex.Message, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub

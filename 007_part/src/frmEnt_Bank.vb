@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ZMASTER
 Imports ADODB
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

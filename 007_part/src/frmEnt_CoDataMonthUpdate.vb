@@ -1,6 +1,5 @@
 Imports ADODB
 Imports System.Text
-Imports ZCM
 
 Public Class frmEnt_CoDataMonthUpdate
 

@@ -1,7 +1,6 @@
 Option Explicit On
 
 Imports ADODB
-Imports 社福財務.My
 Imports ZUTL
 Imports ZDBL
 Imports System.Text
@@ -1992,7 +1991,7 @@ Friend Class frmEnt_Keiri
                 SQL.AppendLine("  M_月次締")
                 SQL.AppendLine("WHERE")
                 SQL.AppendLine("  M_月次締.処理フラグ = False")
-                If JinendoKousin = CType(BT_JINENDO.SEISAN, Short) Then
+                If JinendoKousin = CType(enumJinendoKousin.Kousin_2, Short) Then
                     SQL.AppendLine("  AND (M_月次締.Month = 2 OR M_月次締.Month = 3)")
                 Else
                     SQL.AppendLine("  AND M_月次締.Month = 3")

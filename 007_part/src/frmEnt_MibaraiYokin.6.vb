@@ -620,11 +620,11 @@ Partial Friend Class frmEnt_MibaraiYokin
                     ' The tax column reads the field that matches the current tax method. For any
                     ' SelectedTaxCode not listed, the column stays empty.
                     Select Case SelectedTaxCode
-                        Case TaxType.Honsoku
+                        Case ETaxType.AllClass
                             grdMibarai.Rows(RowIdx).Cells(3).Value = GetShortTaxName(RsType.Fields("消費税区分").Value.ToString)
-                        Case TaxType.Honsoku_Kani1
+                        Case ETaxType.HonsokuClass
                             grdMibarai.Rows(RowIdx).Cells(3).Value = GetShortTaxName(RsType.Fields("本則消費税区分").Value.ToString)
-                        Case TaxType.Kani2
+                        Case ETaxType.KanitsuClass
                             grdMibarai.Rows(RowIdx).Cells(3).Value = GetShortTaxName(RsType.Fields("簡易消費税区分").Value.ToString)
                     End Select
                     RsType.MoveNext()

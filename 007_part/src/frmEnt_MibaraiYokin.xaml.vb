@@ -178,11 +178,11 @@ Partial Friend Class frmEnt_MibaraiYokin
 				' All three tax columns always get the same value. When no tax type is selected,
 				' or tax is not in use, they get 0.
 				Select Case SelectedTaxCode
-					Case TaxSelectCode.TAX_SELECT_NO
+					Case ETaxType.AllClass
 						rs.Fields("消費税区分").Value = 0 '071019
 						rs.Fields("本則消費税区分").Value = 0 '071019
 						rs.Fields("簡易消費税区分").Value = 0 '071019
-					Case TaxSelectCode.TAX_SELECT_HONSOKU
+					Case ETaxType.HonsokuClass
 						With Me.cmbTaxType
 							If .SelectedIndex >= 0 Then 
 								'070420 0-(19)
@@ -195,7 +195,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 								rs.Fields("簡易消費税区分").Value = 0 '071019
 							End If
 						End With
-					Case TaxSelectCode.TAX_SELECT_KANNI
+					Case ETaxType.KanitsuClass
 						With Me.cmbTaxType
 							If .SelectedIndex >= 0 Then 
 								'070420 0-(19)

@@ -304,7 +304,7 @@ Partial Friend Class frmEnt_Yosan
                         ' still has its database row written above.
                         KoutinToFrom = GetTargetRow(intTotalCode)
 
-                        If KoutinToFrom Then
+                        If KoutinToFrom >= 0 Then
                             '予算が修正されるかどうかで当期の使用するセルが異なる
                             '今回予算
                             If optEditZenYosan.Checked = False Then
@@ -409,7 +409,7 @@ Partial Friend Class frmEnt_Yosan
 
                     KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYOU_SAGAKU)
 
-                    If KoutinToFrom Then
+                    If KoutinToFrom >= 0 Then
                         '予算が修正されるかどうかで当期の使用するセルが異なる
                         '今回予算
                         If optEditZenYosan.Checked = False Then
@@ -468,7 +468,7 @@ Partial Friend Class frmEnt_Yosan
 
                     KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SAGAKU)
 
-                    If KoutinToFrom Then
+                    If KoutinToFrom >= 0 Then
                         '予算が修正されるかどうかで当期の使用するセルが異なる
                         '今回予算
                         If optEditZenYosan.Checked = False Then
@@ -528,7 +528,7 @@ Partial Friend Class frmEnt_Yosan
                     'その他活動収支差額
                     KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SAGAKU)
 
-                    If KoutinToFrom Then
+                    If KoutinToFrom >= 0 Then
                         '予算が修正されるかどうかで当期の使用するセルが異なる
                         '今回予算
                         If optEditZenYosan.Checked = False Then
@@ -642,7 +642,7 @@ Partial Friend Class frmEnt_Yosan
 
                     KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU)
 
-                    If KoutinToFrom Then
+                    If KoutinToFrom >= 0 Then
                         '予算が修正されるかどうかで当期の使用するセルが異なる
                         '今回予算
                         If optEditZenYosan.Checked = False Then
@@ -752,7 +752,7 @@ Partial Friend Class frmEnt_Yosan
 
                     KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA)
 
-                    If KoutinToFrom Then
+                    If KoutinToFrom >= 0 Then
                         '予算が修正されるかどうかで当期の使用するセルが異なる
                         '今回予算
                         If optEditZenYosan.Checked = False Then

@@ -22,7 +22,7 @@ Partial Friend Class frmEnt_Yosan
 	''' code, 2 lblCodeView when above 0, 5 and 4 the current and previous amounts, 7 the memo, 8 to
 	''' 10 the internal amounts and 11 the tax class.
 	''' </summary>
-	Private Sub MSFlexGrid1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub MSFlexGrid1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdYosan.SelectionChanged
         With grdYosan
 
             If .CurrentCell Is Nothing Then Exit Sub
@@ -456,7 +456,7 @@ Partial Friend Class frmEnt_Yosan
         End If
     End Sub
 
-	Private Sub txtYosan_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtYosan.KeyPress
+	Private Sub txtYosan_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtYosan.KeyPress, txtTax99.KeyPress, txtTax98.KeyPress, txtTax97.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 
         ' Accepts only digits, Tab, minus, period, comma and Backspace. Pasted text does not pass

@@ -292,11 +292,11 @@ Partial Friend Class frmEnt_Zandaka
                             Select Case SelectedTaxCode
                                 ' Column 12 stays empty when SelectedTaxCode matches none of the
                                 ' three cases.
-                                Case TaxType.Taz
+                                Case ETaxType.AllClass
                                     gridZandaka.Item(12, i).Value = RecordSet("消費税区分").Value.ToString
-                                Case TaxType.Honsoku
+                                Case ETaxType.HonsokuClass
                                     gridZandaka.Item(12, i).Value = RecordSet("本則消費税区分").Value.ToString
-                                Case TaxType.Kanni
+                                Case ETaxType.KanitsuClass
                                     gridZandaka.Item(12, i).Value = RecordSet("簡易消費税区分").Value.ToString
                             End Select
                             gridZandaka.Item(13, i).Value = If(IsNumeric(RecordSet("手動内部取引").Value), RecordSet("手動内部取引").Value, 0)

@@ -6,9 +6,18 @@ Imports System.IO
 
 Friend Class frmGetData
 	Inherits System.Windows.Forms.Form
-	Public GetDataPath As String
+	' The choice is kept in ModuleZaimu.GetDataPath, which Main and frmLogIn read.
+	Public Property GetDataPath As String
+		Get
+			Return ModuleZaimu.GetDataPath
+		End Get
+		Set(value As String)
+			ModuleZaimu.GetDataPath = value
+		End Set
+	End Property
 	
 	Private Sub comCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comCancel.Click
+		GetDataCancel = True
 		Me.DialogResult = Windows.Forms.DialogResult.Cancel
 	End Sub
 	

@@ -91,8 +91,4 @@ Partial Friend Class frmIpt_Kamoku_Search2
         Me.LabelKamokuType1.Enabled = EnbFlg
 
     End Sub
-
-    Private Property optKamokuType_BS() As System.Windows.Forms.RadioButton
-    Private Property optKamokuType_CF() As System.Windows.Forms.RadioButton
-    Private Property LabelKamokuType1() As System.Windows.Forms.Label
 End Class

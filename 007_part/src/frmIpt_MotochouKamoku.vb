@@ -1,7 +1,7 @@
-Imports ClassKamoku
-Imports ClassKamokuBS
-Imports ClassKamokuCF
-Imports ClassKamokuPL
+Imports 社福財務.ClassKamoku
+Imports 社福財務.ClassKamokuBS
+Imports 社福財務.ClassKamokuCF
+Imports 社福財務.ClassKamokuPL
 
 Imports System
 Imports System.Text

@@ -21,7 +21,7 @@ Friend Class frmLogIn
     Private Sub comCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comCancel.Click
         RestoreUseLegacySwitchMode()
 
-        VB.End()
+        End
 	End Sub
 
 	Private Sub comOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comOk.Click
@@ -47,7 +47,7 @@ Friend Class frmLogIn
 
             MsgBox("データベース名が見つかりません。設定ファイルを確認してください。アプリケーションを終了します。", MsgBoxStyle.Critical, Text)
 
-            VB.End()
+            End
         End If
         MDIForm1.frmConnectMsg.Close()
 
@@ -331,7 +331,7 @@ Friend Class frmLogIn
         Else
             comOk.Enabled = False
             MsgBox("設定ファイルが見つからないか、設定ファイルにデータベースの場所が設定がされていません。" & vbCr & "設定ファイルを確認してください。財務会計を終了します。", MsgBoxStyle.Critical, Text)
-            VB.End()
+            End
         End If
 
         ListView1.Items(0).Selected = True

@@ -328,7 +328,7 @@ Partial Friend Class frmMon_Tax
 
     Private Function CheckMonth() As Integer
         ' Value selected in cmbMonth, as read by GetComboYearMonth.
-        Return GetComboYearMonth(cmbMonth)
+        Return ClassComboMonth.GetComboYearMonth(cmbMonth)
     End Function
 
     Private Sub cmbMonth_DrawItem(ByVal sender As System.Object, _
@@ -338,7 +338,7 @@ Partial Friend Class frmMon_Tax
 
         ' Drawing is left to ComboDrawItem. This event fires only while the combo box is
         ' owner-drawn.
-        ComboDrawItem(myCombo, e)
+        ClassComboMonth.ComboDrawItem(myCombo, e)
 
     End Sub
     Private Sub frmMon_Tax_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -99,13 +99,12 @@ Friend Class frmSimpleMenu
 
 		' Both sides are uppercased, so file names match case-insensitively.
 		If StrConv(FileName, VbStrConv.Uppercase) = StrConv("DB_NEXT_KAIKEI.MDB", VbStrConv.Uppercase) OrElse StrConv(FileName, VbStrConv.Uppercase) = StrConv(wkFileName & "mdb", VbStrConv.Uppercase) Then
-			' This connection object is only used to read DataSource from DB's connection string;
-			' it is never opened.
-			With New System.Data.OleDb.OleDbConnection(DB.ConnectionString)
+			' This only reads Data Source from DB's connection string.
+			With New System.Data.Common.DbConnectionStringBuilder With {.ConnectionString = DB.ConnectionString}
 				' When DB points at some other file, mdbName is opened only to read the closing
 				' flags; the Finally then reopens DB on TempMdbName. So this branch always leaves
 				' DB on TempMdbName, even if the query throws, whatever file was open before.
-				If StrConv(.DataSource, VbStrConv.Uppercase) <> StrConv(mdbName, VbStrConv.Uppercase) Then
+				If StrConv(.Item("Data Source"), VbStrConv.Uppercase) <> StrConv(mdbName, VbStrConv.Uppercase) Then
 					DB.Close()
 					DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdbName)
 					Try
@@ -461,7 +460,7 @@ SkipCheck:
 	''' Rebuilds the combo from M_施設経理区分 in Code order. When the INI switch is on and a row's 一括月次更新
 	''' is 1, "(一括月次)" is appended to its name; non-numeric values count as 0.
 	''' </summary>
-	Private Sub AddKeiriCmb()
+	Friend Sub AddKeiriCmb()
         Dim sql As StringBuilder
 
 		Dim MibaraiKeiri As Boolean

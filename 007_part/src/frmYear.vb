@@ -398,7 +398,7 @@ Friend Class frmYear
 
             ' On a compaction error the run stops here. The temp file stays in place and
             ' BusinessType is still set to the last division.
-            ErrMsg = CompactDB(System.IO.Path.GetDirectoryName(Application.ExecutablePath), DB, TempMdbName, False)
+            ErrMsg = ZDBL.ClassMdbUtils.CompactDB(System.IO.Path.GetDirectoryName(Application.ExecutablePath), DB, TempMdbName, False)
             If ErrMsg <> "" Then
                 MessageBox.Show(Me, ErrMsg, "年次更新", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub

@@ -461,6 +461,11 @@ Public Class ClassKamoku
 		''' <summary>科目入力モード</summary>
 		Input = 2
 	End Enum
+
+	''' <summary>借貸区分（M_科目：借方科目 0、貸方科目 1）</summary>
+	Public Enum KariKasi
+		Kasikata = 1
+	End Enum
 End Class
 
 

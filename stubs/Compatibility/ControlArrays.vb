@@ -2,7 +2,6 @@
 ' that upgraded designers build (ButtonArray, LabelArray, RadioButtonArray, TextBoxArray). Elements are
 ' found by the index given to SetIndex, and from EndInit on each element's events are raised by the
 ' array with the element as sender.
-Imports System.ComponentModel
 
 Namespace Microsoft.VisualBasic.Compatibility.VB6
 

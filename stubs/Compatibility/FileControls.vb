@@ -1,7 +1,6 @@
 ' Stands in for the VB6 compatibility library (Microsoft.VisualBasic.Compatibility): VB6's file system
 ' controls DriveListBox, DirListBox and FileListBox over System.IO. The drives are the file system roots
 ' (on Linux the one root "/").
-Imports System.IO
 
 Namespace Microsoft.VisualBasic.Compatibility.VB6
 

@@ -1,8 +1,6 @@
 ' Stands in for the VB6 compatibility library (Microsoft.VisualBasic.Compatibility): the functions of
 ' its module VB6.Support that the code calls. Format follows VB6's own format codes, not those of .NET
-' (there "m" is the month, "@" is a character placeholder, "ggg"/"ee" are the
-' Japanese era name and year).
-Imports System.Globalization
+' (there "m" is the month, "@" a character placeholder, "ggg"/"ee" the Japanese era name and year).
 
 Namespace Microsoft.VisualBasic.Compatibility.VB6
 

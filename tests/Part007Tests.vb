@@ -1,0 +1,99 @@
+Imports Xunit
+
+' 007 社福財務: Zaimu.INI through the program's GetiniFile/PutiniFile, the login's password check, and the start to the menu.
+Public Class Part007Tests
+
+    Private Shared Function NewDataFolder() As String
+        Dim data As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data"))
+        Dim work As String = IO.Path.Combine(IO.Path.GetTempPath(), "zaimu_" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(work)
+        IO.File.Copy(IO.Path.Combine(data, "Zaimu.INI"), IO.Path.Combine(work, "Zaimu.INI"))
+        Dim mdb As String = IO.Path.Combine(work, "DB_KAIKEI.MDB")
+        For Each sql As String In {"schema_kaikei.sql", "seed_kaikei.sql"}
+            Process.Start(New ProcessStartInfo("sqlite3", "-bail """ & mdb & """ "".read '" & data & "/" & sql & "'""") With {.UseShellExecute = False}).WaitForExit()
+        Next
+        Return work
+    End Function
+
+    <Fact>
+    Public Sub IniReadsWritesAndMisses()
+        Dim ini As String = IO.Path.Combine(NewDataFolder(), "Zaimu.INI")
+        Dim value As String = "x"
+        Assert.Equal(0S, 社福財務.GetiniFile("CoData", "FirstDay", ini, value))
+        Assert.Equal("2026/04/01", value)
+        Assert.Equal(1S, 社福財務.GetiniFile("CoData", "NoSuchKey", ini, value))
+        Assert.Equal("", value)
+        Assert.Equal(0S, 社福財務.PutiniFile("User3", "FullName", ini, "会計 花子"))
+        Assert.Equal(0S, 社福財務.GetiniFile("User3", "FullName", ini, value))
+        Assert.Equal("会計 花子", value)
+        value = "x"
+        Assert.Equal(1S, 社福財務.GetiniFile("CoData", "FirstDay", ini & ".missing", value))
+        Assert.Equal("", value)
+    End Sub
+
+    <Fact>
+    Public Sub LoginPasswordCheck()
+        ' frmUser stores EncyptPassword(5, ...); frmLogIn compares the typed text with DecryptedPassword(5, stored).
+        Dim ini As String = IO.Path.Combine(NewDataFolder(), "Zaimu.INI")
+        社福財務.PutiniFile("User0", "Password", ini, 社福財務.EncyptPassword(5, "secret1"))
+        Dim stored As String = ""
+        社福財務.GetiniFile("User0", "Password", ini, stored)
+        Assert.NotEqual("secret1", stored)
+        Assert.Equal(0, StrComp("secret1", 社福財務.DecryptedPassword(5, stored)))
+        Assert.NotEqual(0, StrComp("secret2", 社福財務.DecryptedPassword(5, stored)))
+    End Sub
+
+    <Fact>
+    Public Sub StartRegistersUserLogsInShowsMenuAndExits()
+        Dim work As String = NewDataFolder()
+        Dim before As String = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "")
+        SaveSetting("netZaimu", "FILES", "DATA_FOLDER", work)
+        Dim seen As New List(Of String), shown As New HashSet(Of String)
+        Dim menuText As String = ""
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick,
+            Sub()
+                t.Stop()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If f.Visible Then shown.Add(f.Name)
+                    If Not f.Visible OrElse seen.Contains(f.Name) Then Continue For
+                    seen.Add(f.Name)
+                    Select Case f.Name
+                        Case "frmUser"
+                            Dim u As 社福財務.frmUser = CType(f, 社福財務.frmUser)
+                            u.textUserID.Text = "admin" : u.textPassword.Text = "secret1" : u.textRePassword.Text = "secret1" : u.textUserName.Text = "管理者"
+                            CType(f.Controls.Find("comEntry", True)(0), Button).PerformClick()
+                            For Each tb As TextBox In {u.textUserID, u.textPassword, u.textRePassword, u.textUserName, u.textMemo}
+                                tb.Modified = False
+                            Next
+                            f.Close()
+                        Case "frmLogIn"
+                            f.Controls.Find("txtUserName", True)(0).Text = "admin"
+                            f.Controls.Find("txtPassword", True)(0).Text = "secret1"
+                            CType(f.Controls.Find("comOk", True)(0), Button).PerformClick()
+                        Case "frmSimpleMenu"
+                            Dim m As 社福財務.frmSimpleMenu = CType(f, 社福財務.frmSimpleMenu)
+                            m.optMenuBottun(1).Checked = True
+                            menuText = m.cmbKeiriType.Text & "/" & m.comSubMenu_0.Text
+                            m.comClose.PerformClick()
+                        Case Else
+                            seen.Remove(f.Name)
+                    End Select
+                Next
+                t.Start()
+            End Sub
+        t.Start()
+        Try
+            社福財務.ModuleZaimu.Main()
+        Finally
+            t.Stop()
+            If before = "" Then DeleteSetting("netZaimu", "FILES", "DATA_FOLDER") Else SaveSetting("netZaimu", "FILES", "DATA_FOLDER", before)
+        End Try
+        Dim user As String = ""
+        社福財務.GetiniFile("User0", "UserName", IO.Path.Combine(work, "Zaimu.INI"), user)
+        Assert.Equal("admin", user)
+        Assert.Subset(shown, New HashSet(Of String)({"frmUser", "frmLogIn", "MDIForm1", "frmSimpleMenu"}))
+        Assert.Equal("本部/月次明細 印刷", menuText)
+    End Sub
+
+End Class
