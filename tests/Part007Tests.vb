@@ -53,6 +53,8 @@ Public Class Part007Tests
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick,
             Sub()
+                ' Not from a DoEvents inside a form's Load or Shown: the form is not ready yet.
+                If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name Like "*_Load" OrElse fr.GetMethod().Name Like "*_Shown") Then Return
                 t.Stop()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                     If f.Visible Then shown.Add(f.Name)

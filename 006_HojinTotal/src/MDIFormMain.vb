@@ -319,6 +319,7 @@ skip_ad:
             If DataInputCount > 0 Then
 
                 Dim mForm As FormEndMessage = New FormEndMessage
+                mForm.Show()
                 Application.DoEvents()
                 Try
                     Dim appIniName As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\netZaimu"

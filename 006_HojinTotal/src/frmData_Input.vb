@@ -81,6 +81,8 @@ Friend Class frmData_Input
 	'フォルダ参照
 	Private Sub comSearch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comSearch.Click
 		Dim DataPath As String = cmbFolderName.Text
+		' frmGetData is 007's: its default instance does not cross the assembly, so one is made here.
+		Dim frmGetData As New frmGetData
 		frmGetData.SetDataPath(DataPath)
 
 		If frmGetData.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then

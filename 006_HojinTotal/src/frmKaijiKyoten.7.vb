@@ -95,6 +95,12 @@ Partial Friend Class frmKaijiKyoten
 
 #Region "グリッドコントロール操作"
 
+    ' .NET makes the first shown cell current once the grid has cells, and the code reads CurrentCell
+    ' from then on; Mono leaves it empty, so the title cell (2, 0) is made current here.
+    Private Sub EditGrid_CellsAdded(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditGrid.RowsAdded, EditGrid.ColumnAdded
+        If EditGrid.CurrentCell Is Nothing AndAlso EditGrid.RowCount > 0 AndAlso EditGrid.ColumnCount > 2 Then EditGrid.CurrentCell = EditGrid(2, 0)
+    End Sub
+
     Private Sub EditGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles EditGrid.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter

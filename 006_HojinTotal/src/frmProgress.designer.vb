@@ -119,6 +119,9 @@ Partial Class frmProgress
         Me.Controls.Add(Me.PanelTop)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Name = "frmProgress"
+        ' Set before the window exists, so Load's ShowInTaskbar = False changes nothing: on Mono a change
+        ' after creation remakes the window and leaves the old one on screen.
+        Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "FormProgress"
         Me.PanelTop.ResumeLayout(False)

@@ -7,7 +7,7 @@ Module ModuleMessages
                 (ByVal hWnd As IntPtr, _
                  ByVal wMsg As Integer, _
                  ByVal wParam As Integer, _
-                 <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByVal lParam As Object) As Integer
+                 ByVal lParam As IntPtr) As Integer
 
     Public Sub SetRedraw(ByVal hwnd As IntPtr, ByVal value As Integer)
         ' &HB is WM_SETREDRAW. A value of 0 stops redrawing and any nonzero value resumes it.

@@ -2,9 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Text
-Imports VBReport7.Xls.Report.VBXlsReport
 Imports ADODB
-Imports VBReport7.Common
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Module ModuleReCalculation

@@ -1,8 +1,6 @@
 Imports System.Text
 Imports ADODB
 Imports AdvanceSoftware.VBReport7
-Imports AdvanceSoftware.VBReport7.Document
-Imports AdvanceSoftware.VBReport7.Layout
 Imports AdvanceSoftware.VBReport7.Xls
 Imports Microsoft.VisualBasic.Compatibility
 Imports PPLib

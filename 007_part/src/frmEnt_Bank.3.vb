@@ -424,7 +424,7 @@ Partial Friend Class frmEnt_Bank
 
         SearchMode = 0
 
-        Call frmIpt_Kamoku_Search2.MeShow(Me, 0, frmIpt_Kamoku_Search2.enumOpenMode.Normal)
+        Call frmIpt_Kamoku_Search2.MeShow(Me, 0, frmIpt_Kamoku_Search2.enumOpenMode.NON)
         frmIpt_Kamoku_Search2.Dispose()
 
         txtUketorinin.Focus()

@@ -18,22 +18,22 @@ Partial Friend Class frmEnt_MibaraiYokin
 
     Private Sub MibaraiControl(ByRef Enable As Boolean)
         If Enable Then
-            ' &H80000005 and &H8000000F are OLE system-colour values, window background and button
-            ' face. Fields look editable when enabled and greyed when disabled.
-            txtMibaraiKamoku.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            txtKana.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            cmbTaxType.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            ' Window background and button face: fields look editable when enabled and greyed when
+            ' disabled.
+            txtMibaraiKamoku.BackColor = System.Drawing.SystemColors.Window
+            txtKana.BackColor = System.Drawing.SystemColors.Window
+            cmbTaxType.BackColor = System.Drawing.SystemColors.Window
             txtMibaraiKamoku.Enabled = True
             txtKana.Enabled = True
             cmbTaxType.Enabled = True
-            txtMibaraiCode.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            txtMibaraiCode.BackColor = System.Drawing.SystemColors.Window
             txtMibaraiCode.Enabled = True
 
         Else
-            txtMibaraiCode.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            txtMibaraiKamoku.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            txtKana.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            cmbTaxType.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            txtMibaraiCode.BackColor = System.Drawing.SystemColors.Control
+            txtMibaraiKamoku.BackColor = System.Drawing.SystemColors.Control
+            txtKana.BackColor = System.Drawing.SystemColors.Control
+            cmbTaxType.BackColor = System.Drawing.SystemColors.Control
             txtMibaraiCode.Enabled = False
             txtMibaraiKamoku.Enabled = False
             txtKana.Enabled = False
@@ -44,9 +44,9 @@ Partial Friend Class frmEnt_MibaraiYokin
 
     Private Sub YokinControl(ByRef Enable As Boolean)
         If Enable Then
-            cmbYokin.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            txtYokinCode.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            txtYokinKamoku.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            cmbYokin.BackColor = System.Drawing.SystemColors.Window
+            txtYokinCode.BackColor = System.Drawing.SystemColors.Window
+            txtYokinKamoku.BackColor = System.Drawing.SystemColors.Window
             cmbYokin.Enabled = True
             txtYokinCode.Enabled = True
             txtYokinKamoku.Enabled = True
@@ -57,9 +57,9 @@ Partial Friend Class frmEnt_MibaraiYokin
             cmbTaxType.SelectedIndex = -1
             txtYokinCode.Text = ""
             txtYokinKamoku.Text = ""
-            cmbYokin.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            txtYokinCode.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            txtYokinKamoku.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            cmbYokin.BackColor = System.Drawing.SystemColors.Control
+            txtYokinCode.BackColor = System.Drawing.SystemColors.Control
+            txtYokinKamoku.BackColor = System.Drawing.SystemColors.Control
             cmbYokin.Enabled = False
             txtYokinCode.Enabled = False
             txtYokinKamoku.Enabled = False

@@ -414,17 +414,18 @@ PROC_EXIT:
                 .Columns(enumGrid.KamokuName).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.KoteiCode).Name = "KoteiCode"
                 .Columns(enumGrid.KoteiCode).HeaderText = "固定コード"
-                .Columns(enumGrid.KoteiCode).Width = 0
+                ' The least width (MinimumWidth 5): .NET raises a smaller Width to it, Mono throws.
+                .Columns(enumGrid.KoteiCode).Width = 5
                 'デフォルトフォントではグリッド見出し欄を半角６文字で表示できない（固定コード)
                 .Columns(enumGrid.KoteiCode).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.KamokuCode).Name = "KamokuCode"
                 .Columns(enumGrid.KamokuCode).HeaderText = "科目コード"
-                .Columns(enumGrid.KamokuCode).Width = 0
+                .Columns(enumGrid.KamokuCode).Width = 5
                 'デフォルトフォントではグリッド見出し欄を半角６文字で表示できない（科目コード)
                 .Columns(enumGrid.KamokuCode).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.Col_PARENT).Name = "COL_PARENT"
                 .Columns(enumGrid.Col_PARENT).HeaderText = "親レコード"
-                .Columns(enumGrid.Col_PARENT).Width = 0
+                .Columns(enumGrid.Col_PARENT).Width = 5
                 'デフォルトフォントではグリッド見出し欄を半角６文字で表示できない（親レコード)
                 .Columns(enumGrid.Col_PARENT).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.Yosan_0).Name = "Yosan_0"
@@ -482,27 +483,27 @@ PROC_EXIT:
                 '2018/05 追加 start --------------------------------------------------
                 .Columns(enumGrid.Col_TaxKubun).Name = "Col_TaxKubun"
                 .Columns(enumGrid.Col_TaxKubun).HeaderText = "税区分"
-                .Columns(enumGrid.Col_TaxKubun).Width = 0
+                .Columns(enumGrid.Col_TaxKubun).Width = 5
                 .Columns(enumGrid.Col_TaxKubun).Visible = False
                 'デフォルトフォントではグリッド見出し欄を半角６文字で表示できない（税区分)
                 .Columns(enumGrid.Col_TaxKubun).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 '2018/05 追加 end --------------------------------------------------
                 .Columns(enumGrid.Col_Votes).Name = "Col_Votes"
                 .Columns(enumGrid.Col_Votes).HeaderText = "月次収支_集計先"
-                .Columns(enumGrid.Col_Votes).Width = 0
+                .Columns(enumGrid.Col_Votes).Width = 5
                 .Columns(enumGrid.Col_Votes).Visible = False
                 'デフォルトフォントではグリッド見出し欄を半角８文字で表示できない（月次収支_集計先）
                 .Columns(enumGrid.Col_Votes).HeaderCell.Style.Font = New Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.Col_ForcePrint).Name = "Col_ForcePrint"
                 .Columns(enumGrid.Col_ForcePrint).HeaderText = "強制印刷"
-                .Columns(enumGrid.Col_ForcePrint).Width = 0
+                .Columns(enumGrid.Col_ForcePrint).Width = 5
                 .Columns(enumGrid.Col_ForcePrint).Visible = False
 
                 ' Column 14 exists only because ColumnCount is set from the number of enumGrid
                 ' members. enumGrid must keep at least 15 members or this line throws.
                 .Columns(MAX_NUMBER).Name = "Col_TaxFlag"
                 .Columns(MAX_NUMBER).HeaderText = "手動内部取引"
-                .Columns(MAX_NUMBER).Width = 0
+                .Columns(MAX_NUMBER).Width = 5
                 .Columns(MAX_NUMBER).Visible = False
 
                 grdYosan.Columns(enumGrid.KoteiCode).Visible = False

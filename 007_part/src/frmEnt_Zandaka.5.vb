@@ -353,8 +353,8 @@ Partial Friend Class frmEnt_Zandaka
     End Sub
 
     ''' <summary>
-    ''' True enables the amount inputs with the window background colour (&amp;H80000005). False
-    ''' greys them with the button-face colour (&amp;H8000000F). btnAutoSum is not touched here.
+    ''' True enables the amount inputs with the window background colour (SystemColors.Window). False
+    ''' greys them with the button-face colour (SystemColors.Control). btnAutoSum is not touched here.
     ''' </summary>
     Private Sub EditMode(ByRef Switch_Renamed As Boolean)
 
@@ -376,10 +376,10 @@ Partial Friend Class frmEnt_Zandaka
                 comAddNew.Enabled = True
                 CheckBoxNaibu.Enabled = True
 
-                txtTopZandaka.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-                txtTax99.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-                txtTax98.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-                txtTax97.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                txtTopZandaka.BackColor = System.Drawing.SystemColors.Window
+                txtTax99.BackColor = System.Drawing.SystemColors.Window
+                txtTax98.BackColor = System.Drawing.SystemColors.Window
+                txtTax97.BackColor = System.Drawing.SystemColors.Window
 
             Case False
 
@@ -397,10 +397,10 @@ Partial Friend Class frmEnt_Zandaka
                 txtTax97.Enabled = False
                 CheckBoxNaibu.Enabled = False
 
-                txtTopZandaka.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-                txtTax99.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-                txtTax98.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-                txtTax97.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+                txtTopZandaka.BackColor = System.Drawing.SystemColors.Control
+                txtTax99.BackColor = System.Drawing.SystemColors.Control
+                txtTax98.BackColor = System.Drawing.SystemColors.Control
+                txtTax97.BackColor = System.Drawing.SystemColors.Control
 
         End Select
 
@@ -589,6 +589,8 @@ Partial Friend Class frmEnt_Zandaka
         Dim iKoteiCode As Integer
         Dim blnGyaku As Boolean
 
+        ' Mono raises SelectionChanged while it builds the grid, before any cell is current (as frmEnt_Yosan's twin does).
+        If gridZandaka.CurrentCell Is Nothing Then Exit Sub
         i = gridZandaka.CurrentCell.RowIndex
 
         ' Spacer rows, and any row without a numeric fixed code, clear the detail panel and

@@ -346,9 +346,9 @@ Partial Class frmEnt_Zandaka
 
             ' These are OLE system colour values, so the boxes follow the Windows
             ' window-background colour when enabled.
-            Me.txtTax99.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            Me.txtTax98.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-            Me.txtTax97.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            Me.txtTax99.BackColor = System.Drawing.SystemColors.Window
+            Me.txtTax98.BackColor = System.Drawing.SystemColors.Window
+            Me.txtTax97.BackColor = System.Drawing.SystemColors.Window
 
         Else
             '内部取引は無効
@@ -358,9 +358,9 @@ Partial Class frmEnt_Zandaka
             Me.txtTax97.Enabled = False
 
             ' The disabled boxes take the button-face system colour.
-            Me.txtTax99.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            Me.txtTax98.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            Me.txtTax97.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Me.txtTax99.BackColor = System.Drawing.SystemColors.Control
+            Me.txtTax98.BackColor = System.Drawing.SystemColors.Control
+            Me.txtTax97.BackColor = System.Drawing.SystemColors.Control
 
             ' With internal transactions off, the whole top balance goes into the field matching
             ' lblTaxKubun and the other two get 0. A non-numeric top balance gives 0. Any other

@@ -5,9 +5,6 @@ Imports System.Windows.Forms
 Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports ADODB
-Imports PaPlus
-Imports PaPlus.Const
-Imports ZZ_CAdoDB = PaPlus.CAdoDB
 
 
 Partial Friend Class frmIpt_Denpyo

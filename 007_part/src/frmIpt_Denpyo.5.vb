@@ -1,9 +1,5 @@
-Imports VBReport7.Document
 Imports ADODB
 Imports System.Text
-Imports VBReport7.Xlsx.Report
-Imports VBReport7.Xls.Report
-Imports PPCommon.Utility
 Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class frmIpt_Denpyo
     Inherits System.Windows.Forms.Form
@@ -81,7 +77,7 @@ Partial Friend Class frmIpt_Denpyo
                 txtNumber.Text = RS.Fields("M_仕訳伝票.伝票No").Value
                 txtYear.Text = CStr(Year(CDate(RS.Fields("伝票日付").Value)))
                 txtMonth.Text = CStr(Month(CDate(RS.Fields("伝票日付").Value)))
-                txtDay.Text = CStr(Day(CDate(RS.Fields("伝票日付").Value)))
+                txtDay.Text = CStr(DateAndTime.Day(CDate(RS.Fields("伝票日付").Value)))
 
                 Do Until RS.EOF
                     '// 行データは 0 ベース 変換

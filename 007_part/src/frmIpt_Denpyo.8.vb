@@ -516,9 +516,10 @@ Partial Friend Class frmIpt_Denpyo
     End Function
 
 
-    Private Sub frmIpt_Denpyo_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub frmIpt_Denpyo_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
         ' Activated fires each time the form regains focus. The flag limits the lock check and
         ' ViewLastDenpyo to the first activation, after the form is shown.
+        ' Shown runs it too, for a platform that raises no Activated for a window it opens.
         If FormLoadNow = True Then
             FormLoadNow = False
             Call SetDenpyoLog()

@@ -3,7 +3,6 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports ADODB
-Imports PPCommon.ComLib
 
 Partial Friend Class frmIpt_Denpyo
     Inherits System.Windows.Forms.Form

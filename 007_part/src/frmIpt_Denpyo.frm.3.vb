@@ -536,4 +536,116 @@ Partial Friend Class frmIpt_Denpyo
         tmp = ActiControl.Name.Substring("_txtMoneyB_".Length, 1)
         DenpyoMeisai(index).textMoneyB.Focus()
     End Sub
+    ''' <summary>
+    ''' Shows StrData rows newScrollValue to newScrollValue + 5 on the six entry rows. labelNumber takes
+    ''' the 1-based row number; a row past the 64th shows "0", which the handlers skip.
+    ''' </summary>
+    Private Sub VScroll1_Change(ByVal newScrollValue As Integer)
+        NowScrolling = True
+        Scrolling = True
+        Try
+            For i As Integer = 0 To DenpyoMeisai.Length - 1
+                Dim r As Integer = newScrollValue + i
+                Dim S As Func(Of Integer, String) = Function(c) If(r > 63, "", StrData(r, c) & "")
+                With DenpyoMeisai(i)
+                    .labelNumber.Text = If(r > 63, "0", CStr(r + 1))
+                    .labelKoteiCodeA.Text = S(0) : .textKanjyoCodeA.Text = S(1) : .labelKanjyoNameA.Text = S(2)
+                    .textTaxTypeA.Text = S(3) : .textTariffA.Text = S(4) : .textMoneyA.Text = S(6)
+                    .labelKoteiCodeB.Text = S(7) : .textKanjyoCodeB.Text = S(8) : .labelKanjyoNameB.Text = S(9)
+                    .textTaxTypeB.Text = S(10) : .textTariffB.Text = S(11) : .textMoneyB.Text = S(13)
+                    .textOutLine.Text = S(14)
+                End With
+                SetFontColor(i, CInt(Val(S(15))))
+            Next
+        Finally
+            Scrolling = False
+            NowScrolling = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds up the amounts of the 64 rows: the automatic fund lines (種別 1) go to the 収支 totals C and
+    ''' D, the others to A (借方) and B (貸方). Diff keeps the two differences that 登録 checks.
+    ''' </summary>
+    Private Sub DispTotal()
+        Dim Total(3) As Decimal
+        For i As Integer = 0 To 63
+            Dim k As Integer = If(StrData(i, 15) = "1", 2, 0)
+            If IsNumeric(StrData(i, 6)) Then Total(k) += CDec(StrData(i, 6))
+            If IsNumeric(StrData(i, 13)) Then Total(k + 1) += CDec(StrData(i, 13))
+        Next
+        lblTotalA.Text = Format(Total(0), "#,##0")
+        lblTotalB.Text = Format(Total(1), "#,##0")
+        lblTotalC.Text = Format(Total(2), "#,##0")
+        lblTotalD.Text = Format(Total(3), "#,##0")
+        Diff.Taisyaku = Total(0) - Total(1)
+        Diff.CS = Total(2) - Total(3)
+    End Sub
+
+    ''' <summary>
+    ''' Leaving a 科目 code box of either side (txtKanjyoCodeB_DoubleClick passes a B box too) looks the
+    ''' code up in the current 区分 and keeps the 科目 in StrData (A: columns 0-4, B: 7-11), with the tax
+    ''' type and rate that the search or the user put in the row. An empty box clears the side; an
+    ''' unknown code is refused with KamokuToKotei's message and the box is emptied.
+    ''' </summary>
+    Private Sub txtKanjyoCodeA_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _txtKanjyoCodeA_0.Leave, _txtKanjyoCodeA_1.Leave, _txtKanjyoCodeA_2.Leave, _txtKanjyoCodeA_3.Leave, _txtKanjyoCodeA_4.Leave, _txtKanjyoCodeA_5.Leave, _txtKanjyoCodeB_0.Leave, _txtKanjyoCodeB_1.Leave, _txtKanjyoCodeB_2.Leave, _txtKanjyoCodeB_3.Leave, _txtKanjyoCodeB_4.Leave, _txtKanjyoCodeB_5.Leave
+        Dim TB As System.Windows.Forms.TextBox = sender
+        Dim Index As Integer = CInt(TB.Tag)
+        Dim Col As Integer = If(TB Is DenpyoMeisai(Index).textKanjyoCodeA, 0, 7)
+        Dim DenRow As Integer = CInt(DenpyoMeisai(Index).labelNumber.Text) - 1
+        If FormLoadNow Or NowScrolling Or DenRow < 0 Then Exit Sub
+        If TB.Text = StrData(DenRow, Col + 1) And (TB.Text = "" Or StrData(DenRow, Col) <> "") Then Exit Sub
+
+        Dim Kotei As Integer = 0
+        If TB.Text <> "" Then Kotei = KamokuToKotei(TB.Text, BusinessType)
+        If Kotei = 0 Then TB.Text = ""
+        NowEdit = True
+        With DenpyoMeisai(Index)
+            Dim Name As String = If(Kotei = 0, "", GetKanjyouName(Kotei, BusinessType))
+            If Col = 0 Then
+                .labelKoteiCodeA.Text = If(Kotei = 0, "", CStr(Kotei)) : .labelKanjyoNameA.Text = Name
+                If Kotei = 0 Then .textTaxTypeA.Text = "" : .textTariffA.Text = ""
+                StrData(DenRow, 3) = .textTaxTypeA.Text : StrData(DenRow, 4) = .textTariffA.Text
+            Else
+                .labelKoteiCodeB.Text = If(Kotei = 0, "", CStr(Kotei)) : .labelKanjyoNameB.Text = Name
+                If Kotei = 0 Then .textTaxTypeB.Text = "" : .textTariffB.Text = ""
+                StrData(DenRow, 10) = .textTaxTypeB.Text : StrData(DenRow, 11) = .textTariffB.Text
+            End If
+            StrData(DenRow, Col) = If(Kotei = 0, "", CStr(Kotei))
+            StrData(DenRow, Col + 1) = TB.Text
+            StrData(DenRow, Col + 2) = Name
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Leaving a 摘要 box (comDicOpen_Click replays it after the dictionary) keeps its trimmed text in
+    ''' column 14 of the row.
+    ''' </summary>
+    Private Sub txtOutLine_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _txtOutLine_0.Leave, _txtOutLine_1.Leave, _txtOutLine_2.Leave, _txtOutLine_3.Leave, _txtOutLine_4.Leave, _txtOutLine_5.Leave
+        Dim txt As System.Windows.Forms.TextBox = eventSender
+        Dim DenRow As Integer = CInt(DenpyoMeisai(CInt(txt.Tag)).labelNumber.Text) - 1
+        If FormLoadNow Or NowScrolling Or DenRow < 0 Then Exit Sub
+        If Trim(txt.Text) <> StrData(DenRow, 14) Then NowEdit = True
+        StrData(DenRow, 14) = Trim(txt.Text)
+    End Sub
+
+    ''' <summary>
+    ''' The automatic line for a pair: when M_自動仕訳 has a rule for exactly this 借方/貸方 pair, the line
+    ''' is made once from the 借方 side (OutDen_1 mode 0), and True makes SpecialDenpyo skip the
+    ''' one-sided lookups.
+    ''' </summary>
+    Private Function OutDen_0(ByRef Row_i As Integer, ByVal KoteiCode_L As Integer, ByVal KoteiCode_R As Integer) As Boolean
+        Dim Cmd As New ADODB.Command
+        Cmd.ActiveConnection = DB
+        Cmd.CommandText = "SELECT Code FROM M_自動仕訳 WHERE IN固定コード_L = ? AND IN固定コード_R = ?"
+        Cmd.Parameters.Append(Cmd.CreateParameter("L", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , KoteiCode_L))
+        Cmd.Parameters.Append(Cmd.CreateParameter("R", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , KoteiCode_R))
+        Dim rs As ADODB.Recordset = Cmd.Execute()
+        Try
+            OutDen_0 = Not rs.EOF
+        Finally
+            rs.Close()
+        End Try
+        If OutDen_0 Then OutDen_1(0, Row_i, KoteiCode_L)
+    End Function
 End Class

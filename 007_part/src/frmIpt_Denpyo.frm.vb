@@ -4,7 +4,6 @@ Option Explicit On
 Imports ADODB
 Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
-Imports ZUtilities.clsZcom
 
 Partial Friend Class frmIpt_Denpyo
     Inherits System.Windows.Forms.Form

@@ -2,8 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports ADODB
-Imports PPLib.ModuleReport
-Imports PPLib.JoinReports
 Imports AdvanceSoftware.VBReport7
 Imports System.Drawing.Printing
 Imports System.Text

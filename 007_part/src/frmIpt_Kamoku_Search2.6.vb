@@ -31,6 +31,13 @@ Partial Friend Class frmIpt_Kamoku_Search2
         JYUN_SISAN_NO_BU
         ETC_NO_BU
     End Enum
+    ''' <summary>
+    ''' ViewMode: 0 input (the search panel shown), 1 check (hidden).
+    ''' </summary>
+    Private Enum enumViewMode
+        FORM_VIEWMODE = 0
+        FORM_VIEWMODE_CHK = 1
+    End Enum
     Private Enum enumKamokuType
         KAMOKU_TAISYAKU
         KAMOKU_SYUUSI
@@ -38,9 +45,10 @@ Partial Friend Class frmIpt_Kamoku_Search2
     End Enum
 
     ''' <summary>
-    ''' Values start at 1, so an unset OpenMode (0) matches no branch and nothing is preselected.
+    ''' NON (0) matches no branch, so nothing is preselected.
     ''' </summary>
     Public Enum enumOpenMode
+        NON = 0
         TAISYAKU_SHISAN = 1
         TAISYAKU_FUSAI = 2
         TAISYAKU_MIBARAI = 3

@@ -2,8 +2,6 @@ Imports System.Text
 Imports System.Globalization
 Imports ADODB
 Imports AdvanceSoftware.VBReport7
-Imports PPCommon.ModuleVBReport7
-Imports ZaimuCommon.ModuleVBReport7
 Imports VBReport7.Document
 Imports AdvanceSoftware.VBReport7.Xls
 

@@ -3,10 +3,6 @@ Option Explicit On
 
 Imports ADODB
 Imports VB = Microsoft.VisualBasic
-Imports ZD.DBL.clsUtility
-Imports ZU.ZUTL.clsUTL
-Imports ZC.CMN.TableSearch
-Imports ZC.CMN.clsCommon
 Imports System.Windows.Forms
 
 Partial Public Class frmIpt_MibaraiIkkatu

@@ -1,7 +1,6 @@
 Imports VB = Microsoft.VisualBasic
 Imports System.Data.OleDb
 Imports ADODB
-Imports ZaimuCommon
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmIpt_MibaraiIkkatu

@@ -172,13 +172,13 @@ Partial Friend Class frmIpt_Motocyou
 		Dim result As String = ""
 		
 		Select Case index
-			Case enumKamokuType.Taisyaku
+			Case enumGridKamokuType.GRD_BS
 				optKamokuTaisyaku.Checked = value
 				result = "BS"
-			Case enumKamokuType.ShikinSyukei
+			Case enumGridKamokuType.GRD_CS
 				optKamokuShikin.Checked = value
 				result = "CF"
-			Case enumKamokuType.Jigyokatsudou
+			Case enumGridKamokuType.GRD_PL
 				optKamokuJigyou.Checked = value
 				result = "PL"
 			Case Else

@@ -1,5 +1,4 @@
 Imports AdvanceSoftware.VBReport7
-Imports AdvanceSoftware.Printing.PrintPreview
 Imports AdvanceSoftware.Drawing
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 

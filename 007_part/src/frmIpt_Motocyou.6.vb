@@ -2,9 +2,6 @@ Imports AdvanceSoftware.VBReport7
 Imports VB = Microsoft.VisualBasic
 Imports VA = Microsoft.VisualBasic.Compatibility
 Imports System.Runtime.InteropServices.Marshal
-Imports ZUTL.ModuleFileIO
-Imports ZUTL.ModuleUtility
-Imports ZUTL.ModuleXlsReport
 
 Partial Friend Class frmIpt_Motocyou
     Inherits System.Windows.Forms.Form

@@ -2,12 +2,9 @@ Option Strict Off
 Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
-Imports VBReportDocument.Document.clsReport
-Imports VBReportPreview.XPTable.Models
 Imports System.Data.OleDb
 Imports ADODB
 Imports System.Text
-Imports VBReportPreview
 
 Partial Friend Class frmIpt_MotocyouPosting
 	Inherits PageTranslationData

@@ -74,9 +74,9 @@ Friend Class frmIpt_OutLine_Dic
         Dim wkIndex As Short = grdTekiyou.CurrentRow.Index
         TargetTextBox.Text = ""
         TargetTextBox.Text = Microsoft.VisualBasic.Left(TargetTextBox.Text, TargetTextBox.SelectionStart) & Trim(grdTekiyou.Item(1, wkIndex).Value) & Microsoft.VisualBasic.Mid(TargetTextBox.Text, TargetTextBox.SelectionStart + 1)
-        ' Hidden rather than closed, so FormClosing does not run and the view setting is not saved
-        ' here. The Escape key in the grid hides the dialog the same way.
-        Me.Hide()
+        ' Ends the dialog through DialogResult (Mono keeps a hidden modal dialog running). The
+        ' Escape key in the grid ends it the same way.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub comSearch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comSearch.Click
@@ -102,8 +102,9 @@ Friend Class frmIpt_OutLine_Dic
     ''' <summary>
     ''' Runs on every activation, not only the first, so both text boxes are cleared and the grid is
     ''' reloaded each time the dialog regains focus.
+    ''' Shown runs it too, for a platform that raises no Activated for a window it opens.
     ''' </summary>
-    Private Sub frmIpt_OutLine_Dic_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub frmIpt_OutLine_Dic_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
         Dim viewType As Short
 
         Dim strSQL As New StringBuilder
@@ -114,7 +115,7 @@ Friend Class frmIpt_OutLine_Dic
         ' Owner must be set before the dialog is shown, because this reads Owner.Name with no
         ' Nothing check. For frmMon_OutLine the checkbox is hidden and viewType stays 0, so the
         ' account filter never applies there.
-        If Me.Owner.Name = frmMon_OutLine.Name Then
+        If Me.Owner.Name = "frmMon_OutLine" Then
             chkViewType.Visible = False
             chkViewType.CheckState = CheckState.Unchecked
         Else
@@ -329,7 +330,7 @@ Friend Class frmIpt_OutLine_Dic
     Private Sub grdTekiyou_KeyDown(sender As Object, e As KeyEventArgs) Handles grdTekiyou.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
-                Me.Hide()
+                Me.DialogResult = DialogResult.Cancel
         End Select
 
     End Sub

@@ -355,8 +355,9 @@ Friend Class frmIpt_OutLine_Ent
     ''' <summary>
     ''' This runs on every activation, including the return from the search and preview dialogs. The
     ''' option label always shows the current 経理区分 name.
+    ''' Shown runs it too, for a platform that raises no Activated for a window it opens.
     ''' </summary>
-    Private Sub frmIpt_OutLine_Ent_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub frmIpt_OutLine_Ent_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
         FormLoadNow = False
         BusinessName = GetKeiriName()
         _optKubun_0.Text = BusinessName & " だけに使用"

@@ -805,7 +805,7 @@ Friend Class frmMon_Bank_0
 
     Me.Text = Me.Text & " - " & GetKeiriName()
 
-    MenuDisable(Me, 61536)
+    ClassMenu.MenuDisable(Me, 61536)
 
     lblNowCalcu.Visible = False
     ProgressBar1.Visible = False

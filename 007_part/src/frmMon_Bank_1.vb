@@ -769,7 +769,7 @@ Friend Class frmMon_Bank_1
 
 		Text = Text & " - " & GetKeiriName()
 
-		MenuDisable(Me, 61536)
+		ClassMenu.MenuDisable(Me, 61536)
 
 		lblNowCalcu.Visible = False
 		ProgressBar1.Visible = False

@@ -6,9 +6,7 @@ Imports AdvanceSoftware.VBReport7.Xls
 
 Imports PPLib
 
-Imports PPCommon.PPAplIg
 
-Imports PPCommon.PPAplMn
 
 Partial Friend Class frmMon_Tax
     Inherits System.Windows.Forms.Form

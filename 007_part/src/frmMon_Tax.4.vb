@@ -1,5 +1,3 @@
-Imports ZCm3, ZCn3
-Imports AdvanceControls
 Imports AdvanceSoftware
 Imports AdvanceSoftware.VBReport7
 

@@ -4,8 +4,6 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports AdvanceSoftware
 Imports AdvanceSoftware.VBReport7
-Imports PPUtil
-Imports PPCommon
 
 
 Partial Friend Class frmMon_Tax

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports AdvanceSoftware.VBReport7
-Imports PPCls
 Imports system.io
 
 Partial Friend Class frmMon_Tax

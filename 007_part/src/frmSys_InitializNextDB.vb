@@ -23,7 +23,7 @@ Friend Class frmSys_InitializNextDB
 		Dim fmNext As New frmEnt_CoDataNext
 		Try
 			fmNext.TopMost = True
-			fmNext.Show()
+			fmNext.Show(MDIForm1.MdiChildForm)
 			fmNext.lblNowCalcu.Text = "次年度データを準備しています..."
 			fmNext.Refresh()
 

@@ -33,7 +33,7 @@ Namespace ADODB
         End Property
 
         Public Function CreateParameter(Optional Name As String = "", Optional Type As DataTypeEnum = 0, Optional Direction As ParameterDirectionEnum = ParameterDirectionEnum.adParamInput, Optional Size As Integer = 0, Optional Value As Object = Nothing) As Parameter
-            Return New Parameter With {.Name = Name, .Type = Type, .Value = If(Value, DBNull.Value)}
+            Return New Parameter With {.Name = Name, .Value = If(Value, DBNull.Value)}
         End Function
 
         Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByRef Parameters As Object = Nothing, Optional Options As Integer = -1) As Recordset
@@ -52,8 +52,7 @@ Namespace ADODB
     End Class
 
     Public Class Parameter
-        Public Property Name As String = ""
-        Public Property Type As DataTypeEnum
+        Friend Name As String = ""
         Public Property Value As Object = DBNull.Value
     End Class
 

@@ -80,6 +80,7 @@ Namespace ADODB
 
         Public Sub Close()
             If Db Is Nothing Then Throw New InvalidOperationException("The connection is already closed.")
+            DropPrepared()
             Db.Close()
             Db.Dispose()
             Db = Nothing
@@ -103,12 +104,37 @@ Namespace ADODB
             Return Nothing
         End Function
 
+        Private ReadOnly _prepared As New Dictionary(Of String, SqliteCommand)
+
+        ''' <summary>Runs a statement. One with values is kept prepared and run again with new values (the driver
+        ''' maps parameters in time that grows with the square of their count); any other statement drops them.</summary>
         Friend Function NonQuery(sql As String, values As IList(Of Object)) As Integer
             If sql = "" Then Return 0
-            Using cmd = MakeCommand(sql, values)
-                Return cmd.ExecuteNonQuery()
-            End Using
+            If values Is Nothing OrElse values.Count = 0 Then
+                DropPrepared()
+                Using cmd = MakeCommand(sql, values)
+                    Return cmd.ExecuteNonQuery()
+                End Using
+            End If
+            Dim prepared As SqliteCommand = Nothing
+            If Not _prepared.TryGetValue(sql, prepared) Then
+                prepared = MakeCommand(sql, values)
+                _prepared(sql) = prepared
+            Else
+                Dim ordered = JetSql.BindOrder(sql, values)
+                For k = 0 To ordered.Count - 1
+                    prepared.Parameters(k).Value = JetSql.ToStored(ordered(k))
+                Next
+            End If
+            Return prepared.ExecuteNonQuery()
         End Function
+
+        Private Sub DropPrepared()
+            For Each c In _prepared.Values
+                c.Dispose()
+            Next
+            _prepared.Clear()
+        End Sub
 
         Friend Function MakeCommand(sql As String, values As IList(Of Object)) As SqliteCommand
             RequireOpen()

@@ -1,7 +1,6 @@
 ' Stands in for the enums of the ADODB and ADOX COM libraries, with ADO's values; only the members the project names.
 Namespace ADODB
     Public Enum CursorTypeEnum
-        adOpenUnspecified = -1
         adOpenForwardOnly = 0
         adOpenKeyset = 1
         adOpenDynamic = 2

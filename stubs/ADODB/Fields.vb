@@ -133,7 +133,7 @@ Namespace ADODB
     End Class
 
     Public Class [Property]
-        Public Property Name As String
+        Friend Name As String
         Public Property Value As Object
     End Class
 

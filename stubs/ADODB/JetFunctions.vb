@@ -52,7 +52,10 @@ Namespace ADODB
         ''' <summary>VB's Format for the codes SQL uses: dates with yyyy/yy/mm/m/dd/d, numbers with 0 and #.</summary>
         Friend Function JetFormat(v As Object, fmt As String) As Object
             If TypeOf v Is DBNull Then Return DBNull.Value
+            Dim n As Double
             If Regex.IsMatch(fmt, "^[0#,.]+$") Then
+                ' A value that is no number comes back as it is, as with VB's Format.
+                If TypeOf v Is String AndAlso Not Double.TryParse(CStr(v), NumberStyles.Float, CultureInfo.InvariantCulture, n) Then Return v
                 Return Convert.ToDouble(v, CultureInfo.InvariantCulture).ToString(fmt, CultureInfo.InvariantCulture)
             End If
             Dim d As Date

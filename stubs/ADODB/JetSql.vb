@@ -1,5 +1,5 @@
 ' Part of the stand-in for ADODB over SQLite: turns the Jet SQL the code sends into SQLite SQL, maps values
-' between Jet's types and what SQLite stores (True is -1, dates are 'yyyy-MM-dd[ HH:mm:ss]' text), and reads
+' between Jet's types and what SQLite stores (True is -1, dates are 'yyyy-MM-dd HH:mm:ss' text), and reads
 ' ADO filter criteria.
 Imports System.Globalization
 Imports System.Text
@@ -355,7 +355,8 @@ Namespace ADODB
             If header AndAlso rows.Count > 0 Then rows.RemoveAt(0)
             Dim types As New List(Of String)
             For i = 0 To width - 1
-                Dim vals = rows.Where(Function(r) i < r.Length AndAlso r(i) <> "").Select(Function(r) r(i)).ToList()
+                Dim c = i
+                Dim vals = rows.Where(Function(r) c < r.Length AndAlso r(c) <> "").Select(Function(r) r(c)).ToList()
                 Dim dummyL As Integer, dummyD As Double
                 If vals.Count > 0 AndAlso vals.All(Function(v) Integer.TryParse(v, NumberStyles.Integer, Inv, dummyL)) Then
                     types.Add("LONG")
@@ -687,7 +688,7 @@ Namespace ADODB
             If v Is Nothing OrElse TypeOf v Is DBNull Then Return DBNull.Value
             Try
                 Select Case AdoTypeOf(decl)
-                    Case 6 : Return If(TypeOf v Is String, Decimal.Parse(CStr(v), NumberStyles.Float, Inv), Convert.ToDecimal(v, Inv))
+                    Case 6 : Return If(TypeOf v Is String, Decimal.Parse(CStr(v), NumberStyles.Float Or NumberStyles.AllowThousands, Inv), Convert.ToDecimal(v, Inv))
                     Case 11 : Return If(TypeOf v Is String, CStr(v) <> "0" AndAlso Not CStr(v).Equals("False", StringComparison.OrdinalIgnoreCase), Convert.ToDouble(v) <> 0)
                     Case 7 : Return If(TypeOf v Is String, ParseDate(CStr(v)), If(TypeOf v Is Date, v, Date.FromOADate(Convert.ToDouble(v))))
                     Case 3 : Return Convert.ToInt32(v, Inv)

@@ -38,7 +38,7 @@ Namespace ADODB
         Public Property CursorLocation As CursorLocationEnum = CursorLocationEnum.adUseServer
         Public Property CursorType As CursorTypeEnum = CursorTypeEnum.adOpenForwardOnly
 
-        Public Sub Open(Optional Source As Object = Nothing, Optional ActiveConnection As Object = Nothing, Optional CursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified, Optional Options As Integer = -1)
+        Public Sub Open(Optional Source As Object = Nothing, Optional ActiveConnection As Object = Nothing, Optional CursorType As CursorTypeEnum = -1, Optional LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified, Optional Options As Integer = -1)
             If _open Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
             Dim cmd = TryCast(Source, Command)
             If cmd IsNot Nothing Then
@@ -52,12 +52,12 @@ Namespace ADODB
             If conn Is Nothing Then Throw New InvalidOperationException("The connection cannot be used to perform this operation.")
             conn.RequireOpen()
             _conn = conn
-            If ct <> CursorTypeEnum.adOpenUnspecified Then Me.CursorType = ct
+            If ct <> -1 Then Me.CursorType = ct
             If CursorLocation = CursorLocationEnum.adUseClient Then Me.CursorType = CursorTypeEnum.adOpenStatic
             _lock = If(lt = LockTypeEnum.adLockUnspecified, LockTypeEnum.adLockReadOnly, lt)
             Dim q = JetSql.PrepareQuery(sql, conn)
-            Cols.Clear()
-            _rows.Clear()
+            Cols = New List(Of Col)
+            _rows = New List(Of Row)
             _target = q.Target
             _rowidName = q.RowidName
             Using c = conn.MakeCommand(q.Sql, values)
@@ -96,8 +96,8 @@ Namespace ADODB
 
         ''' <summary>A recordset of rows made here (OpenSchema).</summary>
         Friend Sub OpenRows(names As String(), rows As List(Of Object()))
-            Cols.Clear()
-            _rows.Clear()
+            Cols = New List(Of Col)
+            _rows = New List(Of Row)
             For Each n In names
                 Cols.Add(New Col With {.Plain = n, .AdoType = CType(130, DataTypeEnum)})
             Next
