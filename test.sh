@@ -15,7 +15,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 export MONO_IOMAP=all
 # The programs keep their VB settings in Mono's registry under $HOME: the tests get a fresh one.
 export HOME=$(mktemp -d)
-xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml | tee tests/bin/results.txt
+timeout 1500 xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml | tee tests/bin/results.txt
 python3 - <<'PY'
 import xml.etree.ElementTree as E
 r = E.parse("tests/bin/results.xml").getroot()

@@ -53,6 +53,10 @@ Public Class Part007Tests
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick,
             Sub()
+                ' A message box shown while the menu loads (Mono now and then leaves its 区分 list unselected) is answered OK.
+                For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
+                    mb.DialogResult = DialogResult.OK
+                Next
                 ' Not from a DoEvents inside a form's Load or Shown: the form is not ready yet.
                 If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name Like "*_Load" OrElse fr.GetMethod().Name Like "*_Shown") Then Return
                 t.Stop()
@@ -70,6 +74,8 @@ Public Class Part007Tests
                             Next
                             f.Close()
                         Case "frmLogIn"
+                            ' Its 会計 list is filled in Shown: wait for it.
+                            If CType(f.Controls.Find("ListView1", True)(0), ListView).Items.Count = 0 Then seen.Remove(f.Name) : Continue For
                             f.Controls.Find("txtUserName", True)(0).Text = "admin"
                             f.Controls.Find("txtPassword", True)(0).Text = "secret1"
                             CType(f.Controls.Find("comOk", True)(0), Button).PerformClick()

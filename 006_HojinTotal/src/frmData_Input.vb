@@ -152,7 +152,7 @@ Friend Class frmData_Input
 		Dim CsvFile As String
 
 		'取込み対象ファイルの一覧
-		For Each FileName In System.IO.Directory.GetFiles(cmbFolderName.Text, "Z*.csv", IO.SearchOption.TopDirectoryOnly)
+		For Each FileName In GetCsvFiles(cmbFolderName.Text, "Z*.csv")
 			FileName = FileName.Replace(cmbFolderName.Text, "")
 			FileList.Add(FileName)
 		Next FileName
@@ -202,8 +202,8 @@ Friend Class frmData_Input
 
 			frmProgress.Text = "取込進行状況"
 			frmProgress.ProgressBar1.Minimum = 0
-			' The bar takes one step per CSV prefix per listed facility. With 12 facilities and 3
-			' prefixes, the maximum is 36.
+			' The bar takes one step per CSV prefix per listed facility. With 12 facilities and 8
+			' prefixes, the maximum is 96.
 			frmProgress.ProgressBar1.Maximum = ListViewSrc.Items.Count * CsvFiles.Count
 			frmProgress.ProgressBar1.Value = 0
 			frmProgress.Show(Me)
@@ -606,7 +606,7 @@ Friend Class frmData_Input
 		Dim SisetuFile As String
 		Dim SisetuInfo As stSisetu
 
-		buf_file = System.IO.Directory.GetFiles(cmbFolderName.Text, "ZI*.CSV", IO.SearchOption.TopDirectoryOnly)
+		buf_file = GetCsvFiles(cmbFolderName.Text, "ZI*.CSV")
 
 		If buf_file.Count = 0 Then Exit Sub
 
@@ -922,7 +922,7 @@ Friend Class frmData_Input
 		Dim YearZT As Integer = 0, MonthZT As Integer = 0
 
 		'ZMヘッダーの読込
-		buf_file = System.IO.Directory.GetFiles(cmbFolderName.Text, "ZM" & Id.ToString("D3") & ".CSV", IO.SearchOption.TopDirectoryOnly)
+		buf_file = GetCsvFiles(cmbFolderName.Text, "ZM" & Id.ToString("D3") & ".CSV")
 
 		For Each SisetuFile In buf_file
 			SisetuFile = System.IO.Path.GetFileName(SisetuFile)
@@ -960,7 +960,7 @@ Friend Class frmData_Input
 		Next SisetuFile
 
 		'ZSヘッダーの読込
-		buf_file = System.IO.Directory.GetFiles(cmbFolderName.Text, "ZS" & Id.ToString("D3") & ".CSV", IO.SearchOption.TopDirectoryOnly)
+		buf_file = GetCsvFiles(cmbFolderName.Text, "ZS" & Id.ToString("D3") & ".CSV")
 
 		For Each SisetuFile In buf_file
 			SisetuFile = System.IO.Path.GetFileName(SisetuFile)
@@ -996,7 +996,7 @@ Friend Class frmData_Input
 		Next SisetuFile
 
 		'ZTヘッダーの読込
-		buf_file = System.IO.Directory.GetFiles(cmbFolderName.Text, "ZT" & Id.ToString("D3") & ".CSV", IO.SearchOption.TopDirectoryOnly)
+		buf_file = GetCsvFiles(cmbFolderName.Text, "ZT" & Id.ToString("D3") & ".CSV")
 
 		For Each SisetuFile In buf_file
 			SisetuFile = System.IO.Path.GetFileName(SisetuFile)

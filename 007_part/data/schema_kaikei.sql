@@ -439,7 +439,12 @@ CREATE TABLE M_元帳 (
   固定コード LONG,
   開始日付 DATETIME,
   終了日付 DATETIME,
-  行番号 LONG
+  行番号 LONG,
+  -- written by 再計算's 元帳転記 (ModuleReCalculation MoveMotocyou) from M_仕訳伝票Sub
+  借方税率 INTEGER,
+  貸方税率 INTEGER,
+  借方予算執行者ID LONG,
+  貸方予算執行者ID LONG
 );
 
 CREATE TABLE M_振込先 (

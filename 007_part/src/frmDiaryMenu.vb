@@ -370,6 +370,32 @@ Friend Class frmDiaryMenu
         ' 正常終了
     End Sub
 
+    ''' <summary>
+    ''' True when either account belongs to the funds statement alone: the kind 4 of 伝票入力's
+    ''' GetKamokuType (集計先コード from 300000, 収支集計先コード set, 事業集計先コード empty or 0).
+    ''' </summary>
+    Private Function checkShikinKamoku(ByVal KariCode As String, ByVal KasiCode As String) As Boolean
+        Dim Cmd As New ADODB.Command
+        Cmd.ActiveConnection = DB
+        Cmd.CommandText = "SELECT 集計先コード, 収支集計先コード, 事業集計先コード FROM M_科目 WHERE 事業区分 = @事業区分 AND 固定コード IN (@借方, @貸方)"
+        Cmd.Parameters("@事業区分").Value = BusinessType
+        Cmd.Parameters("@借方").Value = Val(KariCode)
+        Cmd.Parameters("@貸方").Value = Val(KasiCode)
+        Dim RS As ADODB.Recordset = Cmd.Execute()
+        Try
+            Do Until RS.EOF
+                Dim Syukei As Integer = IIf(IsDBNull(RS.Fields("集計先コード").Value), -1, RS.Fields("集計先コード").Value)
+                Dim Syushi As Integer = IIf(IsDBNull(RS.Fields("収支集計先コード").Value), -1, RS.Fields("収支集計先コード").Value)
+                Dim Jigyo As Integer = IIf(IsDBNull(RS.Fields("事業集計先コード").Value), -1, RS.Fields("事業集計先コード").Value)
+                If Syukei >= 300000 AndAlso Syushi > -1 AndAlso Jigyo <= 0 AndAlso (Syushi > 0 OrElse Jigyo < 0) Then Return True
+                RS.MoveNext()
+            Loop
+        Finally
+            RS.Close()
+        End Try
+        Return False
+    End Function
+
     Private Sub Print_Single(ByRef TargetDate As Date, ByRef TargetDate2 As Date)
         Dim RS_LINE As ADODB.Recordset
         Dim MyMaximum As Integer = 0

@@ -599,7 +599,7 @@ Partial Friend Class frmIpt_Denpyo
         Dim Kotei As Integer = 0
         If TB.Text <> "" Then Kotei = KamokuToKotei(TB.Text, BusinessType)
         If Kotei = 0 Then TB.Text = ""
-        NowEdit = True
+        If Kotei <> 0 Or StrData(DenRow, Col) <> "" Then NowEdit = True
         With DenpyoMeisai(Index)
             Dim Name As String = If(Kotei = 0, "", GetKanjyouName(Kotei, BusinessType))
             If Col = 0 Then

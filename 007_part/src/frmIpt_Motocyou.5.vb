@@ -566,6 +566,96 @@ Partial Friend Class frmIpt_Motocyou
 
     End Function
 
+    '印刷（出力）ボタン：印刷チェックのある科目ごとに元帳を作成して出力する
+    Private Sub comPrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comPrint.Click
+        Dim PrintCount As Integer = 0
+        For i As Integer = 0 To OPT_COUNT - 1
+            PrintCount += CountPrintMotochou(i)
+        Next
+        If PrintCount = 0 Then
+            MessageBox.Show(Me, "出力する科目を選択してください。", "元帳印刷", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        If chkExcel.Checked Then
+            Using dlg As New FolderBrowserDialog
+                If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                ExcelFolder = dlg.SelectedPath
+            End Using
+        End If
+
+        Dim FromYM As Integer = FromMonthCheck()
+        Dim ToYM As Integer = ToMonthCheck()
+        FromDate = New Date(FromYM \ 100, FromYM Mod 100, 1)
+        ToDate = New Date(ToYM \ 100, ToYM Mod 100, 1).AddMonths(1).AddDays(-1)
+        Dim PrintMode As Integer = If(optPrintMode_0.Checked, 0, 1)
+        SaveSetting(ExeName, "FORM_COMDITION_1", "OPT_OUT_VAL", PrintMode.ToString)
+
+        CMD_MOTOCHO_CHECK = CreateSQL_Motocho_Check()
+        CMD_HOJO_MOTOCHO = CreateSQLHojoMotocho()
+        CMD_SENGETU_KINGAKU = CreateSQLSengetuZandaka()
+        CMD_TOUGETU_KINGAKU = CreateSQLTougetuZandaka()
+        CreateSQLSokanjo()
+
+        PrintCancel = False
+        ButtonsEnabled(False)
+        comPrint.Enabled = False
+        comCancel.Enabled = True
+        ProgressBar1.Visible = True
+        Cursor.Current = Cursors.WaitCursor
+        Try
+            For i As Integer = 0 To OPT_COUNT - 1
+                For Each Row As DataGridViewRow In gridKamoku(i).gridKamoku.Rows
+                    If PrintCancel Then Exit For
+                    If CInt(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_IN_OUT).Value) <> frmIpt_MotochouKamoku.enumPrintIcon.IconPrint Then Continue For
+
+                    '親科目は総勘定元帳、それ以外は補助元帳
+                    KoteiCode = CInt(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KOTEI_CODE).Value)
+                    KamokuName = CStr(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_NAME).Value).Trim
+                    HandleType = CInt(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_HANDL_TYPE).Value)
+                    KamokuType = If(CBool(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_PARENT).Value), enumPrintType.SouKanjou, enumPrintType.HojoKanjou)
+                    TitleName = If(KamokuType = enumPrintType.SouKanjou, "総勘定元帳", "補助勘定元帳") & Choose(i + 1, "", SikinTitle, JigyouTitla, "")
+
+                    gridKamoku(i).SetPrintIcon(Row, frmIpt_MotochouKamoku.enumPrintIcon.IconPrintNow)
+                    PrintList.Clear()
+                    Only_Zandaka_Print = False
+                    ProgressBar1.Value = 0
+                    ProgressBar1.Maximum = (ToDate.Year * 12 + ToDate.Month) - (FromDate.Year * 12 + FromDate.Month) + 1
+                    Dim HasData As Boolean
+                    If KamokuType = enumPrintType.SouKanjou Then
+                        HasData = SetPrintDataSoukanjou(FromDate, ToDate, PrintMode)
+                    Else
+                        '動きが無くても残高があれば残高だけを印刷する
+                        HasData = SetPrintDataHojoKanjou(FromDate, ToDate, PrintMode) _
+                            OrElse (Only_Zandaka_Print AndAlso PrintList.Count > 0 AndAlso CType(PrintList(0), stPrint).SengetuZandaka <> 0)
+                    End If
+
+                    If HasData Then
+                        PrintCount = -1
+                        MissPrint = PrintOutSub(KamokuName, KamokuType, If(chkExcel.Checked, IO.Path.Combine(ExcelFolder, KamokuName & ".xls"), KamokuName), _
+                                                CInt(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_SYUKEI_CODE).Value), CInt(Row.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value), KamokuName)
+                        gridKamoku(i).SetPrintIcon(Row, If(MissPrint, frmIpt_MotochouKamoku.enumPrintIcon.IconPrintMiss, frmIpt_MotochouKamoku.enumPrintIcon.IconPrintOk))
+                    Else
+                        gridKamoku(i).SetPrintIcon(Row, frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
+                    End If
+                    gridKamoku(i).gridKamoku.Refresh()
+                Next
+            Next
+            If PrintCount > 0 AndAlso Not PrintCancel Then
+                MessageBox.Show(Me, "印刷するデータはありません。", "元帳印刷", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+        Finally
+            ButtonsEnabled(True)
+            comOutput.Enabled = optPrintSelect_3.Checked
+            comUnOutput.Enabled = optPrintSelect_3.Checked
+            comSelectCancel.Enabled = optPrintSelect_3.Checked
+            comPrint.Enabled = True
+            comCancel.Enabled = False
+            ProgressBar1.Visible = False
+            lblMsg.Text = ""
+            Cursor.Current = Cursors.Default
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Clears the print mark on every row of grids 0 to 3, so gridKamoku needs at least four
     ''' entries.

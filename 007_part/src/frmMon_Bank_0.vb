@@ -788,7 +788,7 @@ Friend Class frmMon_Bank_0
   ''' </summary>
   Private Function LenMbcs(ByVal str_Renamed As String)
     Dim FunctionReturnValue As Object
-    FunctionReturnValue = System.Text.Encoding.Default.GetBytes(str_Renamed).Length
+    FunctionReturnValue = System.Text.Encoding.GetEncoding("Shift_Jis").GetBytes(str_Renamed).Length
     Return FunctionReturnValue
   End Function
 

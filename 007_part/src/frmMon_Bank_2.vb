@@ -249,7 +249,7 @@ Friend Class frmMon_Bank_2
                             ' The payable account is debited and the bank account credited, so the
                             ' voucher clears the liability by paying it from the bank.
                             rsDenpyouSub.Fields("借方固定コード").Value = rsKamoku.Fields("貸方科目").Value
-                            rsDenpyouSub.Fields("借方科目コード").Value = KoteiToKamoku(rsKamoku.Fields("貸方科目").Value)
+                            rsDenpyouSub.Fields("借方科目コード").Value = KoteiToKamoku((rsKamoku.Fields("貸方科目").Value))
                             ' Table-qualified names are required because the join returns 消費税区分
                             ' and 税率 from both M_科目 and M_科目_1.
                             rsDenpyouSub.Fields("借方税区分").Value = rsKamoku.Fields("M_科目.消費税区分").Value
@@ -257,7 +257,7 @@ Friend Class frmMon_Bank_2
                             rsDenpyouSub.Fields("借方金額").Value = BankKariKin
 
                             rsDenpyouSub.Fields("貸方固定コード").Value = rsKamoku.Fields("銀行科目コード").Value
-                            rsDenpyouSub.Fields("貸方科目コード").Value = KoteiToKamoku(rsKamoku.Fields("銀行科目コード").Value)
+                            rsDenpyouSub.Fields("貸方科目コード").Value = KoteiToKamoku((rsKamoku.Fields("銀行科目コード").Value))
                             rsDenpyouSub.Fields("貸方税区分").Value = rsKamoku.Fields("M_科目_1.消費税区分").Value
                             rsDenpyouSub.Fields("貸方税率").Value = rsKamoku.Fields("M_科目_1.税率").Value
                             rsDenpyouSub.Fields("貸方金額").Value = BankKariKin

@@ -1114,6 +1114,6 @@ Friend Class frmMon_Bank_4
 	''' Byte length in the system ANSI code page, compared with Len to detect wide characters.
 	''' </summary>
 	Private Function LenMbcs(ByVal str_Renamed As String) As Object
-            LenMbcs = System.Text.Encoding.Default.GetBytes(str_Renamed).Length
+            LenMbcs = System.Text.Encoding.GetEncoding("Shift_Jis").GetBytes(str_Renamed).Length
 	End Function
 End Class

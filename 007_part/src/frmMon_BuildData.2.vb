@@ -140,4 +140,142 @@ Partial Friend Class frmMon_BuildData
 			txtCsvName.Text = strCsvName1
 		End If
 	End Sub
+
+	''' <summary>
+	''' 作成: writes the Z*.CSV files of every 経理区分 into the chosen folder, each named by its
+	''' CsvFileName type and the facility's ShisetuID (Zi001.csv, Zm001.csv ...), for 006's データ取込.
+	''' </summary>
+	Private Sub comBuild_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comBuild.Click
+		Dim Folder As String = txtCsvName.Text.Trim
+		If Not System.IO.Directory.Exists(Folder) Then
+			MsgBox("指定されたフォルダはみつかりませんでした。", MsgBoxStyle.Critical, Me.Text)
+			Exit Sub
+		End If
+		If Not Folder.EndsWith("\") Then Folder &= "\"
+		VB.SaveSetting(ExeName, "FILE", "CSV_NAME", txtCsvName.Text)
+
+		Dim ShisetuID As String = "", ShisetuName As String = "", TansyukuName As String = ""
+		GetiniFile("CoData", "ShisetuID", Data_Folder & "\Zaimu.INI", ShisetuID)
+		GetiniFile("CoData", "ShisetuName", Data_Folder & "\Zaimu.INI", ShisetuName)
+		GetiniFile("CoData", "TansyukuName", Data_Folder & "\Zaimu.INI", TansyukuName)
+		Dim Name(CsvFileName.Length - 1) As String
+		For i As Integer = 0 To CsvFileName.Length - 1
+			Name(i) = CsvFileName(i).FileType & CInt(Val(ShisetuID)).ToString("000") & ".csv"
+		Next
+
+		CancelHandle = False
+		comBuild.Enabled = False
+		comClose.Enabled = False
+		comCancel.Enabled = True
+		Cursor.Current = Cursors.WaitCursor
+		Try
+			'施設情報
+			If BuildStep(_lblDisp_0) Then Exit Sub
+			Dim Keiri As New List(Of Integer)
+			Dim Lines As New List(Of String)
+			Dim RS As New ADODB.Recordset
+			RS.Open("SELECT * FROM M_施設経理区分 ORDER BY Code", DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+			Do Until RS.EOF
+				Keiri.Add(RS.Fields("Code").Value)
+				Lines.Add(String.Join(",", CInt(Val(ShisetuID)), ShisetuName, RS.Fields("Code").Value, RS.Fields("区分名").Value, TansyukuName, RS.Fields("印刷タイトル").Value, RS.Fields("Code").Value, If(SelesTax, 1, 0)))
+				RS.MoveNext()
+			Loop
+			RS.Close()
+			System.IO.File.WriteAllLines(Folder & Name(enumCsvFile.SISETU), Lines, System.Text.Encoding.GetEncoding("Shift_Jis"))
+
+			'残高データ１ (締めた月の残高)
+			If BuildStep(_lblDisp_1) Then Exit Sub
+			Dim Zan As String = "(IIf(IsNull(H_残高.残高), 0, H_残高.残高) + (IIf(IsNull(H_残高.月借方合計), 0, H_残高.月借方合計) - IIf(IsNull(H_残高.月貸方合計), 0, H_残高.月貸方合計)) * M_科目.処理区分)"
+			Dim T99 As String = "IIf(IsNull(H_残高.内部取引_99), 0, H_残高.内部取引_99)", T98 As String = "IIf(IsNull(H_残高.内部取引_98), 0, H_残高.内部取引_98)"
+			Dim T97 As String = "IIf(IsNull(H_残高.内部取引_97), 0, H_残高.内部取引_97)", T91 As String = "IIf(IsNull(H_残高.内部取引_91), 0, H_残高.内部取引_91)"
+			Dim SQL As New System.Text.StringBuilder
+			SQL.AppendLine("SELECT H_残高.固定コード, H_残高.事業区分, IIf(IsNull(H_残高.残高), 0, H_残高.残高) AS 前月残,")
+			SQL.AppendLine("  IIf(IsNull(H_残高.月借方合計), 0, H_残高.月借方合計) AS 借方計, IIf(IsNull(H_残高.月貸方合計), 0, H_残高.月貸方合計) AS 貸方計,")
+			SQL.AppendLine("  " & Zan & " AS 残高, H_残高.Year, H_残高.Month,")
+			SQL.AppendLine("  " & T99 & " AS 内部取引_99, " & T98 & " AS 内部取引_98, " & T97 & " AS 内部取引_97, " & T91 & " AS 内部取引_91,")
+			SQL.AppendLine("  " & Zan & " - " & T99 & " AS 式内部取引_99差額, " & Zan & " - (" & T99 & " + " & T98 & ") AS 式内部取引_98差額,")
+			SQL.AppendLine("  " & Zan & " - (" & T99 & " + " & T98 & " + " & T97 & ") AS 式内部取引_97差額, " & Zan & " - " & T91 & " AS 式内部取引_91差額")
+			SQL.AppendLine("FROM M_科目 INNER JOIN H_残高 ON (M_科目.固定コード = H_残高.固定コード) AND (M_科目.事業区分 = H_残高.事業区分)")
+			SQL.AppendLine("ORDER BY H_残高.事業区分, H_残高.Year, H_残高.Month, H_残高.固定コード")
+			If BuildFile(SQL, Folder & Name(enumCsvFile.GETUJI)) Then Exit Sub
+
+			'残高データ２ (前年度残高)
+			If BuildStep(_lblDisp_2) Then Exit Sub
+			Zan = "IIf(IsNull(前年度残高), 0, 前年度残高)"
+			T99 = "IIf(IsNull(前年度内部取引_99), 0, 前年度内部取引_99)" : T98 = "IIf(IsNull(前年度内部取引_98), 0, 前年度内部取引_98)"
+			T97 = "IIf(IsNull(前年度内部取引_97), 0, 前年度内部取引_97)" : T91 = "IIf(IsNull(前年度内部取引_91), 0, 前年度内部取引_91)"
+			SQL = New System.Text.StringBuilder
+			SQL.AppendLine("SELECT 固定コード, 事業区分, " & Zan & " AS 前年度残高, " & T91 & " AS 前年度内部取引_91集計, " & T99 & " AS 前年度内部取引_99集計,")
+			SQL.AppendLine("  " & T98 & " AS 前年度内部取引_98集計, " & T97 & " AS 前年度内部取引_97集計, " & Zan & " - " & T91 & " AS 前年度内部取引_91差額残高,")
+			SQL.AppendLine("  " & Zan & " - " & T99 & " AS 前年度内部取引_99差額残高, " & Zan & " - (" & T99 & " + " & T98 & ") AS 前年度内部取引_98差額残高,")
+			SQL.AppendLine("  " & Zan & " - (" & T99 & " + " & T98 & " + " & T97 & ") AS 前年度内部取引_97差額残高")
+			SQL.AppendLine("FROM M_科目金額 ORDER BY 事業区分, 固定コード")
+			If BuildFile(SQL, Folder & Name(enumCsvFile.ZENNENDO)) Then Exit Sub
+
+			'予算データ (各区分の最新の予算)
+			If BuildStep(_lblDisp_3) Then Exit Sub
+			SQL = New System.Text.StringBuilder
+			SQL.AppendLine("SELECT 固定コード, 事業区分, 摘要, IIf(IsNull(内部取引_91), 0, 内部取引_91) AS 内部取引_91, IIf(IsNull(内部取引_99), 0, 内部取引_99) AS 内部取引_99,")
+			SQL.AppendLine("  IIf(IsNull(内部取引_98), 0, 内部取引_98) AS 内部取引_98, IIf(IsNull(内部取引_97), 0, 内部取引_97) AS 内部取引_97, IIf(IsNull(予算額), 0, 予算額) AS 予算額")
+			SQL.AppendLine("FROM M_予算 WHERE 設定回数 = (SELECT MAX(Y.設定回数) FROM M_予算 AS Y WHERE Y.事業区分 = M_予算.事業区分)")
+			SQL.AppendLine("ORDER BY 事業区分, 固定コード")
+			RS = New ADODB.Recordset
+			RS.Open(SQL.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+			Dim FNo As Short = FreeFile()
+			FileOpen(FNo, Folder & Name(enumCsvFile.YOSAN), OpenMode.Output)
+			Try
+				If Not RS.EOF Then BuildCSV_Yosan(RS, Folder & Name(enumCsvFile.YOSAN), FNo)
+			Finally
+				FileClose(FNo)
+				RS.Close()
+			End Try
+
+			'科目データ
+			If BuildStep(_lblDisp_4) Then Exit Sub
+			SQL = New System.Text.StringBuilder
+			SQL.AppendLine("SELECT ID, 固定コード, 科目コード, 表示コード, 科目名, 印刷科目名, 種別, 経理区分, 事業区分, 印刷科目, 処理区分, 集計先コード, 収支集計先コード, 事業集計先コード, 分類コード,")
+			SQL.AppendLine("  使用, 改ページ, 税率, レベル, 月次貸借対照_集計先, 月次収支_集計先, 月次事業_集計先, 基準科目, 消費税区分, 本則消費税区分, 簡易消費税区分, 就労フラグ1, 就労フラグ2")
+			SQL.AppendLine("FROM M_科目 ORDER BY 事業区分, 固定コード")
+			If BuildFile(SQL, Folder & Name(enumCsvFile.KAMOKU)) Then Exit Sub
+
+			'消費税データ
+			If BuildStep(_lblDisp_6) Then Exit Sub
+			Dim KeiriCodes() As Integer = Keiri.ToArray
+			If BuildCSV_Tax(KeiriCodes, Name(enumCsvFile.ZEI_IN), Name(enumCsvFile.ZEI_OUT), Folder, SelectedTaxCode, If(KazeiKubunUser, 1, 0), ProgressBar1) <> 0 _
+			  OrElse BuildCSV_Kani_TaxIN(KeiriCodes, Folder, Name(enumCsvFile.KANI_ZEI_IN)) <> 0 Then
+				MsgBox("消費税データの作成に失敗しました。", MsgBoxStyle.Critical, Me.Text)
+				Exit Sub
+			End If
+
+			BuildStep(_lblDisp_5)
+			ProgressBar1.Value = ProgressBar1.Maximum
+			MsgBox("法人集計データを作成しました。", MsgBoxStyle.Information, Me.Text)
+		Finally
+			Cursor.Current = Cursors.Default
+			comBuild.Enabled = True
+			comClose.Enabled = True
+			comCancel.Enabled = False
+		End Try
+	End Sub
+
+	''' <summary>Marks the step being made beside its label; True when キャンセル was pressed.</summary>
+	Private Function BuildStep(ByVal Label As System.Windows.Forms.Label) As Boolean
+		Image1.Top = Label.Top
+		Image1.Visible = True
+		System.Windows.Forms.Application.DoEvents()
+		Return CancelHandle
+	End Function
+
+	''' <summary>Writes the rows of SQL with their field names through BuildCSV; True when it failed.</summary>
+	Private Function BuildFile(ByVal SQL As System.Text.StringBuilder, ByVal CsvName As String) As Boolean
+		Dim RS As New ADODB.Recordset
+		RS.Open(SQL.ToString, DB, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
+		Try
+			If BuildCSV(RS, SQL, CsvName, Nothing, 1, ProgressBar1) = 0 Then Return False
+		Finally
+			RS.Close()
+		End Try
+		MsgBox(System.IO.Path.GetFileName(CsvName) & " の作成に失敗しました。", MsgBoxStyle.Critical, Me.Text)
+		Return True
+	End Function
 End Class

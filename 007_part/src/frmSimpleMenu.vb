@@ -728,7 +728,7 @@ SkipCheck:
                     MenuButtons(SelectId).Button.Image = My.Resources.ico203.ToBitmap()
                     MenuButtons(SelectId).Button.Visible = True
                     MenuButtons(SelectId).Button.Enabled = True
-                    MenuButtons(SelectId).FormName = "frmMon_Diary"
+                    MenuButtons(SelectId).FormName = "frmDiaryMenu"
                     MenuButtons(SelectId).Button.ImageAlign = ContentAlignment.TopCenter
                     MenuButtons(SelectId).Button.TextAlign = ContentAlignment.BottomCenter
                     MenuButtons(SelectId).Parameter = 0

@@ -412,8 +412,9 @@ Namespace ADODB
                 Return _filter
             End Get
             Set(v As Object)
-                BeforeMove()
                 _filter = v
+                If Not _open Then Return ' ADO takes a Filter on a closed Recordset (frmMon_Bank_1 clears one it never opens)
+                BeforeMove()
                 Dim s = If(TypeOf v Is String, CStr(v), "")
                 If s.Trim() = "" Then
                     Reset(_rows)
