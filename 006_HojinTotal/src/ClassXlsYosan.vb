@@ -40,9 +40,27 @@ Public Class ClassXlsYosan
         Dim curPage As Integer = 1
         curCol = 1
 
+        Dim line As Integer = 0
+
         XlsReport.Report.Start()
         XlsReport.Report.File()
         NextPage(curPage, curCol)
+        ' Budget (ZenZan), actual (ZanRuikei) and their difference per account, as SyusiKessan.
+        Public_GetKamokuKoteiCodeArry(False, -1)
+        For Each SK As stKamokuJyouhou In KamokuJouhouArray
+            If line > _maxLines - 1 Then
+                XlsReport.Page.Next(True)
+                line = 0
+            End If
+            XlsReport.Cell("**科目名", 0, line).Value = PrintKamokuName(SK.Type, SK.Name)
+            If SK.Code > 0 Then
+                Dim unit As Double = IIf(BaseInfo.repThousand, ThousandFigures, 1)
+                XlsReport.Cell("**予算額", 0, line).Value = SK.ZenZan / unit
+                XlsReport.Cell("**決算額", 0, line).Value = SK.ZanRuikei / unit
+                XlsReport.Cell("**差異", 0, line).Value = (SK.ZenZan - SK.ZanRuikei) / unit
+            End If
+            line += 1
+        Next
         ' The last page must be closed before Report.End, which ends the report.
         XlsReport.Page.End()
         XlsReport.Report.End()
@@ -53,12 +71,21 @@ Public Class ClassXlsYosan
         _viewerControl.ViewerControl1.Document = XlsReport.Document
 
         ' Shown only after the document, title and page count are set.
-        MDIFormMain.MDIChildShow(_viewerControl, _parentForm)
+        If ExcelOut = False Then
+            MDIFormMain.MDIChildShow(_viewerControl, _parentForm)
+        Else
+            OpenFormClose(frmProgress)
+            ExcelReportSave(_viewerControl)
+        End If
 
     End Sub
 
     Private Sub NextPage(ByVal nextpage As Integer, ByRef col As Integer)
-
+        XlsReport.Page.Start(BaseInfo.ReportName.SheetName, "1")
+        XlsReport.Cell("B2").Value = BaseInfo.repTitle(1)
+        XlsReport.Cell("B3").Value = BaseInfo.repTitle(3)
+        XlsReport.Cell("F1").Value = BaseInfo.repTitle(5)
+        XlsReport.Cell("F4").Value = IIf(BaseInfo.repThousand, "（単位：千円）", "（単位：円）")
     End Sub
 
 End Class

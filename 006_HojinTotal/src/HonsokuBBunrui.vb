@@ -17,6 +17,7 @@ Public Class HonsokuBBunrui
     Private _Year As Integer
     Private _Month As Integer
     Dim NewPage As Boolean = True
+    Protected WithKazeiKubun As Boolean = True
 
     Sub New(ByVal xlsFilename As String, ByVal ParentForm As System.Windows.Forms.Form, ByVal viewerControl As PPLib.frmPreview, ByVal setYear As Integer, ByVal setMonth As Integer)
         ' XlsReport lives in ModuleApplication, so each new HonsokuBBunrui replaces the report
@@ -327,6 +328,8 @@ Public Class HonsokuBBunrui
             iLine = iLine + 1
         Next
         XlsReport.Page.End()
+        ' Part two, taxable sales by business type, needs the tax class (課税区分); HonsokuABunrui has none.
+        If WithKazeiKubun Then
 
         ' *************************************************************************
         ' 第２頁以降インスタンス生成・登録フィールドの定義
@@ -448,6 +451,7 @@ Public Class HonsokuBBunrui
             ' 改行
             iLine = iLine + 1
         Next
+        End If
 
         XlsReport.Page.End()
         XlsReport.Report.End()

@@ -220,4 +220,16 @@ Partial Public Class SyurouJigyou
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Page pageNo of the unit block that starts at col: the first page gets the header through
+    ''' NextPage; later pages continue the same sheet.
+    ''' </summary>
+    Private Sub NextPageRepeat(ByVal pageNo As Integer, ByRef col As Integer)
+        If pageNo = 1 Then
+            Call NextPage(pageNo, col)
+        Else
+            XlsReport.Page.Next(True)
+        End If
+    End Sub
 End Class

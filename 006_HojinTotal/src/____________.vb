@@ -269,7 +269,7 @@ Public Class SyusiKessan
         ' The finished document goes to the viewer first. Either the viewer is shown as an MDI
         ' child, or, for Excel output, the progress form is closed before the save.
         With _viewerControl
-            .DocumentTitle = BaseInfo.repTitle.Item(6)
+            .DocumentTitle = BaseInfo.repTitle(6)
             .EnableSave = True
             .TotalPage = XlsReport.Page.TotalCount
             .ViewerControl1.Document = XlsReport.Document
@@ -301,9 +301,9 @@ Public Class SyusiKessan
             End If
 
             XlsReport.Page.Repeat(1, 5 + _maxLines)
-            XlsReport.Cell("B2").Value = BaseInfo.repTitle.Item(1)
-            XlsReport.Cell("B3").Value = BaseInfo.repTitle.Item(3)
-            XlsReport.Cell("F1").Value = BaseInfo.repTitle.Item(5)
+            XlsReport.Cell("B2").Value = BaseInfo.repTitle(1)
+            XlsReport.Cell("B3").Value = BaseInfo.repTitle(3)
+            XlsReport.Cell("F1").Value = BaseInfo.repTitle(5)
 
             ' This label must match the division by ThousandFigures in XlsPrint; both follow
             ' BaseInfo.repThousand.
@@ -326,9 +326,9 @@ Public Class SyusiKessan
     '****************************************************************
     Private Sub SyusiKessanNextPage(ByVal nextpage As Integer)
         XlsReport.Page.Start(BaseInfo.ReportName.SheetName, "1")
-        XlsReport.Cell("B2").Value = BaseInfo.repTitle.Item(1)
-        XlsReport.Cell("B3").Value = BaseInfo.repTitle.Item(3)
-        XlsReport.Cell("F1").Value = BaseInfo.repTitle.Item(5)
+        XlsReport.Cell("B2").Value = BaseInfo.repTitle(1)
+        XlsReport.Cell("B3").Value = BaseInfo.repTitle(3)
+        XlsReport.Cell("F1").Value = BaseInfo.repTitle(5)
 
         If BaseInfo.repThousand = False Then
             XlsReport.Cell("F4").Value = "（単位：円）"
@@ -506,7 +506,7 @@ Public Class JigyouKessan
         XlsReport.Report.End()
 
         With _viewerControl
-            .DocumentTitle = BaseInfo.repTitle.Item(6)
+            .DocumentTitle = BaseInfo.repTitle(6)
             .EnableSave = True
             .TotalPage = XlsReport.Page.TotalCount
             .ViewerControl1.Document = XlsReport.Document
@@ -537,9 +537,9 @@ Public Class JigyouKessan
             End If
 
             XlsReport.Page.Repeat(1, 5 + _maxLines)
-            XlsReport.Cell("B2").Value = BaseInfo.repTitle.Item(1)
-            XlsReport.Cell("B3").Value = BaseInfo.repTitle.Item(3)
-            XlsReport.Cell("E1").Value = BaseInfo.repTitle.Item(5)
+            XlsReport.Cell("B2").Value = BaseInfo.repTitle(1)
+            XlsReport.Cell("B3").Value = BaseInfo.repTitle(3)
+            XlsReport.Cell("E1").Value = BaseInfo.repTitle(5)
 
             ' This label must match the division in XlsPrint; both follow BaseInfo.repThousand.
             If BaseInfo.repThousand = False Then
@@ -561,9 +561,9 @@ Public Class JigyouKessan
     '****************************************************************
     Private Sub JigyouKessanNextPage(ByVal nextpage As Integer)
         XlsReport.Page.Start(BaseInfo.ReportName.SheetName, "1")
-        XlsReport.Cell("B2").Value = BaseInfo.repTitle.Item(1)
-        XlsReport.Cell("B3").Value = BaseInfo.repTitle.Item(3)
-        XlsReport.Cell("E1").Value = BaseInfo.repTitle.Item(5)
+        XlsReport.Cell("B2").Value = BaseInfo.repTitle(1)
+        XlsReport.Cell("B3").Value = BaseInfo.repTitle(3)
+        XlsReport.Cell("E1").Value = BaseInfo.repTitle(5)
 
         If BaseInfo.repThousand = False Then
             XlsReport.Cell("E4").Value = "（単位：円）"

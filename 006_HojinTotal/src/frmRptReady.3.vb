@@ -981,7 +981,7 @@ Partial Public Class frmRptReady
                                     BaseInfo.repTitle(5) = "サービス区分間(内部消去・大区分)"
 
                                 ' The monthly trial balance runs on the single-column path with
-                                ' PrintFormat 1, and PrintType -5 sends it to YosanJisseki.
+                                ' PrintFormat 1, and PrintType -5 sends it to ClassXlsYosan.
                                 Case SubMenus.DETAIL
                                     PrintType = -5
                                     PrintFormat = 1
@@ -1728,8 +1728,8 @@ Partial Public Class frmRptReady
                                         ProfitLoss.MaxLines = EndLine
                                         ProfitLoss.XlsPrint()
                                     Case -5
-                                        Dim xlsYosanData As YosanJisseki
-                                        xlsYosanData = New YosanJisseki(My.Application.Info.DirectoryPath & XLT_Dir & BaseInfo.ReportName.FileName, Me.ParentForm, New PPLib.frmPreview)
+                                        Dim xlsYosanData As ClassXlsYosan
+                                        xlsYosanData = New ClassXlsYosan(My.Application.Info.DirectoryPath & XLT_Dir & BaseInfo.ReportName.FileName, Me.ParentForm, New PPLib.frmPreview)
                                         xlsYosanData.MaxCols = EndCol
                                         xlsYosanData.MaxLines = EndLine
                                         xlsYosanData.XlsPrint()

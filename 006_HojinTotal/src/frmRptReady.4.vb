@@ -187,27 +187,40 @@ Partial Public Class frmRptReady
     End Sub
 
     ''' <summary>
-    ''' Shows the report buttons that comPrint_Click handles for the current SubMenuMode; called at load and when another report menu reuses this form.
+    ''' Shows the report buttons that comPrint_Click handles for the current SubMenuMode, with their names; called at load and when another report menu reuses this form.
     ''' </summary>
     Public Sub RefreshButton()
-        Dim shown() As Integer
+        Dim names() As String
         Select Case SubMenuMode
             Case SubMenus.SECTION
-                shown = {0, 1, 2, 6, 7, 8}
+                names = Split("貸借対照表内訳表,資金収支内訳表,事業活動内訳表,,,,予算内訳表(拠点区分間),予算内訳表(内部消去),予算内訳表(内部消去・小区分)", ",")
+            Case SubMenus.BASE
+                names = Split("貸借対照表,資金収支計算書,事業活動計算書,貸借対照明細書,資金収支明細書,事業活動明細書,予算内訳表(サービス区分間),予算内訳表(内部消去),予算内訳表(内部消去・大区分)", ",")
             Case SubMenus.DETAIL
-                shown = {0, 1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11}
+                names = Split("貸借対照内訳表(大区分),資金収支内訳表(大区分),事業活動内訳表(大区分),貸借対照内訳表,資金収支内訳表,事業活動内訳表,予算内訳表(大区分),予算内訳表,月次試算表,収入分類表,支出分類表,課税区分明細表", ",")
             Case SubMenus.DETAIL_INTER
-                shown = {0, 1, 2, 3, 4, 5, 6, 7}
+                names = Split("貸借対照内訳表(大区分),資金収支内訳表(大区分),事業活動内訳表(大区分),貸借対照内訳表,資金収支内訳表,事業活動内訳表,予算内訳表(大区分),予算内訳表", ",")
             Case SubMenus.SYUROU
-                shown = {0, 1, 2, 4, 6, 7, 8}
+                names = Split("就労支援事業別事業活動明細書,就労支援事業明細書,就労支援事業販管費明細書,,就労支援事業製造原価明細書,,事業活動明細書(多機能型),事業明細書(多機能型),販管費明細書(多機能型)", ",")
             Case Else
-                shown = {0, 1, 2, 3, 4, 5, 6, 7, 8}
+                names = Split("貸借対照表,資金収支計算書,事業活動計算書,貸借対照表内訳表,資金収支内訳表,事業活動内訳表,予算内訳表(事業区分間),予算内訳表(内部消去),予算内訳表(内部消去・小区分)", ",")
         End Select
         For i As Integer = 0 To 11
             If PrintButtonsGrp(i) IsNot Nothing Then
-                PrintButtonsGrp(i).Visible = Array.IndexOf(shown, i) >= 0
+                PrintButtonsGrp(i).Checked = False
+                PrintButtonsGrp(i).Text = If(i < names.Length, names(i), "")
+                PrintButtonsGrp(i).Visible = PrintButtonsGrp(i).Text <> ""
             End If
         Next
+        groupBox1.Text = "決算" : groupBox2.Text = "内訳・明細" : groupBox3.Text = "予算" : groupBox4.Text = "消費税"
+        groupBox2.Visible = optTotaleType_3.Text & optTotaleType_4.Text <> ""
+        groupBox4.Visible = optTotaleType_9.Text <> ""
+        ' 就労支援 reports total by the 就労集計名 groups, the others by the 集計名 groups.
+        RadioButtonSyurou.Checked = (SubMenuMode = SubMenus.SYUROU)
+        RadioButtonSyukei.Checked = (SubMenuMode <> SubMenus.SYUROU)
+        ' Another menu's buttons were shown before: the choice is cleared as when the form is shown.
+        If bakSumMenu <> -1 Then ShowMe()
+        bakSumMenu = SubMenuMode
     End Sub
 
     ''' <summary>
@@ -424,7 +437,7 @@ Partial Public Class frmRptReady
             If Me.SyukeiGroup Is Nothing Then
                 Me.SyukeiGroup = New System.Data.DataTable
             End If
-            Me.SyukeiGroup.Columns.Add("ID")
+            Me.SyukeiGroup.Columns.Add("ID", GetType(Integer))
             Me.SyukeiGroup.Columns.Add("NAME")
 
             prmList = New System.Text.StringBuilder
@@ -471,7 +484,7 @@ Partial Public Class frmRptReady
             If Me.SyurouGroup Is Nothing Then
                 Me.SyurouGroup = New System.Data.DataTable
             End If
-            Me.SyurouGroup.Columns.Add("ID")
+            Me.SyurouGroup.Columns.Add("ID", GetType(Integer))
             Me.SyurouGroup.Columns.Add("NAME")
 
             prmList = New System.Text.StringBuilder

@@ -337,4 +337,61 @@ Partial Public Class frmRptReady
             End If
         End If
     End Sub
+
+    ' 帳票の選択: SetButtonGroup put the report type in each radio's Tag.
+    Private Sub optTotaleType_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optTotaleType_0.CheckedChanged, optTotaleType_1.CheckedChanged, optTotaleType_2.CheckedChanged, optTotaleType_3.CheckedChanged, optTotaleType_4.CheckedChanged, optTotaleType_5.CheckedChanged, optTotaleType_6.CheckedChanged, optTotaleType_7.CheckedChanged, optTotaleType_8.CheckedChanged, optTotaleType_9.CheckedChanged, optTotaleType_10.CheckedChanged, optTotaleType_11.CheckedChanged
+        Dim eventSender As System.Windows.Forms.RadioButton = sender
+        If eventSender.Checked Then
+            TotalType = CInt(eventSender.Tag)
+            OptTitle.Text = eventSender.Text
+            lblTitle0.Text = "［印　刷］または［エクセル出力］ボタンを押して下さい。"
+            Frame6.Enabled = True
+        End If
+    End Sub
+
+    ' 用紙サイズ: once the frame is enabled, the saved size is checked again and taken by the optPaperSize handlers.
+    Private Sub Frame6_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Frame6.EnabledChanged
+        If Frame6.Enabled Then
+            optPaperSize_A3H.Checked = (OptPaperSize = 1)
+            optPaperSize_A4V.Checked = (OptPaperSize <> 1)
+            optPaperSize_A4V_CheckedChanged(optPaperSize_A4V, e)
+            optPaperSize_A3H_CheckedChanged(optPaperSize_A3H, e)
+        End If
+    End Sub
+
+    ' 集計名 / 就労集計名: the groups listed in cmbTotalGroup and read by the reports.
+    Private Sub RadioButtonSyukei_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonSyukei.CheckedChanged, RadioButtonSyurou.CheckedChanged
+        If RadioButtonSyurou.Checked Then
+            SelectSyukeiGroup = enumSelectSyukeiGroup.SYUROU
+            SetComboBoxSyukei(SyurouGroup)
+        ElseIf RadioButtonSyukei.Checked Then
+            SelectSyukeiGroup = enumSelectSyukeiGroup.SYUKEI
+            SetComboBoxSyukei(SyukeiGroup)
+        End If
+    End Sub
+
+    ' 検索: picks a group in frmRptSearch; its Code is the negative of the combo's ID.
+    Private Sub ButtonSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSearch.Click
+        Using frm As New frmRptSearch
+            frm.SelectGroup = IIf(RadioButtonSyurou.Checked, frmRptSearch.enumGroup.Syurou, frmRptSearch.enumGroup.Syukei)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                cmbTotalGroup.SelectedValue = -frm.GroupCode
+            End If
+        End Using
+    End Sub
+
+    Private Sub comClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comClose.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmRptReady_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        MainFormActive()
+    End Sub
+
+    ' Inside the main window the form stays at the top-left corner, where Load puts it.
+    Private Sub frmRptReady_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
+        If GetMdiClient(Me.MdiParent) IsNot Nothing AndAlso Me.Location <> Point.Empty Then
+            Me.Location = Point.Empty
+        End If
+    End Sub
 End Class

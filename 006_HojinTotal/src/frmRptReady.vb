@@ -27,10 +27,10 @@
 
 #Region "変数宣言"
 
-    Private PaperSizeView As Integer              '用紙サイズ　View用
-    Private MinusView As String                       'マイナス表示ビュー用
-    Private UsedKamokuView As Boolean                 '科目表示外 ビュー用
-    Private ThousandView As Boolean                   '単位表示　1000 ビュー用
+    Private Property PaperSizeView As Integer             '用紙サイズ　View用
+    Private Property MinusView As String                      'マイナス表示ビュー用
+    Private Property UsedKamokuView As Boolean                '科目表示外 ビュー用
+    Private Property ThousandView As Boolean                  '単位表示　1000 ビュー用
     Private AccountingPrint As Boolean                '会計ミニマム表示
     ''' <summary>
     ''' A Date field starts at 1/1/0001 until set, so an unset start or end date passes as a real

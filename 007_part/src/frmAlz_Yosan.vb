@@ -401,10 +401,9 @@ Friend Class frmAlz_Yosan
 
                 ' ｺｰﾄﾞ
                 .Columns(enumGrid.KOTEI_CODE).Name = "Code"
-                ' Width 0 and Visible False keep these columns off screen. They still hold the
+                ' Visible False keeps these columns off screen. They still hold the
                 ' codes and the print flag, which XLSPrint, GetRow and CellPainting read.
                 .Columns(enumGrid.KOTEI_CODE).HeaderText = "固定コード"
-                .Columns(enumGrid.KOTEI_CODE).Width = 0
                 .Columns(enumGrid.KOTEI_CODE).HeaderCell.Style.Font = _
                     New System.Drawing.Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.KOTEI_CODE).Visible = False
@@ -413,7 +412,6 @@ Friend Class frmAlz_Yosan
                 ' 科目コード
                 .Columns(enumGrid.KAMOKU_CODE).Name = "KamokuCode"
                 .Columns(enumGrid.KAMOKU_CODE).HeaderText = "科目コード"
-                .Columns(enumGrid.KAMOKU_CODE).Width = 0
                 .Columns(enumGrid.KAMOKU_CODE).HeaderCell.Style.Font = _
                     New System.Drawing.Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.KAMOKU_CODE).Visible = False
@@ -421,7 +419,6 @@ Friend Class frmAlz_Yosan
                 'Print Flag
                 .Columns(enumGrid.PRINT_FLAG).Name = "PrintFlag"
                 .Columns(enumGrid.PRINT_FLAG).HeaderText = "印刷フラグ"
-                .Columns(enumGrid.PRINT_FLAG).Width = 0
                 .Columns(enumGrid.PRINT_FLAG).HeaderCell.Style.Font = _
                     New System.Drawing.Font(.DefaultCellStyle.Font.FontFamily, 9)
                 .Columns(enumGrid.PRINT_FLAG).Visible = False

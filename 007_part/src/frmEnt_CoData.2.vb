@@ -319,7 +319,7 @@ Partial Friend Class frmEnt_CoData
     ''' compact/copy, initialise, renew, recalculate, then clear leftovers. It finishes by reopening
     ''' the operating-year file.
     ''' </summary>
-    Private Sub CreateNextYearData()
+    Friend Sub CreateNextYearData()
 
         Dim kikanStartM As Integer = OperateYear '開始年度=運用年度だが念のため変数を用意
 

@@ -444,6 +444,9 @@ Partial Public Class frmIpt_MibaraiIkkatu
                         rowID += 1
                         rs.MoveNext()
                     End While
+                    ' Mono opens the cell editor while the first row is added, before its values are
+                    ' set; cancelling keeps that empty editor from overwriting the copied code.
+                    dgMibaraiIkkatu.CancelEdit()
                     Success = True    '  11/08/05
                 End If
             Finally

@@ -72,8 +72,9 @@ Partial Friend Class frmIpt_Motocyou
 
                 XlsReport = New Xls.XlsReport
                 XlsReport.FileName = My.Application.Info.DirectoryPath & "\\P_XLT\元帳.XLT"
-                ' An existing viewer is reused. It is only cleared when it is first created.
-                If _viewerControl Is Nothing Then
+                ' An existing viewer is reused. It is only cleared when it is first created; one that
+                ' another report closed (frmPreview disposes itself on close) is created anew.
+                If _viewerControl Is Nothing OrElse _viewerControl.IsDisposed Then
                     _viewerControl = New PPLib.frmPreview
                     _viewerControl.WindowState = FormWindowState.Maximized
                     _viewerControl.ViewerControl1.Clear()

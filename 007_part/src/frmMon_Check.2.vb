@@ -179,14 +179,14 @@ Partial Friend Class frmMon_Check
         labelPL_7.Text = "0"
 
         labelCheck3_0.Text = "0"
-        ' These OLE values are system colour indices: &H80000005 is the window background and
-        ' &H80000012 is button text. Each check field starts in the default colours whatever it
-        ' was showing before.
-        labelCheck3_0.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck3_0.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+        ' The window background and text colours (the OLE system colours &H80000005 and &H80000012,
+        ' which Mono's FromOle reads as black). Each check field starts in the default colours
+        ' whatever it was showing before.
+        labelCheck3_0.BackColor = System.Drawing.SystemColors.Window
+        labelCheck3_0.ForeColor = System.Drawing.SystemColors.ControlText
         labelCheck3_1.Text = "0"
-        labelCheck3_1.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck3_1.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+        labelCheck3_1.BackColor = System.Drawing.SystemColors.Window
+        labelCheck3_1.ForeColor = System.Drawing.SystemColors.ControlText
 
         labelCheck1_0.Text = "0"
         labelCheck1_1.Text = "0"
@@ -197,17 +197,17 @@ Partial Friend Class frmMon_Check
         labelCheck1_6.Text = "0"
         labelCheck1_7.Text = "0"
         ' Of the labelCheck1 fields, only _2 and _3 get their colours reset here.
-        labelCheck1_2.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck1_2.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
-        labelCheck1_3.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck1_3.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+        labelCheck1_2.BackColor = System.Drawing.SystemColors.Window
+        labelCheck1_2.ForeColor = System.Drawing.SystemColors.ControlText
+        labelCheck1_3.BackColor = System.Drawing.SystemColors.Window
+        labelCheck1_3.ForeColor = System.Drawing.SystemColors.ControlText
 
         labelCheck2_0.Text = "0"
-        labelCheck2_0.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck2_0.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+        labelCheck2_0.BackColor = System.Drawing.SystemColors.Window
+        labelCheck2_0.ForeColor = System.Drawing.SystemColors.ControlText
         labelCheck2_1.Text = "0"
-        labelCheck2_1.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-        labelCheck2_1.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+        labelCheck2_1.BackColor = System.Drawing.SystemColors.Window
+        labelCheck2_1.ForeColor = System.Drawing.SystemColors.ControlText
 
         Call DispList(9)
 

@@ -302,7 +302,7 @@ SkipCheck:
 				' CallByName resolves it at run time. A wrong name surfaces only as the exception
 				' caught below.
 				If MenuButton.FormName.IndexOf(".exe") >= 0 Then
-					System.Diagnostics.Process.Start(My.Application.Info.DirectoryPath + "\" + MenuButton.FormName)
+					System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, MenuButton.FormName))
 				Else
 					Dim frm As Form = CType(CallByName(My.Forms, MenuButtons(Index).FormName, CallType.Get), Form)
 

@@ -50,7 +50,7 @@ Partial Friend Class frmSysBackup
 
             Else
                 'すべて
-                Dim files() As String = Directory.GetFiles(FolderName, BaseFileName & "*.mdb", SearchOption.TopDirectoryOnly)
+                Dim files() As String = Directory.GetFiles(FolderName, BaseFileName & "*", SearchOption.TopDirectoryOnly).Where(Function(x) x.EndsWith(".mdb", StringComparison.OrdinalIgnoreCase)).ToArray()
                 Dim f As String
                 For Each f In files
                     If StrConv(f, VbStrConv.Uppercase) <> StrConv(IniFileName, VbStrConv.Uppercase) Then FileList.Add(f)

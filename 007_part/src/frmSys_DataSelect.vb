@@ -105,7 +105,7 @@ Friend Class frmSys_DataSelect
       Dim aryFiles As String()
 
       '指定されたフォルダの中にあるすべてのファイル名を取得する
-      aryFiles = System.IO.Directory.GetFiles(ExeFolder, "*.mdb", System.IO.SearchOption.TopDirectoryOnly)
+      aryFiles = System.IO.Directory.GetFiles(ExeFolder, "*", System.IO.SearchOption.TopDirectoryOnly).Where(Function(x) x.EndsWith(".mdb", StringComparison.OrdinalIgnoreCase)).ToArray()
 
       Dim st As String
 

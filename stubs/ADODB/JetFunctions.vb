@@ -120,7 +120,9 @@ Namespace ADODB
         Private Class FnFormat
             Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object
-                Return JetFormat(args(0), CStr(args(1)))
+                Dim r As Object = JetFormat(args(0), CStr(args(1)))
+                ' Jet compares the 'yyyymm' text with a number as a number (frmMon, frmMon_MisyuMeisai: Format$(伝票日付, 'yyyymm') = 202604).
+                Return If(CStr(args(1)) = "yyyymm" AndAlso TypeOf r Is String, CObj(CLng(Val(r))), r)
             End Function
         End Class
 

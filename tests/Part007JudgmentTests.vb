@@ -1,0 +1,109 @@
+Imports Xunit
+
+' 007 決裁処理 (frmIpt_Judgment) and 元帳転記 (frmIpt_MotocyouPosting), on a data folder made from 007_part/data
+' with vouchers of 2026/4/10 written as 伝票入力 writes them.
+Public Class Part007JudgmentTests
+
+    Friend Shared Function Rows(sql As String) As String
+        Dim rs As New ADODB.Recordset, lines As New List(Of String)
+        rs.Open(sql, 社福財務.DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rs.EOF
+            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) Convert.ToString(rs.Fields(i).Value))))
+            rs.MoveNext()
+        Loop
+        Return String.Join(";", lines)
+    End Function
+
+    Friend Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, args)
+    End Function
+
+    ''' <summary>Runs the action, answering each message box it shows with Yes (OK); returns their texts.</summary>
+    Friend Shared Function Answered(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
+                                   texts.Add(CStr(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m)))
+                                   m.DialogResult = DialogResult.Yes
+                               Next
+                           End Sub
+        t.Start()
+        action()
+        t.Stop()
+        Return texts
+    End Function
+
+    ''' <summary>A new data file with vouchers (debit fixed code, credit fixed code, amount), all of 2026/4/10.</summary>
+    Friend Shared Function NewData(ParamArray vouchers As Integer()()) As String
+        Dim data As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data"))
+        Dim mdb As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "judg_" & Guid.NewGuid().ToString("N"))).FullName, "DB_KAIKEI.MDB")
+        For Each sql As String In {"schema_kaikei.sql", "seed_kaikei.sql"}
+            Process.Start(New ProcessStartInfo("sqlite3", "-bail """ & mdb & """ "".read '" & data & "/" & sql & "'""") With {.UseShellExecute = False}).WaitForExit()
+        Next
+        社福財務.ExeName = "netZaimu" : 社福財務.mdbName = mdb : 社福財務.TempMdbName = IO.Path.Combine(IO.Path.GetDirectoryName(mdb), "DB_NEXT_KAIKEI.MDB")
+        社福財務.FirstDay = #4/1/2026# : 社福財務.FinalDay = #3/31/2027#
+        社福財務.OperateYear = 2026 : 社福財務.OperateMonth = 4 : 社福財務.BusinessType = 1
+        社福財務.DB = New ADODB.Connection
+        社福財務.DB.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdb)
+        社福財務.ClassLoging.LOG_DB = 社福財務.DB
+        For n As Integer = 1 To vouchers.Length
+            Dim v As Integer() = vouchers(n - 1)
+            社福財務.DB.Execute(String.Format("INSERT INTO M_仕訳伝票 (Code, 事業区分, 伝票No, 伝票日付, 詳細コード, 金額, 保留伝票, 本登録, RecordLock) VALUES ({0}, 1, {0}, #2026/04/10#, {0}, {1}, False, False, False)", n, v(2)))
+            社福財務.DB.Execute(String.Format("INSERT INTO M_仕訳伝票Sub (Code, 事業区分, 伝票No, RowID, 借方固定コード, 借方科目コード, 借方金額, 貸方固定コード, 貸方科目コード, 貸方金額) SELECT {0}, 1, {0}, 1, {1}, d.科目コード, {3}, {2}, c.科目コード, {3} FROM M_科目 d, M_科目 c WHERE d.事業区分 = 1 AND d.固定コード = {1} AND c.事業区分 = 1 AND c.固定コード = {2}", n, v(0), v(1), v(2)))
+        Next
+        Return mdb
+    End Function
+
+    ''' <summary>決裁処理 as the user runs it: the chosen rows approved with 一括決裁, then 元帳転記's own pass.</summary>
+    Friend Shared Sub ApproveAndPost(ParamArray numbers As Integer())
+        Dim f As New 社福財務.frmIpt_Judgment
+        f.Show()
+        Application.DoEvents()
+        For Each item As ListViewItem In f.ListView1.Items
+            item.Selected = numbers.Contains(CInt(Mid(item.Name, 6)))
+        Next
+        Invoke(f, "comSelectJudg_Click", f.comSelectJudg, EventArgs.Empty)
+        社福財務.ModuleXlsReport.RptListCreate(False)
+        Dim posting As New 社福財務.frmIpt_MotocyouPosting
+        Assert.Equal(0, Invoke(posting, "MoveMotocyou"))
+        posting.Dispose()
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PostingMovesApprovedVouchersToTheLedgerAndLeavesTheUnapprovedOne()
+        NewData({610100, 10131, 50000}, {10111, 310100, 20000}, {610100, 10111, 30000})
+        ApproveAndPost(1, 2)
+        Assert.Equal("1|True;2|True;3|False", Rows("SELECT 伝票No, 本登録 FROM M_仕訳伝票 ORDER BY 伝票No"))
+        Assert.Equal("1|610100|50000|10131;2|10111|20000|310100", Rows("SELECT 伝票番号, 借方科目, 借方金額, 貸方科目 FROM M_元帳 ORDER BY ID"))
+        Assert.Equal("10111|20000|0;10131|0|50000;310100|0|20000;610100|50000|0",
+                     Rows("SELECT 固定コード, 借方計, 貸方計 FROM T_集計 WHERE 固定コード IN (10111, 10131, 310100, 610100) ORDER BY 固定コード"))
+    End Sub
+
+    <Fact>
+    Public Sub DayTotalsOfTheApprovedVouchersBalance()
+        NewData({610100, 10131, 50000}, {10111, 310100, 20000})
+        Dim f As New 社福財務.frmIpt_Judgment
+        f.Show()
+        Application.DoEvents()
+        Invoke(f, "comAllSelect_Click", f.comAllSelect, EventArgs.Empty)
+        Invoke(f, "comSelectJudg_Click", f.comSelectJudg, EventArgs.Empty)
+        f.Close()
+        社福財務.ModuleXlsReport.RptListCreate(False)
+        Assert.Equal("70000|70000", Rows("SELECT SUM(発生借方), SUM(発生貸方) FROM RPT_日計表伝票"))
+    End Sub
+
+    <Fact>
+    Public Sub PostingWithNothingApprovedShowsTheProgramsMessage()
+        NewData({610100, 10131, 50000})
+        Dim f As New 社福財務.frmIpt_Judgment
+        f.Show()
+        Application.DoEvents()
+        Dim texts As List(Of String) = Answered(Sub() Invoke(f, "comToroku_Click", f.comToroku, EventArgs.Empty))
+        f.Close()
+        Assert.Equal({"該当する伝票はありませんでした。"}, texts)
+        Assert.Equal("0", Rows("SELECT COUNT(*) FROM M_元帳"))
+    End Sub
+
+End Class
