@@ -15,7 +15,19 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 export MONO_IOMAP=all
 # The programs keep their VB settings in Mono's registry under $HOME: the tests get a fresh one.
 export HOME=$(mktemp -d)
-timeout 1500 xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml | tee tests/bin/results.txt
+# Mono now and then keeps the runner alive after the summary (a thread left by a form): once the results are
+# written, the runner gets a few seconds to exit and is then stopped.
+rm -f tests/bin/results.xml
+setsid timeout 1500 xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml > tests/bin/results.txt 2>&1 &
+pid=$!
+while kill -0 $pid 2>/dev/null; do
+  if [ -s tests/bin/results.xml ] && grep -q "TEST EXECUTION SUMMARY" tests/bin/results.txt; then
+    sleep 10; kill -- -$pid 2>/dev/null; break
+  fi
+  sleep 2
+done
+wait $pid 2>/dev/null
+grep -E "\[FAIL\]|Total:" tests/bin/results.txt
 python3 - <<'PY'
 import xml.etree.ElementTree as E
 r = E.parse("tests/bin/results.xml").getroot()

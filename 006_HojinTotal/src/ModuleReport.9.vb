@@ -114,6 +114,9 @@ Partial Module ModuleReport
         PRINT_TYPE_BUNRUI_KAZEI_MEISAI = 30
         PRINT_TYPE_SYUKEI_NAIBU_DAI = 50
         PRINT_TYPE_SYUKEI_NAIBU = 51
+        ' 財務開示データ出力 (frmKaijiSave): the 拠点区分 type, whose paths read a 開示拠点 group when Kaiji is set.
+        PrintType_CS_Data = -4
+        PrintType_PL_Data = -4
     End Enum
 
     ''' <summary>

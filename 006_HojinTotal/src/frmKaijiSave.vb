@@ -62,6 +62,20 @@ Public Class frmKaijiSave
         SKIP_SATEI_GEN_2 = 322540
         SKIP_SATEI_GEN_3 = 332740
     End Enum
+    ''' <summary>
+    ''' レコード区分 of the internal-transaction files, as SysKaiji numbers them (enumDataKubunNaibu).
+    ''' </summary>
+    Private Enum enumRecordKubun
+        RecKb_Data = SysKaiji.ClassZaimuKaiji.enumDataKubunNaibu.KYOTEN_KUBUN
+        RecKb_Naibu = SysKaiji.ClassZaimuKaiji.enumDataKubunNaibu.JIGYOU_KUBUN
+        RecKb_ZenZan = SysKaiji.ClassZaimuKaiji.enumDataKubunNaibu.YOSAN_ZEN_NENDO
+    End Enum
+    ''' <summary>
+    ''' GCode from which a KeiriInfo entry is an internal-transaction or total column (99895 up).
+    ''' </summary>
+    Private Enum enumMaxCode
+        GROUP_MAX = 99895
+    End Enum
     Dim MonthZandaka As stMonthZandaka
     ''' <summary>
     ''' Characters that KamokuTrim removes from both ends of a name.
@@ -90,6 +104,105 @@ Public Class frmKaijiSave
         AddHandler Button_PL_Naibu.Click, AddressOf Button_PL_Naibu_Click
         AddHandler Button_CS_Naibu.Click, AddressOf Button_CS_Naibu_Click
         AddHandler Button_BS_Naibu.Click, AddressOf Button_BS_Naibu_Click
+    End Sub
+    Private Sub Button_BS_Out_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.BS_ID)
+    End Sub
+    Private Sub Button_CS_Out_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_ID)
+    End Sub
+    Private Sub Button_PL_Out_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.PL_ID)
+    End Sub
+    Private Sub Button_PL_Naibu_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.PL_NAIBU_ID)
+    End Sub
+    Private Sub Button_CS_Naibu_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_NAIBU_ID)
+    End Sub
+    Private Sub Button_BS_Naibu_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveKaijiData(SysKaiji.ClassZaimuKaiji.enumCsvSerial.BS_NAIBU_ID)
+    End Sub
+    ''' <summary>
+    ''' Builds the rows of every checked group for the last month in M_残高 and writes them through
+    ''' SysKaiji.ClassMain to the file the user chooses.
+    ''' </summary>
+    Friend Sub SaveKaijiData(ByVal serial As SysKaiji.ClassZaimuKaiji.enumCsvSerial, Optional ByVal fileName As String = "")
+        Dim groups As ArrayList = GetCheckSyukei()
+        If groups.Count = 0 Then Exit Sub
+        If fileName = "" Then
+            Using dlg As New SaveFileDialog
+                dlg.FileName = SysKaiji.ClassZaimuKaiji.HEADER & "-" & CInt(serial).ToString("00") & ".txt"
+                dlg.Filter = "開示データ(*.txt)|*.txt|すべてのファイル(*.*)|*.*"
+                If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                fileName = dlg.FileName
+            End Using
+        End If
+        Dim y As Integer = MonthZandaka.EndMonth \ 100, m As Integer = MonthZandaka.EndMonth Mod 100
+        Dim cs As New SysKaiji.Class_CS_PL_State(fileName), bs As New SysKaiji.Class_BS_State(fileName), tr As New SysKaiji.Class_CS_PL_BS_Trans(fileName)
+        cs.InitDataSetKessan(fileName) : cs.InitDataSetNaibu(fileName) : cs.InitDataSetYosan(fileName) : cs.InitDataSetZennen(fileName)
+        bs.InitDataSetKessan(fileName) : bs.InitDataSetZennen(fileName) : tr.InitDataSet(fileName)
+        Dim dts() As DataTable = {tr.dtTbl}
+        Cursor.Current = Cursors.WaitCursor
+        For Each g As stGroup In groups
+            Select Case serial
+                Case SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_ID
+                    SetKaijiKingaku(g, y, m, 2, enumRecordKubun.RecKb_Data, False)
+                    Create_CS_Data(y, m, g, cs.dtTblKessan, cs.dtTblNaibu, cs.dtTblYosan)
+                    dts = New DataTable() {cs.dtTblKessan, cs.dtTblNaibu, cs.dtTblYosan}
+                Case SysKaiji.ClassZaimuKaiji.enumCsvSerial.PL_ID
+                    SetKaijiKingaku(g, y, m, 4, enumRecordKubun.RecKb_Data, False)
+                    Create_PL_Data(y, m, g, cs.dtTblKessan, cs.dtTblNaibu, cs.dtTblZennen)
+                    dts = New DataTable() {cs.dtTblKessan, cs.dtTblNaibu, cs.dtTblZennen}
+                Case SysKaiji.ClassZaimuKaiji.enumCsvSerial.BS_ID
+                    SetKaijiKingaku(g, y, m, 1, enumRecordKubun.RecKb_ZenZan, False)
+                    Create_BS_Data(g, bs.dtTblKessan, bs.dtTblZennen)
+                    dts = New DataTable() {bs.dtTblKessan, bs.dtTblZennen}
+                Case Else
+                    For Each kb As Integer In New Integer() {enumRecordKubun.RecKb_Data, enumRecordKubun.RecKb_Naibu, enumRecordKubun.RecKb_ZenZan}
+                        Select Case serial
+                            Case SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_NAIBU_ID
+                                SetKaijiKingaku(g, y, m, 2, kb, True) : Create_CS_Naibu_Data(y, m, g, tr.dtTbl, kb)
+                            Case SysKaiji.ClassZaimuKaiji.enumCsvSerial.PL_NAIBU_ID
+                                SetKaijiKingaku(g, y, m, 4, kb, True) : Create_PL_Naibu_Data(y, m, g, tr.dtTbl, kb)
+                            Case Else
+                                SetKaijiKingaku(g, y, m, 1, kb, True) : Create_BS_Naibu_Data(y, m, g, tr.dtTbl, kb)
+                        End Select
+                    Next
+            End Select
+        Next
+        Dim main As New SysKaiji.ClassMain(serial, fileName, HoujinNumber, dts)
+        LabelStatus.Text = fileName
+    End Sub
+    ''' <summary>
+    ''' Loads the amounts the builders read: one column per group member (RecKb_Data; for the
+    ''' internal-transaction files each member's 拠点区分間 amount, GCode 99998), one 事業区分間 column
+    ''' (RecKb_Naibu, GCode 99997), or the group's single column with budget or prior-year figures (RecKb_ZenZan).
+    ''' </summary>
+    Private Sub SetKaijiKingaku(ByVal g As stGroup, ByVal y As Integer, ByVal m As Integer, ByVal kamoku As Integer, ByVal kb As Integer, ByVal naibu As Boolean)
+        BaseInfo.repKamoku = kamoku
+        BaseInfo.repDate = y & "/" & m & "/1"
+        PrintType = enumPrintType.PrintType_CS_Data
+        BaseInfo.repBreakDown = (kb <> enumRecordKubun.RecKb_ZenZan)
+        If kb = enumRecordKubun.RecKb_ZenZan Then
+            KeiriInfo = New REP_KEIRI_INFO(1) {}
+            getSisetuInformation(GetKaijiAllGroupData(g.Syubetu), KeiriInfo(1).SisetuKeiri, True)
+            SetYosan(y, m, True, g.Syubetu)
+            Exit Sub
+        ElseIf kb = enumRecordKubun.RecKb_Naibu Then
+            KeiriInfo = New REP_KEIRI_INFO(0) {}
+            KeiriInfo(0).GCode = 99997
+            getSisetuInformation(GetKaijiAllGroupData(g.Syubetu), KeiriInfo(0).SisetuKeiri, True)
+        Else
+            KeiriInfo = New REP_KEIRI_INFO(Math.Max(GetKaijiMGroupRecCnt(g.Syubetu), 1) - 1) {}
+            GetKaijiGroupDetail(g.Syubetu)
+            For i As Integer = 0 To UBound(KeiriInfo)
+                getSisetuInformation(getKaijiGroupData(g.Syubetu, KeiriInfo(i).GCode), KeiriInfo(i).SisetuKeiri, True)
+                If naibu Then KeiriInfo(i).GCode = 99998
+            Next
+        End If
+        BaseInfo.repCols = KeiriInfo.Length
+        SetUtiwakeKingaku(y, m, 0, 0, True, g.Syubetu)
     End Sub
 
     ''' <summary>
@@ -583,7 +696,7 @@ Public Class frmKaijiSave
                         ' i < Money.Length test keeps a short Money array from throwing.
                         rowData = dtTblKessan.NewRow
                         rowData.Item("拠点名称") = Group.Name
-                        rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.enumData
+                        rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.KESSAN_GAKU
                         rowData.Item("勘定科目第二区分") = ColKamokuName(0)
                         rowData.Item("勘定科目第三区分") = ColKamokuName(1)
                         rowData.Item("勘定科目大区分") = ColKamokuName(2)
@@ -611,7 +724,7 @@ Public Class frmKaijiSave
                                 If i < kamoku.Money.Length AndAlso kamoku.Money(i) <> 0 Then
                                     rowData = dtTblKessan.NewRow
                                     rowData.Item("拠点名称") = Group.Name
-                                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.enumData
+                                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.KESSAN_GAKU
                                     rowData.Item("勘定科目第二区分") = ColKamokuName(0)
                                     rowData.Item("勘定科目第三区分") = ColKamokuName(1)
                                     rowData.Item("勘定科目大区分") = ColKamokuName(2)
@@ -709,10 +822,10 @@ Continue_i:
                     '項目行
                     If i < kamoku_G.Money.Length AndAlso kamoku_G.Money(i) <> 0 Then
                         ' Internal rows carry no facility. サービス区分コード is the fixed 99999999, 事業所名称
-                        ' is empty, and レコード区分 is enumNaibu.
+                        ' is empty, and レコード区分 is SERVICE_NAIBU.
                         rowData_G = dtTblNaibu.NewRow
                         rowData_G.Item("拠点名称") = Group.Name
-                        rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.enumNaibu
+                        rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.SERVICE_NAIBU
                         rowData_G.Item("勘定科目第二区分") = ColKamokuName(0)
                         rowData_G.Item("勘定科目第三区分") = ColKamokuName(1)
                         rowData_G.Item("勘定科目大区分") = ColKamokuName(2)
@@ -733,7 +846,7 @@ Continue_i:
                                 If i < kamoku_G.Money.Length AndAlso kamoku_G.Money(i) <> 0 Then
                                     rowData_G = dtTblNaibu.NewRow
                                     rowData_G.Item("拠点名称") = Group.Name
-                                    rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.enumNaibu
+                                    rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.SERVICE_NAIBU
                                     rowData_G.Item("勘定科目第二区分") = ColKamokuName(0)
                                     rowData_G.Item("勘定科目第三区分") = ColKamokuName(1)
                                     rowData_G.Item("勘定科目大区分") = ColKamokuName(2)
@@ -838,7 +951,7 @@ Continue_i_2:
                 If kamoku.ZenZan <> 0 Then
                     rowZenzan = dtTblYosan.NewRow
                     rowZenzan.Item("拠点名称") = Group.Name
-                    rowZenzan.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.Yosan
+                    rowZenzan.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.YOSAN
                     rowZenzan.Item("勘定科目第二区分") = ColKamokuName(0)
                     rowZenzan.Item("勘定科目第三区分") = ColKamokuName(1)
                     rowZenzan.Item("勘定科目大区分") = ColKamokuName(2)
@@ -859,7 +972,7 @@ Continue_i_2:
                             If kamoku.ZenZan <> 0 Then
                                 zenzanRow = dtTblYosan.NewRow
                                 zenzanRow.Item("拠点名称") = Group.Name
-                                zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.Yosan
+                                zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_CS.YOSAN
                                 zenzanRow.Item("勘定科目第二区分") = ColKamokuName(0)
                                 zenzanRow.Item("勘定科目第三区分") = ColKamokuName(1)
                                 zenzanRow.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1084,7 +1197,7 @@ Continue_i:
     End Function
     ''' <summary>
     ''' Same three-pass layout as Create_CS_Data. Per-facility amounts go into dtTblKessan and
-    ''' non-facility entries into dtTblNaibu. A final group pass writes ZenZan as Yosan rows into
+    ''' non-facility entries into dtTblNaibu. A final group pass writes ZenZan as ZENKI_GAKU rows into
     ''' dtTblZennen. KeiriInfo is replaced after the second pass.
     ''' </summary>
     Private Sub Create_PL_Data(ByVal intYear As Integer, ByVal intMonth As Integer, ByVal Group As stGroup, ByVal dtTblKessan As DataTable, ByVal dtTblNaibu As DataTable, ByVal dtTblZennen As DataTable)
@@ -1219,7 +1332,7 @@ Continue_i:
                     If i < kamoku.Money.Length AndAlso kamoku.Money(i) <> 0 Then
                         rowData = dtTblKessan.NewRow
                         rowData.Item("拠点名称") = Group.Name
-                        rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.enumData
+                        rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.KESSAN_GAKU
                         rowData.Item("勘定科目第二区分") = ColKamokuName(0)
                         rowData.Item("勘定科目第三区分") = ColKamokuName(1)
                         rowData.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1243,7 +1356,7 @@ Continue_i:
                                 If i < kamoku.Money.Length AndAlso kamoku.Money(i) <> 0 Then
                                     rowData = dtTblKessan.NewRow
                                     rowData.Item("拠点名称") = Group.Name
-                                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.enumData
+                                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.KESSAN_GAKU
                                     rowData.Item("勘定科目第二区分") = ColKamokuName(0)
                                     rowData.Item("勘定科目第三区分") = ColKamokuName(1)
                                     rowData.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1359,7 +1472,7 @@ Continue_i:
                     If i < kamoku_G.Money.Length AndAlso kamoku_G.Money(i) <> 0 Then
                         rowData_G = dtTblNaibu.NewRow
                         rowData_G.Item("拠点名称") = Group.Name
-                        rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.enumNaibu
+                        rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.SERVICE_NAIBU
                         rowData_G.Item("勘定科目第二区分") = ColKamokuName(0)
                         rowData_G.Item("勘定科目第三区分") = ColKamokuName(1)
                         rowData_G.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1381,7 +1494,7 @@ Continue_i:
                             If i < kamoku_G.Money.Length AndAlso kamoku_G.Money(i) <> 0 Then
                                 rowData_G = dtTblNaibu.NewRow
                                 rowData_G.Item("拠点名称") = Group.Name
-                                rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.enumNaibu
+                                rowData_G.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.SERVICE_NAIBU
                                 rowData_G.Item("勘定科目第二区分") = ColKamokuName(0)
                                 rowData_G.Item("勘定科目第三区分") = ColKamokuName(1)
                                 rowData_G.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1503,7 +1616,7 @@ Continue_i_2:
                 If kamoku.ZenZan <> 0 Then
                     zenzanRow = dtTblZennen.NewRow
                     zenzanRow.Item("拠点名称") = Group.Name
-                    zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.Yosan
+                    zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.ZENKI_GAKU
                     zenzanRow.Item("勘定科目第二区分") = ColKamokuName(0)
                     zenzanRow.Item("勘定科目第三区分") = ColKamokuName(1)
                     zenzanRow.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1525,7 +1638,7 @@ Continue_i_2:
                         If kamoku.ZenZan <> 0 Then
                             zenzanRow = dtTblZennen.NewRow
                             zenzanRow.Item("拠点名称") = Group.Name
-                            zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.Yosan
+                            zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_PL.ZENKI_GAKU
                             zenzanRow.Item("勘定科目第二区分") = ColKamokuName(0)
                             zenzanRow.Item("勘定科目第三区分") = ColKamokuName(1)
                             zenzanRow.Item("勘定科目大区分") = ColKamokuName(2)
@@ -1566,8 +1679,8 @@ Continue_kamokuIdx:
         Return TypeLevel
     End Function
     ''' <summary>
-    ''' A single group-level pass. Each leaf writes its ZanRuikei as a Ruikei row into dtTblKessan
-    ''' and its ZenZan as a Zennen row into dtTblZennen, each only when nonzero. There is no 第二区分
+    ''' A single group-level pass. Each leaf writes its ZanRuikei as a NOW_NENDO row into dtTblKessan
+    ''' and its ZenZan as a ZEN_NENDO row into dtTblZennen, each only when nonzero. There is no 第二区分
     ''' column: slot 0 is written as 第三区分 and slot 4 as 細目.
     ''' </summary>
     Private Sub Create_BS_Data(ByVal Group As stGroup, ByVal dtTblKessan As DataTable, ByVal dtTblZennen As DataTable)
@@ -1649,7 +1762,7 @@ Continue_kamokuIdx:
                 If kamoku.ZanRuikei <> 0 Then
                     rowData = dtTblKessan.NewRow
                     rowData.Item("拠点名称") = Group.Name
-                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.Ruikei
+                    rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.NOW_NENDO
                     rowData.Item("勘定科目第三区分") = ColKamokuName(0)
                     rowData.Item("勘定科目大区分") = ColKamokuName(1)
                     rowData.Item("勘定科目中区分") = ColKamokuName(2)
@@ -1661,7 +1774,7 @@ Continue_kamokuIdx:
                 If kamoku.ZenZan <> 0 Then
                     zenzanRow = dtTblZennen.NewRow
                     zenzanRow.Item("拠点名称") = Group.Name
-                    zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.Zennen
+                    zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.ZEN_NENDO
                     zenzanRow.Item("勘定科目第三区分") = ColKamokuName(0)
                     zenzanRow.Item("勘定科目大区分") = ColKamokuName(1)
                     zenzanRow.Item("勘定科目中区分") = ColKamokuName(2)
@@ -1678,7 +1791,7 @@ Continue_kamokuIdx:
                         If kamoku.ZanRuikei <> 0 Then
                             rowData = dtTblKessan.NewRow
                             rowData.Item("拠点名称") = Group.Name
-                            rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.Ruikei
+                            rowData.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.NOW_NENDO
                             rowData.Item("勘定科目第三区分") = ColKamokuName(0)
                             rowData.Item("勘定科目大区分") = ColKamokuName(1)
                             rowData.Item("勘定科目中区分") = ColKamokuName(2)
@@ -1690,7 +1803,7 @@ Continue_kamokuIdx:
                         If kamoku.ZenZan <> 0 Then
                             zenzanRow = dtTblZennen.NewRow
                             zenzanRow.Item("拠点名称") = Group.Name
-                            zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.Zennen
+                            zenzanRow.Item("レコード区分") = SysKaiji.ClassZaimuKaiji.enumDataKubunKeisan_BS.ZEN_NENDO
                             zenzanRow.Item("勘定科目第三区分") = ColKamokuName(0)
                             zenzanRow.Item("勘定科目大区分") = ColKamokuName(1)
                             zenzanRow.Item("勘定科目中区分") = ColKamokuName(2)
