@@ -23,8 +23,8 @@ Public Class Part005Tests
         Sqlite(mdb, "INSERT INTO M_施設経理区分 (Code, 区分名, 経理区分, テーブル追加済み) VALUES (2, '第二', 1, 0);" & _
                     "INSERT INTO M_科目 (ID, 固定コード, 科目名, 経理区分, 事業区分, 集計先コード) VALUES (100, 10132, 'A銀行', 1, 1, 10131);" & _
                     "UPDATE M_科目金額 SET 期首残高 = 12345, 予算額1 = 500 WHERE 固定コード = 10111 AND 事業区分 = 1;")
-        Dim appPath As String = GetSetting("netZaimu", "Files", "App_Path", "")
-        SaveSetting("netZaimu", "Files", "App_Path", work)
+        Dim appPath As String = GetSetting("netZaimu", "FILES", "APP_PATH", "")
+        SaveSetting("netZaimu", "FILES", "APP_PATH", work)
         Try
             Using f As New proReNew_Kamoku.Form1
                 f.Show()
@@ -42,7 +42,7 @@ Public Class Part005Tests
                 t.Stop()
             End Using
         Finally
-            If appPath = "" Then DeleteSetting("netZaimu", "Files", "App_Path") Else SaveSetting("netZaimu", "Files", "App_Path", appPath)
+            If appPath = "" Then DeleteSetting("netZaimu", "FILES", "APP_PATH") Else SaveSetting("netZaimu", "FILES", "APP_PATH", appPath)
         End Try
 
         Dim csv As Integer = IO.File.ReadAllLines(IO.Path.Combine(work, "KamokuData.txt")).Length - 1

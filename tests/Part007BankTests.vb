@@ -135,7 +135,7 @@ Public Class Part007BankTests
                      IO.Directory.GetFiles(work, "Z*.csv").Select(Function(p) IO.Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
         Assert.StartsWith("1,見本会 本部,1,本部,,本部,1,", IO.File.ReadAllText(IO.Path.Combine(work, "Zi001.csv"), Text.Encoding.GetEncoding("Shift_Jis")))
         ' 月次残高: the closed month's balances, with 当月残 = 前月残 + (借方 - 貸方) × 処理区分, ahead of the computed rows.
-        Dim zm As String() = IO.File.ReadAllLines(IO.Path.Combine(work, "Zm001.csv"))
+        Dim zm As String() = IO.File.ReadAllLines(IO.Path.Combine(work, "Zm001.csv"), Text.Encoding.GetEncoding("Shift_Jis"))
         Assert.StartsWith("""固定コード"",""事業区分"",""前月残""", zm(0))
         Assert.Contains("90201,1,0,0,55000,55000,2026,4,0,0,0,0,55000,55000,55000,55000", zm)
         Assert.Contains("620100,1,0,165000,0,165000,2026,4,0,0,0,0,165000,165000,165000,165000", zm)

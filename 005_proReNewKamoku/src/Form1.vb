@@ -767,7 +767,7 @@ Partial Friend Class Form1
             End Try
 
             'ZaimuApp格納パスの取得
-            ZaimuAppPath = GetSetting("netZaimu", "Files", "App_Path", "C:\Program Files\netZaimu")
+            ZaimuAppPath = GetSetting("netZaimu", "FILES", "APP_PATH", "C:\Program Files\netZaimu")
 
             Try
                 Label1.Text = "科目の初期化中..."

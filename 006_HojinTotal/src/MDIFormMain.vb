@@ -147,7 +147,7 @@ Friend Class MDIFormMain
             MDIChildShow(frm, Me)
         End If
         For n = 0 To ButtonsMenu.Count - 1
-            ButtonsMenu(n).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            ButtonsMenu(n).BackColor = System.Drawing.SystemColors.Control
         Next
         ' OLE colors are stored in BGR order, so &HFFD9D9 means red D9, green D9, blue FF. It
         ' marks the selected button; every other button was reset to the system button face above.

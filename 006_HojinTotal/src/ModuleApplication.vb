@@ -99,7 +99,7 @@ Module ModuleApplication
         ' Buttons 0 to 3 are reset to the system button face colour, so ButtonsMenu must hold at
         ' least four buttons.
         For i As Integer = 0 To 3
-            MDIFormMain.ButtonsMenu(i).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            MDIFormMain.ButtonsMenu(i).BackColor = System.Drawing.SystemColors.Control
         Next
     End Sub
 

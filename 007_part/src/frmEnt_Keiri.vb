@@ -215,7 +215,7 @@ Friend Class frmEnt_Keiri
         End If
 
         txtStartYear.Enabled = True
-        txtStartYear.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+        txtStartYear.BackColor = System.Drawing.SystemColors.Window
         If OperateYear < 1 Then
             curYear = Today.Year
         Else
@@ -716,7 +716,7 @@ Friend Class frmEnt_Keiri
                 Call TextMask(True)
                 comAddNew.Enabled = False
                 cmbKeiriType.Enabled = False
-                cmbKeiriType.BackColor = ColorTranslator.FromOle(&H8000000F)
+                cmbKeiriType.BackColor = SystemColors.Control
                 If UserType = CShort(enumUserType.TeisiUser) Then
                     Call ViewStartText(True)
                 Else
@@ -1022,10 +1022,10 @@ Friend Class frmEnt_Keiri
     Private Sub TextMask(ByRef Value As Boolean)
         If Value = True Then
             txtKeiriName.Enabled = True
-            txtKeiriName.BackColor = ColorTranslator.FromOle(&H80000005)
+            txtKeiriName.BackColor = SystemColors.Window
             txtTitleName.Enabled = True
-            txtTitleName.BackColor = ColorTranslator.FromOle(&H80000005)
-            cmbKeiriType.BackColor = ColorTranslator.FromOle(&H8000000F)
+            txtTitleName.BackColor = SystemColors.Window
+            cmbKeiriType.BackColor = SystemColors.Control
             comDelete.Enabled = True
             comEntery.Enabled = True
             comCancel.Enabled = True
@@ -1033,10 +1033,10 @@ Friend Class frmEnt_Keiri
             rbUsed.Enabled = True
         Else
             txtKeiriName.Enabled = False
-            txtKeiriName.BackColor = ColorTranslator.FromOle(&H8000000F)
+            txtKeiriName.BackColor = SystemColors.Control
             txtTitleName.Enabled = False
-            txtTitleName.BackColor = ColorTranslator.FromOle(&H8000000F)
-            cmbKeiriType.BackColor = ColorTranslator.FromOle(&H8000000F)
+            txtTitleName.BackColor = SystemColors.Control
+            cmbKeiriType.BackColor = SystemColors.Control
             comDelete.Enabled = False
             comEntery.Enabled = False
             comCancel.Enabled = False
@@ -1051,11 +1051,11 @@ Friend Class frmEnt_Keiri
         lblMonth.Enabled = Value
 
         If Value Then
-            txtStartYear.BackColor = ColorTranslator.FromOle(&H80000005)
-            txtStartMonth.BackColor = ColorTranslator.FromOle(&H80000005)
+            txtStartYear.BackColor = SystemColors.Window
+            txtStartMonth.BackColor = SystemColors.Window
         Else
-            txtStartYear.BackColor = ColorTranslator.FromOle(&H8000000F)
-            txtStartMonth.BackColor = ColorTranslator.FromOle(&H8000000F)
+            txtStartYear.BackColor = SystemColors.Control
+            txtStartMonth.BackColor = SystemColors.Control
         End If
     End Sub
 
@@ -2043,9 +2043,9 @@ Friend Class frmEnt_Keiri
 
         ' Each cell's colour follows the grid's enabled state, so a disabled grid looks inactive.
         If grd.Enabled Then
-            e.CellStyle.BackColor = ColorTranslator.FromOle(&H80000005)
+            e.CellStyle.BackColor = SystemColors.Window
         Else
-            e.CellStyle.BackColor = ColorTranslator.FromOle(&H8000000F)
+            e.CellStyle.BackColor = SystemColors.Control
         End If
     End Sub
 

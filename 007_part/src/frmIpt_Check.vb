@@ -206,52 +206,52 @@ Friend Class frmIpt_Check
 		
 		' &H80000005 and &H80000012 are the system window and button-text colours. Every total is
 		' reset to 0 so that red highlighting from an earlier run does not remain.
-		lblCheck1.Item(0).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(0).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(0).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(0).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(0).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(1).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(1).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(1).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(1).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(1).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(2).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(2).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(2).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(2).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(2).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(3).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(3).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(3).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(3).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(3).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(4).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(4).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(4).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(4).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(4).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(5).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(5).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(5).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(5).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(5).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(6).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(6).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(6).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(6).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(6).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck1.Item(7).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck1.Item(7).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck1.Item(7).BackColor = System.Drawing.SystemColors.Window
+		lblCheck1.Item(7).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck1.Item(7).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck2.Item(0).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck2.Item(0).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck2.Item(0).BackColor = System.Drawing.SystemColors.Window
+		lblCheck2.Item(0).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck2.Item(0).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck2.Item(1).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck2.Item(1).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck2.Item(1).BackColor = System.Drawing.SystemColors.Window
+		lblCheck2.Item(1).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck2.Item(1).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck3.Item(0).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck3.Item(0).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck3.Item(0).BackColor = System.Drawing.SystemColors.Window
+		lblCheck3.Item(0).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck3.Item(0).Text = VB6.Format(0, "#,##0")
 		
-		lblCheck3.Item(1).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		lblCheck3.Item(1).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+		lblCheck3.Item(1).BackColor = System.Drawing.SystemColors.Window
+		lblCheck3.Item(1).ForeColor = System.Drawing.SystemColors.ControlText
 		lblCheck3.Item(1).Text = VB6.Format(0, "#,##0")
 		
 	End Sub
@@ -871,9 +871,9 @@ Friend Class frmIpt_Check
             If CDec(lblCheck3.Item(0).Text) <> CDec(lblCheck3.Item(1).Text) Then
                 '*    ====================
                 lblCheck3.Item(0).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck3.Item(0).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck3.Item(0).ForeColor = System.Drawing.SystemColors.Window
                 lblCheck3.Item(1).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck3.Item(1).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck3.Item(1).ForeColor = System.Drawing.SystemColors.Window
 
                 Check = True
                 ' ********************************
@@ -887,9 +887,9 @@ Friend Class frmIpt_Check
             If CDec(lblCheck1.Item(2).Text) <> CDec(lblCheck1.Item(3).Text) Then
                 '    ====================
                 lblCheck1.Item(2).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck1.Item(2).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck1.Item(2).ForeColor = System.Drawing.SystemColors.Window
                 lblCheck1.Item(3).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck1.Item(3).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck1.Item(3).ForeColor = System.Drawing.SystemColors.Window
 
                 Check = True
                 ' ********************************
@@ -903,9 +903,9 @@ Friend Class frmIpt_Check
             If CDec(lblCheck2.Item(0).Text) <> CDec(lblCheck2.Item(1).Text) Then
                 '    ====================
                 lblCheck2.Item(0).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck2.Item(0).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck2.Item(0).ForeColor = System.Drawing.SystemColors.Window
                 lblCheck2.Item(1).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                lblCheck2.Item(1).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                lblCheck2.Item(1).ForeColor = System.Drawing.SystemColors.Window
 
                 Check = True
                 ' ********************************

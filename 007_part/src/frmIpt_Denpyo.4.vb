@@ -246,7 +246,7 @@ Partial Friend Class frmIpt_Denpyo
             ' FromOle reads values as BGR, so &HFF& is red here and &HFF0000 below is blue. Values
             ' with the high bit set are system colours.
             lblMsgBord.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF&)
-            lblMsgBord.ForeColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            lblMsgBord.ForeColor = System.Drawing.SystemColors.HighlightText
 
             framDenpyou.Enabled = True
 
@@ -266,7 +266,7 @@ Partial Friend Class frmIpt_Denpyo
 
             lblMsgBord.Text = "編　　集"
             lblMsgBord.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF0000)
-            lblMsgBord.ForeColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            lblMsgBord.ForeColor = System.Drawing.SystemColors.HighlightText
 
             framDenpyou.Enabled = True
 
@@ -284,7 +284,7 @@ Partial Friend Class frmIpt_Denpyo
 
             lblMsgBord.Text = "決裁済伝票"
             lblMsgBord.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFF&)
-            lblMsgBord.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000007)
+            lblMsgBord.ForeColor = System.Drawing.SystemColors.MenuText
 
             If UseAccount = False Then
                 comEntry.Enabled = True

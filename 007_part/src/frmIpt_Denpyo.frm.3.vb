@@ -370,14 +370,14 @@ Partial Friend Class frmIpt_Denpyo
                 DenpyoMeisai(I).labelNumber.BackColor = System.Drawing.Color.Transparent
                 ' These are OLE system-colour values, resolved from the current Windows colour
                 ' scheme.
-                DenpyoMeisai(I).labelNumber.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+                DenpyoMeisai(I).labelNumber.ForeColor = System.Drawing.SystemColors.ControlText
                 VScroll1.Enabled = True
             End If
         Next I
 
         If DenpyoMeisai(Index).labelNumber.BackColor = System.Drawing.Color.Transparent Then
             DenpyoMeisai(Index).labelNumber.BackColor = System.Drawing.Color.DarkBlue
-            DenpyoMeisai(Index).labelNumber.ForeColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            DenpyoMeisai(Index).labelNumber.ForeColor = System.Drawing.SystemColors.HighlightText
 
 
             LastInputIndex = Index
@@ -385,7 +385,7 @@ Partial Friend Class frmIpt_Denpyo
             comRowIns.Enabled = True
         Else
             DenpyoMeisai(Index).labelNumber.BackColor = System.Drawing.Color.Transparent
-            DenpyoMeisai(Index).labelNumber.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+            DenpyoMeisai(Index).labelNumber.ForeColor = System.Drawing.SystemColors.ControlText
             comRowDel.Enabled = False
             comRowIns.Enabled = False
         End If

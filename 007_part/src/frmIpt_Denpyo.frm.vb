@@ -498,7 +498,7 @@ Partial Friend Class frmIpt_Denpyo
             For i = 0 To DenpyoMeisai.Length - 1
                 DenpyoMeisai(i).labelNumber.BackColor = System.Drawing.Color.Transparent
 
-                DenpyoMeisai(i).labelNumber.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
+                DenpyoMeisai(i).labelNumber.ForeColor = System.Drawing.SystemColors.ControlText
             Next
         Finally
             framDenpyou.ResumeLayout()

@@ -341,11 +341,11 @@ Partial Friend Class frmIpt_Kamoku_Search2
 		Dim eventSender As System.Windows.Forms.RadioButton = sender
 		Me.SuspendLayout()
 		Try
-			_optTaisyaku_0.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optTaisyaku_1.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optTaisyaku_2.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optTaisyaku_3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optTaisyaku_4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			_optTaisyaku_0.BackColor = System.Drawing.SystemColors.Control
+			_optTaisyaku_1.BackColor = System.Drawing.SystemColors.Control
+			_optTaisyaku_2.BackColor = System.Drawing.SystemColors.Control
+			_optTaisyaku_3.BackColor = System.Drawing.SystemColors.Control
+			_optTaisyaku_4.BackColor = System.Drawing.SystemColors.Control
 			If eventSender.Checked Then
 				eventSender.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
 				KamokuType = enumKamokuType.KAMOKU_TAISYAKU '貸借対照表科目
@@ -381,12 +381,12 @@ Partial Friend Class frmIpt_Kamoku_Search2
 		Dim eventSender As System.Windows.Forms.RadioButton = sender
 		Me.SuspendLayout()
 		Try
-			_optSyuusi_0.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optSyuusi_1.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optSyuusi_2.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optSyuusi_3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optSyuusi_4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optSyuusi_5.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			_optSyuusi_0.BackColor = System.Drawing.SystemColors.Control
+			_optSyuusi_1.BackColor = System.Drawing.SystemColors.Control
+			_optSyuusi_2.BackColor = System.Drawing.SystemColors.Control
+			_optSyuusi_3.BackColor = System.Drawing.SystemColors.Control
+			_optSyuusi_4.BackColor = System.Drawing.SystemColors.Control
+			_optSyuusi_5.BackColor = System.Drawing.SystemColors.Control
 			If eventSender.Checked Then
 				eventSender.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
 				KamokuType = enumKamokuType.KAMOKU_SYUUSI
@@ -437,13 +437,13 @@ Partial Friend Class frmIpt_Kamoku_Search2
 		Dim eventSender As System.Windows.Forms.RadioButton = sender
 		Me.SuspendLayout()
 		Try
-			_optJigyou_0.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_1.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_2.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_4.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_5.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-			_optJigyou_6.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			_optJigyou_0.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_1.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_2.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_3.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_4.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_5.BackColor = System.Drawing.SystemColors.Control
+			_optJigyou_6.BackColor = System.Drawing.SystemColors.Control
 			If eventSender.Checked Then
 				eventSender.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
 				KamokuType = enumKamokuType.KAMOKU_JIGYOU

@@ -401,7 +401,7 @@ Friend Class frmIpt_Shiwake_View
         Text = Text & " - " & GetKeiriName()
 
         ' This overrides the designer's Beige background.
-        PanelTop.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+        PanelTop.BackColor = System.Drawing.SystemColors.Control
         ' Setting Checked raises CheckedChanged, which already loads the grid. The call below
         ' rebuilds it again from empty.
         _optKana_0.Checked = True

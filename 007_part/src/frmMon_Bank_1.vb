@@ -872,7 +872,7 @@ Friend Class frmMon_Bank_1
 			cmbKeiriType.Enabled = True
 			' The combo gets the window background when enabled and the control background when
 			' disabled.
-			cmbKeiriType.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+			cmbKeiriType.BackColor = System.Drawing.SystemColors.Window
 
 			If FormLoadNow = False Then
 				Call ViewFurikomiList()
@@ -884,7 +884,7 @@ Friend Class frmMon_Bank_1
 	Private Sub OptionAllKeiri_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionAllKeiri.CheckedChanged
 		If OptionAllKeiri.Checked = True Then
 			cmbKeiriType.Enabled = False
-			cmbKeiriType.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			cmbKeiriType.BackColor = System.Drawing.SystemColors.Control
 
 			If FormLoadNow = False Then
 				Call ViewFurikomiList()

@@ -247,6 +247,11 @@ Partial Friend Class frmMon_BuildData
 				Exit Sub
 			End If
 
+			' The files BuildCSV writes through FileOpen come out in the runtime's encoding (UTF-8 under Mono);
+			' 006's データ取込 reads them as Shift_JIS, as Zi above.
+			For i As Integer = enumCsvFile.SISETU + 1 To Name.Length - 1
+				If System.IO.File.Exists(Folder & Name(i)) Then System.IO.File.WriteAllText(Folder & Name(i), System.IO.File.ReadAllText(Folder & Name(i), System.Text.Encoding.UTF8), System.Text.Encoding.GetEncoding("Shift_Jis"))
+			Next
 			BuildStep(_lblDisp_5)
 			ProgressBar1.Value = ProgressBar1.Maximum
 			MsgBox("法人集計データを作成しました。", MsgBoxStyle.Information, Me.Text)

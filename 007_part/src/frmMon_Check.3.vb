@@ -225,27 +225,27 @@ Partial Friend Class frmMon_Check
             If CDec(labelCheck3_0.Text) <> CDec(labelCheck3_1.Text) Then   '行[エラー：3] B/Sの貸方
                 ' FromOle reads colours in BGR order, so &HFF is red.
                 labelCheck3_0.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck3_0.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck3_0.ForeColor = System.Drawing.SystemColors.Window
                 labelCheck3_1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck3_1.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck3_1.ForeColor = System.Drawing.SystemColors.Window
                 DispList(1)             '印刷リスト値の範囲指定
             End If
 
 
             If CDec(labelCheck1_2.Text) <> CDec(labelCheck1_3.Text) Then  '行[エラー：1]　B/S　と　C/Sの対比表
                 labelCheck1_2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck1_2.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck1_2.ForeColor = System.Drawing.SystemColors.Window
                 labelCheck1_3.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck1_3.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck1_3.ForeColor = System.Drawing.SystemColors.Window
 
                 DispList(2)             '印刷リスト値の範囲指定
             End If
 
             If CDec(labelCheck2_0.Text) <> CDec(labelCheck2_1.Text) Then  '行[エラー：2]　B/S　と　P/Lの対比表
                 labelCheck2_0.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck2_0.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck2_0.ForeColor = System.Drawing.SystemColors.Window
                 labelCheck2_1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                labelCheck2_1.ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                labelCheck2_1.ForeColor = System.Drawing.SystemColors.Window
 
                 DispList(3)             '印刷リスト値の範囲指定
             End If

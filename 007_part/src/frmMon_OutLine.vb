@@ -354,11 +354,11 @@ Friend Class frmMon_OutLine
 			Select Case optOutLineType.GetIndex(eventSender)
 				Case 0
 					txtOutLine.Enabled = True
-					txtOutLine.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+					txtOutLine.BackColor = System.Drawing.SystemColors.Window
 					comOutLineSearch.Enabled = True
 				Case 1
 					txtOutLine.Enabled = False
-					txtOutLine.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+					txtOutLine.BackColor = System.Drawing.SystemColors.Control
 					comOutLineSearch.Enabled = False
 			End Select
 			' FormLoadNow keeps focus from moving while the form is loading.
