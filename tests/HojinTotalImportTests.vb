@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 006 データ取込 (ModuleDataInput) on a hojin.mdb made from 006's shipped schema, reading Z*.CSV files laid out as
 ' 007's BuildCSV writes them (Shift_JIS; ZI without a header, ZM with a header row and 16 columns).
 Public Class HojinTotalImportTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 006 財務開示データ出力 (frmKaijiSave → SysKaiji.ClassMain) on two facilities imported by ModuleDataInput (as in
 ' HojinTotalReportTests), with one 開示拠点 group over both and one 内部取引 group; the written file is read back.
 Public Class HojinTotalKaijiTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 006 帳票出力 (frmRptReady 印刷) on two facilities imported by ModuleDataInput from Z*.CSV files laid out as 007
 ' writes them; the account master (ZK) is 007's shipped one. Each test prints one renderer family through the
 ' form and reads the cells it wrote from the preview (the VBReport7 stand-in saves them as "name<TAB>value").

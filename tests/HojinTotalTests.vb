@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 006 法人集計 on a hojin.mdb made from its shipped data folder (006_HojinTotal/data) the way Data.targets makes it.
 Public Class HojinTotalTests
 

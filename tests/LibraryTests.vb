@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' Tests through the libraries' own code as the programs call them.
 Public Class LibraryTests
 

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 005 科目生成: runs through Form1's own 実行 button on a copy of 007's shipped database.
 Public Class Part005Tests
 

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 月次: 銀行振込 (frmMon_Bank_1 → frmMon_Bank_4), 月次更新 (frmMon) and 法人集計データ作成 (frmMon_BuildData) on the
 ' shipped data with the April payables of two payees, as voucher posting leaves them: 東京商事 33,000 + 22,000 and
 ' 大阪工業 110,000, each with a bank account (M_振込先) at a branch of the shipped 銀行マスタ.

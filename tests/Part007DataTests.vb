@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007's shipped data folder (007_part/data): the main file made from its schema the way Data.targets makes it,
 ' then brought up to date by 007's own ModuleDatabase.DB_Update.
 Public Class Part007DataTests

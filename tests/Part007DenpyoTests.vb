@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 伝票入力 / 伝票修正 (frmIpt_Denpyo): vouchers typed into the form and saved through its own handlers,
 ' on a data folder made from 007_part/data.
 Public Class Part007DenpyoTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 各種登録: opening balances (frmEnt_Zandaka), budgets (frmEnt_Yosan) and payable accounts (frmEnt_MibaraiYokin) entered through the forms'
 ' own handlers, on a data folder made from 007_part/data.
 Public Class Part007EntryTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 決裁処理 (frmIpt_Judgment) and 元帳転記 (frmIpt_MotocyouPosting), on a data folder made from 007_part/data
 ' with vouchers of 2026/4/10 written as 伝票入力 writes them.
 Public Class Part007JudgmentTests

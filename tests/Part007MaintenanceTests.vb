@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 保守: バックアップ / リストア (frmSysBackup) and 再計算 (frmSys_ReCalculation), on a data folder made from
 ' 007_part/data (Zaimu.INI, DB_KAIKEI.MDB, 銀行マスタ.mdb); the message boxes are answered Yes / OK.
 Public Class Part007MaintenanceTests

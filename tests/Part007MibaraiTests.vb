@@ -1,6 +1,3 @@
-Imports Xunit
-Imports System.Reflection
-
 ' 007 未払一括 (batch payables) and 元帳印刷 (ledger print), on a data folder made from 007_part/data with two
 ' payable vendors under 未払金, as 未払・預金科目登録 saves them.
 Public Class Part007MibaraiTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 月次 prints: two April vouchers (現金 55,000 / 居宅介護料収入; 消耗器具備品費支出 11,000 / その他の未払金 with an internal
 ' 現金 / 普通預金 5,000) posted by 007's own 再計算 (ModuleReCalculation), then each print button; the report is read from frmPreview's pages.
 Public Class Part007MonthlyTests

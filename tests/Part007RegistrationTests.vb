@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 各種登録: a service category (frmEnt_Keiri) and a payee (frmEnt_Bank) saved and read back through the
 ' forms' own handlers, on a data folder made from 007_part/data.
 Public Class Part007RegistrationTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' 007 社福財務: Zaimu.INI through the program's GetiniFile/PutiniFile, the login's password check, and the start to the menu.
 Public Class Part007Tests
 

@@ -1,6 +1,3 @@
-Imports Xunit
-Imports ZDBL
-
 ' 001 ZDBL's helpers on a database made here with Jet SQL through the ADODB stand-in.
 Public Class ZDBLTests
 

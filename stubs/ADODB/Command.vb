@@ -1,6 +1,5 @@
 ' Stands in for ADODB.Command, Parameter and Parameters (over SQLite). Jet binds parameters by position:
 ' the n-th distinct @name or the n-th ? takes the n-th value.
-Imports System.Text.RegularExpressions
 
 Namespace ADODB
 

@@ -1,7 +1,5 @@
 ' Stands in for ADODB.Connection (Jet 4.0 on .mdb files, Jet Text and the ODBC Text driver) over SQLite:
 ' the file named by Data Source is an SQLite file; a text-file folder is read into an in-memory database.
-Imports System.IO
-Imports Mono.Data.Sqlite
 
 Namespace ADODB
 

@@ -1,8 +1,5 @@
 ' Part of the stand-in for ADODB over SQLite: the Jet functions SQL calls (IsNull, IsDate, Int, Year, Month,
 ' Format, Switch) and Jet's LIKE (% _ and [a-z] classes, no regard to case), registered in SQLite.
-Imports System.Globalization
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Namespace ADODB
 

@@ -1,10 +1,6 @@
 ' Part of the stand-in for ADODB over SQLite: turns the Jet SQL the code sends into SQLite SQL, maps values
 ' between Jet's types and what SQLite stores (True is -1, dates are 'yyyy-MM-dd HH:mm:ss' text), and reads
 ' ADO filter criteria.
-Imports System.Globalization
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Namespace ADODB
 

@@ -1,6 +1,5 @@
 ' Stands in for ADODB.Recordset (Jet 4.0) over SQLite: the rows of a query are held in memory (a client
 ' cursor); edits, new rows and deletes are written at once to the table the SELECT reads, by its rowid.
-Imports Mono.Data.Sqlite
 
 Namespace ADODB
 
