@@ -6,7 +6,7 @@ Imports AdvanceSoftware.VBReport7
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Imaging
 
-Public Class frmPreview
+Partial Public Class frmPreview
 
     Private _documentTitle As String = ""
     Private _enabeSave As Boolean = True

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Controls, layout and the page setup dialog are declared in this class's designer partial.
 ''' </summary>
-Public Class frmPrinterSetting
+Partial Public Class frmPrinterSetting
 
 End Class

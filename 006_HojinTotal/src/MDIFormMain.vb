@@ -7,7 +7,7 @@ Imports VB = Microsoft.VisualBasic
 Imports VBRUN = Microsoft.VisualBasic.Compatibility.VB6
 
 
-Friend Class MDIFormMain
+Partial Friend Class MDIFormMain
 	Inherits System.Windows.Forms.Form
 
 	''' <summary>

@@ -1,7 +1,7 @@
 Imports ADODB
 Imports System.Text
 
-Friend Class frmData_Input
+Partial Friend Class frmData_Input
 	Inherits System.Windows.Forms.Form
 
 	Private FormLoadNow As Boolean		'ロード中F

@@ -1,6 +1,6 @@
 Imports System.Text
 
-Public Class frmKaijiSave
+Partial Public Class frmKaijiSave
     ''' <summary>
     ''' One checked grid row: Syubetu from the hidden 種類 column, plus the group name.
     ''' </summary>

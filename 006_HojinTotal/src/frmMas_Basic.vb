@@ -5,7 +5,7 @@ Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports ADODB
 Imports System.Text
-Friend Class frmMas_Basic
+Partial Friend Class frmMas_Basic
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' True once any address, name or start-date text box fires TextChanged. The corporate number

@@ -1,5 +1,5 @@
 Imports ADODB
-Public Class frmMas_GroupSyurouEdit
+Partial Public Class frmMas_GroupSyurouEdit
 
     ''' <summary>
     ''' Index of the row whose leave was cancelled for having only one name; -1 means none.

@@ -1,4 +1,4 @@
-Public Class frmMessage
+Partial Public Class frmMessage
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel

@@ -1,4 +1,4 @@
-Public Class frmProgress
+Partial Public Class frmProgress
     ''' <summary>
     ''' Only the cancel button sets this; the caller has to poll it and stop its own work.
     ''' </summary>

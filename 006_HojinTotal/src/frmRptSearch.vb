@@ -1,4 +1,4 @@
-Public Class frmRptSearch
+Partial Public Class frmRptSearch
 
     ''' <summary>選択コード</summary>
     Private _groupCode As Integer

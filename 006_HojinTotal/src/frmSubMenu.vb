@@ -1,4 +1,4 @@
-Friend Class frmSubMenu
+Partial Friend Class frmSubMenu
 	Inherits System.Windows.Forms.Form
 
     Private Shared SubChildForm As Form

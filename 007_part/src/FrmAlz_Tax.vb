@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.Compatibility
 ''' Prints the simplified-taxation revenue classification for one month, grouped by account or by
 ''' service category, with group subtotals and a facility total.
 ''' </summary>
-Public Class FrmAlz_Tax
+Partial Public Class FrmAlz_Tax
     ''' <summary>
     ''' 簡易課税印刷種別
     ''' </summary>

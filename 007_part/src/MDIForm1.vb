@@ -5,7 +5,7 @@ Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports System.Runtime.InteropServices
 
-Friend Class MDIForm1
+Partial Friend Class MDIForm1
     Inherits System.Windows.Forms.Form
 
     Private IsInitialize As Boolean = False

@@ -3,7 +3,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports AdvanceSoftware.VBReport7
 
-Friend Class frmAlz_Yosan
+Partial Friend Class frmAlz_Yosan
 	Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -3,7 +3,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports ADODB
 
-Friend Class frmDeleteData
+Partial Friend Class frmDeleteData
 	Inherits System.Windows.Forms.Form
 
     Private Sub comClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comClose.Click

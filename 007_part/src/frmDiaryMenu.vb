@@ -5,7 +5,7 @@ Imports AdvanceSoftware.VBReport7.Xls
 Imports System.IO
 Imports System.Text
 
-Friend Class frmDiaryMenu
+Partial Friend Class frmDiaryMenu
     Inherits System.Windows.Forms.Form
 
     Private Structure stKingaku

@@ -1,4 +1,4 @@
-Public Class frmEnt_BankSub2
+Partial Public Class frmEnt_BankSub2
 
     ''' <summary>
     ''' Prints code 1 for kanji payee names, 2 for kana; with neither checked, the dialog stays

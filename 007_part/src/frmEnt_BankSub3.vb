@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Friend Class frmEnt_BankSub3
+Partial Friend Class frmEnt_BankSub3
 	Inherits System.Windows.Forms.Form
 	Private ND As System.Windows.Forms.TreeNode
 	Private NodeText As String

@@ -5,7 +5,7 @@ Imports System.Text
 
 #End Region
 
-Public Class frmEnt_Bank_Name
+Partial Public Class frmEnt_Bank_Name
 
 #Region "メンバー定数宣言"
 

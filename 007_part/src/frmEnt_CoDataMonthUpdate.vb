@@ -1,7 +1,7 @@
 Imports ADODB
 Imports System.Text
 
-Public Class frmEnt_CoDataMonthUpdate
+Partial Public Class frmEnt_CoDataMonthUpdate
 
     ''' <summary>
     ''' Order matches the grid columns: 0 code, 1 name, 2 checkbox, 3 hidden baseline.

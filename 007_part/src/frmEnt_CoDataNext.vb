@@ -1,4 +1,4 @@
-Public Class frmEnt_CoDataNext
+Partial Public Class frmEnt_CoDataNext
     Private Sub frmEnt_CoDataNext_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Centres over Owner, which must be set before showing; e.g. owner width 800, form 290
         ' gives X offset 255.

@@ -7,7 +7,7 @@ Imports ADODB
 ''' Summary-name maintenance dialog. Each action refreshes the grid through DispGrid_0 or
 ''' DispGrid_1, depending on FormMode.
 ''' </summary>
-Friend Class frmEnt_GroupName
+Partial Friend Class frmEnt_GroupName
     Inherits System.Windows.Forms.Form
 
 	'================================================================================

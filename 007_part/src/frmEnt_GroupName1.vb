@@ -2,7 +2,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Imports ADODB
 Imports System.Text
 
-Friend Class frmEnt_GroupName1
+Partial Friend Class frmEnt_GroupName1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -5,7 +5,7 @@ Imports ZUTL
 Imports ZDBL
 Imports System.Text
 
-Friend Class frmEnt_Keiri
+Partial Friend Class frmEnt_Keiri
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' True after a double-click has loaded an existing row. False in add mode, where the

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.IO
 
 
-Friend Class frmGetData
+Partial Friend Class frmGetData
 	Inherits System.Windows.Forms.Form
 	' The choice is kept in ModuleZaimu.GetDataPath, which Main and frmLogIn read.
 	Public Property GetDataPath As String

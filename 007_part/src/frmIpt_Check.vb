@@ -9,7 +9,7 @@ Imports ADODB
 ''' Checks approved vouchers that are not yet posted. It totals the balance sheet, fund-flow and
 ''' activity figures, marks each unequal pair red and lists messages in lblList.
 ''' </summary>
-Friend Class frmIpt_Check
+Partial Friend Class frmIpt_Check
     Inherits System.Windows.Forms.Form
 	
 	''' <summary>

@@ -1,4 +1,4 @@
-Public Class frmIpt_CreateMibaraiIkkatu
+Partial Public Class frmIpt_CreateMibaraiIkkatu
     Private Const MESSAGE_CAUTION As String = "実行後は追加・編集はできません。"
 
     '---------------------------------------------------------------------------

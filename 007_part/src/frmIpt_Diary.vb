@@ -4,7 +4,7 @@ Option Explicit On
 ''' Screen that lists and prints approved journal vouchers that are not yet finalised, for the
 ''' current BusinessType only.
 ''' </summary>
-Friend Class frmIpt_Diary
+Partial Friend Class frmIpt_Diary
 
     '仕訳日記帳の表示／印刷
 

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Friend Class frmIpt_JudgmentPrint
+Partial Friend Class frmIpt_JudgmentPrint
     Inherits System.Windows.Forms.Form
     '伝票データセット
     Private SQL_k As String

@@ -1,4 +1,4 @@
-Friend Class frmIpt_MibaraiIkkatuComCopy
+Partial Friend Class frmIpt_MibaraiIkkatuComCopy
     Private _cmbOwner As ComboBox = Nothing
     Public Property HasInputGdvData As Boolean
 

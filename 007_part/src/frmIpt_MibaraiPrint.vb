@@ -2,7 +2,7 @@
 ''' Dialog that hands each print button to MibaraiPrint and shows its progress in the bottom label
 ''' and bar.
 ''' </summary>
-Public Class frmIpt_MibaraiPrint
+Partial Public Class frmIpt_MibaraiPrint
     Private _mibPrintClass As 社福財務.MibaraiPrint
 
     Private Sub frmIpt_MibaraiPrint_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -7,7 +7,7 @@ Imports System
 Imports System.Text
 Imports ADODB
 
-Public Class frmIpt_MotochouKamoku
+Partial Public Class frmIpt_MotochouKamoku
 
     ''' <summary>
     ''' These values are stored in COL_IN_OUT and read back by CellFormatting as integers, so they

@@ -1,4 +1,4 @@
-Public Class frmIpt_MotocyouSelect
+Partial Public Class frmIpt_MotocyouSelect
 
     Public SelectKamokuType As enumKamokuSelect
 

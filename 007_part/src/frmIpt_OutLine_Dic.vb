@@ -3,7 +3,7 @@ Imports ADODB
 Imports System.Text
 
 
-Friend Class frmIpt_OutLine_Dic
+Partial Friend Class frmIpt_OutLine_Dic
     Inherits System.Windows.Forms.Form
     Dim TargetIndex As Short
     Dim TargetKoteiCode_1 As Integer

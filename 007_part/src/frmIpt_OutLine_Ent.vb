@@ -4,7 +4,7 @@ Imports VB = Microsoft.VisualBasic
 Imports ADODB
 Imports System.Text
 
-Friend Class frmIpt_OutLine_Ent
+Partial Friend Class frmIpt_OutLine_Ent
 	Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' True means the phrase being saved came from the grid. False means a new phrase, which

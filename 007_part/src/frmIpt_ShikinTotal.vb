@@ -4,7 +4,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports AdvanceSoftware
 
-Friend Class frmIpt_ShikinTotal
+Partial Friend Class frmIpt_ShikinTotal
     Inherits PageTranslationData
 
     Dim TotalRow As Integer

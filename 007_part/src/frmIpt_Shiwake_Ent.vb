@@ -6,7 +6,7 @@ Imports VB = Microsoft.VisualBasic
 Imports ADODB
 Imports System.Text
 
-Friend Class frmIpt_Shiwake_Ent
+Partial Friend Class frmIpt_Shiwake_Ent
 	Inherits System.Windows.Forms.Form
 	
 	'コード

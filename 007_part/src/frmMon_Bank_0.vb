@@ -6,7 +6,7 @@ Imports ADODB
 ''' separately handled unpaid), followed by summary rows, with printing to a spreadsheet report and
 ''' preview.
 ''' </summary>
-Friend Class frmMon_Bank_0
+Partial Friend Class frmMon_Bank_0
   Inherits System.Windows.Forms.Form
 
   ''' <summary>

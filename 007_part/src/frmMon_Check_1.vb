@@ -1,4 +1,4 @@
-Friend Class frmMon_Check_1
+Partial Friend Class frmMon_Check_1
 	Inherits System.Windows.Forms.Form
 	
 	Private FormLoadNow As Boolean '初期化中=True

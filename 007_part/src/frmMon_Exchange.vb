@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
-Public Class frmMon_Exchange
+Partial Public Class frmMon_Exchange
 
     ''' <summary>
     ''' Code -1 selects every internal transfer, meaning tax categories 97 to 99. The other codes

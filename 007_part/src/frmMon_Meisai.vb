@@ -6,7 +6,7 @@ Imports PPLib
 Imports ADODB
 Imports AdvanceSoftware.VBReport7
 
-Friend Class frmMon_Meisai
+Partial Friend Class frmMon_Meisai
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Set from MenuButton.Parameter on load. Branches test either Getuji or Meisai, so None takes

@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports ADODB
 Imports AdvanceSoftware.VBReport7
 
-Friend Class frmMon_MisyuMeisai
+Partial Friend Class frmMon_MisyuMeisai
 
 	''' <summary>
 	''' Aggregate rows for the chosen month, opened in comPrint_Click and filtered by BildData and

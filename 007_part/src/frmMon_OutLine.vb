@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports ADODB
 
-Friend Class frmMon_OutLine
+Partial Friend Class frmMon_OutLine
 	Inherits System.Windows.Forms.Form
 	Dim FormLoadNow As Boolean
 	Dim ASCII_ENTER As Integer = 13

@@ -1,5 +1,5 @@
 Imports VB = Microsoft.VisualBasic
-Friend Class frmMsg
+Partial Friend Class frmMsg
     Inherits System.Windows.Forms.Form
     Dim Brink As Integer = 0
 

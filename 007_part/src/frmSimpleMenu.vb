@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.Text
 Imports VB = Microsoft.VisualBasic
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
-Friend Class frmSimpleMenu
+Partial Friend Class frmSimpleMenu
 	Inherits System.Windows.Forms.Form
 
 	Dim IsInitialize As Boolean

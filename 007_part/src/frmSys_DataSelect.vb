@@ -1,7 +1,7 @@
 Imports VB = Microsoft.VisualBasic
 Imports ADODB
 
-Friend Class frmSys_DataSelect
+Partial Friend Class frmSys_DataSelect
   Inherits System.Windows.Forms.Form
 
   Private Enum enumGrid

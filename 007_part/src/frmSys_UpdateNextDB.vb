@@ -4,7 +4,7 @@ Option Explicit On
 Imports ADODB
 Imports System.Text
 
-Friend Class frmSys_UpdateNextDB
+Partial Friend Class frmSys_UpdateNextDB
     Inherits System.Windows.Forms.Form
 
     '/** <summary>

@@ -1,4 +1,4 @@
-Public Class frmUser
+Partial Public Class frmUser
 
     Private iniPath As String = Data_Folder & "\Zaimu.ini"
 

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports ADODB
 Imports ZDBL.ClassMdbUtils
-Friend Class frmYear
+Partial Friend Class frmYear
     Inherits System.Windows.Forms.Form
 
 #Region "グリッドのステータス"
