@@ -49,15 +49,19 @@ Public Class Part007Tests
         Dim seen As New List(Of String), shown As New HashSet(Of String)
         Dim menuText As String = ""
         Dim t As New Timer With {.Interval = 200}
+        Dim busy As Boolean, deadline As Date = Now.AddSeconds(60)
         AddHandler t.Tick,
             Sub()
+                ' A start that never reaches the menu fails instead of waiting for ever.
+                If Now > deadline Then Application.Exit() : Return
                 ' A message box shown while the menu loads (Mono now and then leaves its 区分 list unselected) is answered OK.
                 For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
                     mb.DialogResult = DialogResult.OK
                 Next
                 ' Not from a DoEvents inside a form's Load or Shown: the form is not ready yet.
                 If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name Like "*_Load" OrElse fr.GetMethod().Name Like "*_Shown") Then Return
-                t.Stop()
+                If busy Then Return
+                busy = True
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                     If f.Visible Then shown.Add(f.Name)
                     If Not f.Visible OrElse seen.Contains(f.Name) Then Continue For
@@ -67,6 +71,9 @@ Public Class Part007Tests
                             Dim u As 社福財務.frmUser = CType(f, 社福財務.frmUser)
                             u.textUserID.Text = "admin" : u.textPassword.Text = "secret1" : u.textRePassword.Text = "secret1" : u.textUserName.Text = "管理者"
                             CType(f.Controls.Find("comEntry", True)(0), Button).PerformClick()
+                            Dim registered As String = ""
+                            社福財務.GetiniFile("User0", "UserName", IO.Path.Combine(work, "Zaimu.INI"), registered)
+                            If registered <> "admin" Then seen.Remove(f.Name) : Continue For
                             For Each tb As TextBox In {u.textUserID, u.textPassword, u.textRePassword, u.textUserName, u.textMemo}
                                 tb.Modified = False
                             Next
@@ -77,6 +84,7 @@ Public Class Part007Tests
                             f.Controls.Find("txtUserName", True)(0).Text = "admin"
                             f.Controls.Find("txtPassword", True)(0).Text = "secret1"
                             CType(f.Controls.Find("comOk", True)(0), Button).PerformClick()
+                            If f.Visible Then seen.Remove(f.Name)
                         Case "frmSimpleMenu"
                             Dim m As 社福財務.frmSimpleMenu = CType(f, 社福財務.frmSimpleMenu)
                             m.optMenuBottun(1).Checked = True
@@ -86,7 +94,7 @@ Public Class Part007Tests
                             seen.Remove(f.Name)
                     End Select
                 Next
-                t.Start()
+                busy = False
             End Sub
         t.Start()
         Try
