@@ -44,13 +44,7 @@ Namespace ADOX
 
         Default Public ReadOnly Property Item(Item_ As Object) As Table
             Get
-                Dim l = List()
-                If TypeOf Item_ Is String Then
-                    Dim t = l.Find(Function(x) String.Equals(x.Name, CStr(Item_), StringComparison.OrdinalIgnoreCase))
-                    If t Is Nothing Then Throw New IndexOutOfRangeException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
-                    Return t
-                End If
-                Return l(CInt(Item_))
+                Return ADODB.NamedItems.ByNameOrOrdinal(List(), Item_, Function(x) x.Name)
             End Get
         End Property
 
@@ -118,13 +112,7 @@ Namespace ADOX
 
         Default Public ReadOnly Property Item(Item_ As Object) As Column
             Get
-                Dim l = List()
-                If TypeOf Item_ Is String Then
-                    Dim c = l.Find(Function(x) String.Equals(x.Name, CStr(Item_), StringComparison.OrdinalIgnoreCase))
-                    If c Is Nothing Then Throw New IndexOutOfRangeException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
-                    Return c
-                End If
-                Return l(CInt(Item_))
+                Return ADODB.NamedItems.ByNameOrOrdinal(List(), Item_, Function(x) x.Name)
             End Get
         End Property
 

@@ -69,14 +69,20 @@ Namespace ADODB
 
         Default Public ReadOnly Property Item(Index As Object) As Parameter
             Get
-                Dim l = All()
-                If TypeOf Index Is String Then
-                    Dim p = l.Find(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If p Is Nothing Then Throw New IndexOutOfRangeException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
-                    Return p
-                End If
-                Return l(CInt(Index))
+                Return NamedItems.ByNameOrOrdinal(All(), Index, Function(x) x.Name)
             End Get
         End Property
     End Class
+
+    ''' <summary>ADO's collection lookup: by name (case ignored) or by ordinal.</summary>
+    Friend Module NamedItems
+        Friend Function ByNameOrOrdinal(Of T)(l As List(Of T), key As Object, name As Func(Of T, String)) As T
+            If TypeOf key Is String Then
+                Dim found = l.Find(Function(x) String.Equals(name(x), CStr(key), StringComparison.OrdinalIgnoreCase))
+                If found Is Nothing Then Throw New IndexOutOfRangeException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
+                Return found
+            End If
+            Return l(CInt(key))
+        End Function
+    End Module
 End Namespace
