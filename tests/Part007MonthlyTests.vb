@@ -3,14 +3,8 @@
 Public Class Part007MonthlyTests
 
     Private Shared Sub OpenMonth()
-        Dim data As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data"))
-        Dim work As String = IO.Path.Combine(IO.Path.GetTempPath(), "zaimu_" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(work)
-        IO.File.Copy(IO.Path.Combine(data, "Zaimu.INI"), IO.Path.Combine(work, "Zaimu.INI"))
+        Dim work As String = Part007Tests.NewDataFolder()
         Dim mdb As String = IO.Path.Combine(work, "DB_KAIKEI.MDB")
-        For Each sql As String In {"schema_kaikei.sql", "seed_kaikei.sql"}
-            Process.Start(New ProcessStartInfo("sqlite3", "-bail """ & mdb & """ "".read '" & data & "/" & sql & "'""") With {.UseShellExecute = False}).WaitForExit()
-        Next
         社福財務.Data_Folder = work : 社福財務.ExeName = "netZaimu"
         社福財務.mdbName = mdb
         社福財務.FirstDay = #4/1/2026# : 社福財務.FinalDay = #3/31/2027#

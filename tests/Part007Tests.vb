@@ -1,7 +1,8 @@
 ' 007 社福財務: Zaimu.INI through the program's GetiniFile/PutiniFile, the login's password check, and the start to the menu.
 Public Class Part007Tests
 
-    Private Shared Function NewDataFolder() As String
+    ''' <summary>A data folder made as the build makes 007's: Zaimu.INI and DB_KAIKEI.MDB from 007_part/data.</summary>
+    Friend Shared Function NewDataFolder() As String
         Dim data As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data"))
         Dim work As String = IO.Path.Combine(IO.Path.GetTempPath(), "zaimu_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(work)
