@@ -1,6 +1,7 @@
 ' Stands in for the VBReport7 report engine's viewer (AdvanceSoftware.VBReport7.ViewerControl): it shows
 ' the current page's cells as text ("name<TAB>value"), moves between pages and saves every page as text.
-' It prints nothing. Its toolbar (a plain ToolStrip, which frmPreview looks for) has page moves and save.
+' Printing writes every page as that text to the standard output. Its toolbar (a plain ToolStrip, which
+' frmPreview looks for) has page moves, save and print.
 Namespace AdvanceSoftware.VBReport7
 
     Public Class ViewerControl
@@ -24,10 +25,12 @@ Namespace AdvanceSoftware.VBReport7
 
         Public Sub New()
             Dim save As New ToolStripButton("保存")
+            Dim print As New ToolStripButton("印刷")
             AddHandler prev.Click, Sub() ViewPage -= 1
             AddHandler nxt.Click, Sub() ViewPage += 1
             AddHandler save.Click, AddressOf SaveClick
-            tool.Items.AddRange(New ToolStripItem() {prev, pageLabel, nxt, New ToolStripSeparator, save})
+            AddHandler print.Click, Sub() PrintOut(PrintDocumentName)
+            tool.Items.AddRange(New ToolStripItem() {prev, pageLabel, nxt, New ToolStripSeparator, save, print})
             Controls.Add(view)
             Controls.Add(tool)
             ShowPage()
@@ -93,20 +96,27 @@ Namespace AdvanceSoftware.VBReport7
             Return True
         End Function
 
-        ''' <summary>The stand-in renders nothing, so it prints nothing.</summary>
+        ''' <summary>The stand-in's printer: writes every page's cells to the standard output, as SaveAs writes them.</summary>
         Public Sub PrintOut(Optional title As String = "")
+            Console.Out.Write(AllPagesText())
+            Console.Out.Flush()
         End Sub
 
         ''' <summary>Writes every page's cells to the file as text (UTF-8), whatever the version.</summary>
         Public Sub SaveAs(fileName As String, version As xlsVersion)
+            IO.File.WriteAllText(fileName, AllPagesText(), System.Text.Encoding.UTF8)
+            _IsSaved = True
+        End Sub
+
+        ''' <summary>Every page: a "[sheet] n / count" line, then its cells as "name&lt;TAB&gt;value" lines.</summary>
+        Private Function AllPagesText() As String
             Dim sb As New System.Text.StringBuilder
             For i As Integer = 0 To PageCount - 1
                 sb.Append("[" & _document.Pages(i).Sheet & "] " & (i + 1) & " / " & PageCount & vbCrLf)
                 sb.Append(_document.PageText(i))
             Next
-            IO.File.WriteAllText(fileName, sb.ToString(), System.Text.Encoding.UTF8)
-            _IsSaved = True
-        End Sub
+            Return sb.ToString()
+        End Function
 
         Private Sub SaveClick(sender As Object, e As EventArgs)
             Using dlg As New SaveFileDialog With {.FileName = SaveFileName, .Filter = "*.xls|*.xls"}
