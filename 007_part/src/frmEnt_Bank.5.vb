@@ -156,6 +156,7 @@ Partial Friend Class frmEnt_Bank
 
     End Sub
     Private Sub grdBank_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdBank.SelectionChanged
+        If Me.Disposing Then Exit Sub
         Call ViewItem(grdBank.CurrentCell.RowIndex)
         '変更フラグクリア
         Modified = False
