@@ -1,14 +1,22 @@
 ''' <summary>
-''' 銀行の編集（frmEnt_Bank の「銀行の編集」から開く）。銀行名変更 frmEnt_Bank_Name がここの銀行番号を読む。
+''' 銀行の編集（frmEnt_Bank の「銀行の編集」から開く）。銀行番号を入れて 銀行名変更 frmEnt_Bank_Name へ進む。
+''' frmEnt_Bank_Name はここの txtBankNum の銀行番号を読む。
 ''' </summary>
-Friend Class frmEnt_BankSub
-    Inherits System.Windows.Forms.Form
+Partial Friend Class frmEnt_BankSub
 
-    Friend WithEvents txtBankNum As New System.Windows.Forms.TextBox
+    Private Sub frmEnt_BankSub_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Text = Me.Text & " - " & GetKeiriName()
+    End Sub
 
-    Public Sub New()
-        Me.Controls.Add(txtBankNum)
-        Me.Text = "銀行の編集"
+    '----------[銀行名変更]ボタンクリック---------------
+    Private Sub btnBankName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBankName.Click
+        frmEnt_Bank_Name.ShowDialog(Me)
+        If frmEnt_Bank_Name IsNot Nothing Then frmEnt_Bank_Name.Dispose()
+    End Sub
+
+    '----------[閉じる]ボタンクリック---------------
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
     End Sub
 
 End Class
