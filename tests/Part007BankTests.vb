@@ -53,9 +53,9 @@ Public Class Part007BankTests
         Return t
     End Function
 
-    Private Shared Function Query(sql As String) As String
+    Private Shared Function Query(sql As String, Optional db As ADODB.Connection = Nothing) As String
         Dim rs As New ADODB.Recordset, s As New List(Of String)
-        rs.Open(sql, 社福財務.DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(sql, If(db, 社福財務.DB), ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do Until rs.EOF
             s.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) CStr(rs.Fields(i).Value))))
             rs.MoveNext()
@@ -138,6 +138,29 @@ Public Class Part007BankTests
         Assert.Contains("90201,1,0,0,55000,55000,2026,4,0,0,0,0,55000,55000,55000,55000", zm)
         Assert.Contains("620100,1,0,165000,0,165000,2026,4,0,0,0,0,165000,165000,165000,165000", zm)
         Assert.Contains("1,2026,4", IO.File.ReadAllLines(IO.Path.Combine(work, "Zs001.csv"))(1).Replace("""", ""))
+    End Sub
+
+    <Fact>
+    Public Sub BankRenamedInBankMaster()
+        Dim work As String = OpenData()
+        社福財務.DB_Bank = New ADODB.Connection
+        社福財務.DB_Bank.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(work, "銀行マスタ.mdb"))
+        ' 銀行の編集 with 銀行番号 0009 (三井住友銀行), then 銀行名変更's 登録 with its question answered Yes.
+        社福財務.My.MyProject.Forms.frmEnt_BankSub.txtBankNum.Text = "0009"
+        Dim f As New 社福財務.frmEnt_Bank_Name
+        f.Show()
+        f.txtBankName.Text = "さくら銀行" : f.txtBankKana.Text = "ｻｸﾗ"
+        Dim t As Timer = AnswerYes()
+        f.btnOk.PerformClick()
+        t.Stop()
+        f.Close()
+        社福財務.My.MyProject.Forms.frmEnt_BankSub.Dispose()
+        社福財務.DB_Bank.Close()
+        Dim bank As New ADODB.Connection
+        bank.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(work, "銀行マスタ.mdb"))
+        Assert.Equal("0001|みずほ銀行|ﾐｽﾞﾎ 0005|三菱ＵＦＪ銀行|ﾐﾂﾋﾞｼﾕ-ｴﾌｼﾞｴｲ 0009|さくら銀行|ｻｸﾗ 9900|ゆうちょ銀行|ﾕｳﾁﾖ",
+                     Query("SELECT 銀行番号, 銀行名, 銀行ﾌﾘｶﾞﾅ FROM T_銀行マスタ ORDER BY 銀行ID", bank))
+        bank.Close()
     End Sub
 
 End Class
