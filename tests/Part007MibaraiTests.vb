@@ -64,6 +64,22 @@ Public Class Part007MibaraiTests
     End Sub
 
     <Fact>
+    Public Sub TabFromTheVendorCodeShowsItsNameAndMovesOn()
+        OpenData()
+        ' 2201 typed into line 1's 業者ｺｰﾄﾞ, then Tab as the grid's own key handling takes it.
+        Dim entry As New 社福財務.frmIpt_MibaraiIkkatu
+        entry.Show()
+        Dim grid As DataGridView = CType(entry.Controls.Find("dgMibaraiIkkatu", True)(0), DataGridView)
+        grid.Focus()
+        grid.CurrentCell = grid(1, 0)
+        grid.EditingControl.Text = "2201"
+        grid.GetType().GetMethod("ProcessDialogKey", Hidden).Invoke(grid, {Keys.Tab})
+        Assert.Equal("山田商店", grid(2, 0).Value)
+        Assert.Equal(3, grid.CurrentCell.ColumnIndex)
+        entry.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub LedgerKeepsTheRunningBalanceOfTwoEntries()
         OpenData()
         ' 4/14 消耗器具備品費支出 12,000 / 未払山田商店, 4/20 未払山田商店 5,000 / 普通預金: approved and posted by 再計算.

@@ -45,7 +45,7 @@ Public Class DataGridViewEx
         Do While i <= start
             For index As Integer = j To Columns.Count - 1
                 If Rows(r).Cells(index).ReadOnly = False And Rows(r).Cells(index).Visible = True Then
-                    Rows(r).Cells(index).Selected = True
+                    CurrentCell = Rows(r).Cells(index)
                     Return True
                 End If
                 i = i + 1
@@ -58,6 +58,7 @@ Public Class DataGridViewEx
         ' control of the form, wrapping around.
         If (CurrentCell.RowIndex = Rows.Count - 1) And (CurrentCell.ColumnIndex = Columns.Count - 1) Then
             Me.FindForm.SelectNextControl(Me.FindForm.ActiveControl, True, True, True, True)
+            Return True
         End If
 
         Return MyBase.ProcessDialogKey(KeyData)
@@ -89,7 +90,7 @@ Public Class DataGridViewEx
             Do While i <= start
                 For index As Integer = j To Columns.Count - 1
                     If Rows(r).Cells(index).ReadOnly = False And Rows(r).Cells(index).Visible = True Then
-                        Rows(r).Cells(index).Selected = True
+                        CurrentCell = Rows(r).Cells(index)
                         e.Handled = True
                         Return True
                     End If
@@ -111,7 +112,7 @@ Public Class DataGridViewEx
             Do While i >= 0
                 For index As Integer = j To 0 Step -1
                     If Rows(r).Cells(index).ReadOnly = False And Rows(r).Cells(index).Visible = True Then
-                        Rows(r).Cells(index).Selected = True
+                        CurrentCell = Rows(r).Cells(index)
                         e.Handled = True
                         Return True
                     End If
@@ -128,7 +129,7 @@ Public Class DataGridViewEx
             r2 = CurrentCell.RowIndex + 1
             For r = r2 To Rows.Count - 1 Step 1
                 If Rows(r).Cells(c).ReadOnly = False AndAlso Rows(r).Cells(c).Visible = True Then
-                    Rows(r).Cells(c).Selected = True
+                    CurrentCell = Rows(r).Cells(c)
                     e.Handled = True
                     Return True
                 End If
@@ -140,7 +141,7 @@ Public Class DataGridViewEx
             r2 = CurrentCell.RowIndex - 1
             For r = r2 To 0 Step -1
                 If Rows(r).Cells(c).ReadOnly = False AndAlso Rows(r).Cells(c).Visible = True Then
-                    Rows(r).Cells(c).Selected = True
+                    CurrentCell = Rows(r).Cells(c)
                     e.Handled = True
                     Return True
                 End If
