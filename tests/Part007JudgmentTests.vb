@@ -104,4 +104,39 @@ Public Class Part007JudgmentTests
         Assert.Equal("0", Rows("SELECT COUNT(*) FROM M_元帳"))
     End Sub
 
+    <Fact>
+    Public Sub PostingThroughItsPagesReturnsToJudgmentWhichListsWhatIsLeft()
+        NewData({610100, 10131, 50000}, {10111, 310100, 20000})
+        Dim listed As String = Nothing
+        ' The forms run on a thread of their own, so a ShowDialog that never returns fails the test instead of holding it.
+        Dim th As New Threading.Thread(
+            Sub()
+                Dim f As New 社福財務.frmIpt_Judgment, clicked As New List(Of Form)
+                Dim t As New Timer With {.Interval = 300}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
+                            mb.DialogResult = DialogResult.Yes
+                        Next
+                        ' Not from the DoEvents of a page's Shown: the page is not ready yet.
+                        If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name Like "*_Shown") Then Return
+                        Dim page As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(o) o.Visible AndAlso o.Name Like "frmIpt_*")
+                        If page Is f AndAlso clicked.Count = 4 Then listed = String.Join(",", f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)) : f.Close()
+                        If page Is Nothing OrElse clicked.Contains(page) Then Return
+                        ' Voucher 1 approved (一括決裁), 元帳転記, then each page's 次へ and 開始, clicked as the user does.
+                        If page Is f Then f.ListView1.Items(0).Selected = True : Invoke(f, "comSelectJudg_Click", f.comSelectJudg, EventArgs.Empty)
+                        clicked.Add(page)
+                        Dim b As Button = CType(page.Controls.Find(If(page Is f, "comToroku", If(page.Name = "frmIpt_MotocyouPosting", "comStart", "comClose")), True)(0), Button)
+                        page.BeginInvoke(New Action(AddressOf b.PerformClick))
+                    End Sub
+                t.Start()
+                f.ShowDialog()
+                t.Stop()
+            End Sub) With {.IsBackground = True}
+        th.Start()
+        Assert.True(th.Join(60000), "決裁処理's ShowDialog has not returned after 元帳転記")
+        Assert.Equal("2", listed)
+        Assert.Equal("1|610100|50000", Rows("SELECT 伝票番号, 借方科目, 借方金額 FROM M_元帳"))
+    End Sub
+
 End Class
