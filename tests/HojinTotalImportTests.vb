@@ -71,4 +71,31 @@ Public Class HojinTotalImportTests
         Assert.Equal("2", Sqlite(file, "SELECT Code FROM M_施設情報"))
     End Sub
 
+    <Fact>
+    Public Sub AFolderTypedWithoutItsSeparatorListsAndImportsItsFacilities()
+        Dim file As String = OpenDatabase()
+        Dim path As String = WriteFacility(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")), 1, "さくら園", 1000)
+        Using f As New HojinTotal.frmData_Input
+            f.Show()
+            Dim box As ComboBox = f.Controls.Find("cmbFolderName", True)(0)
+            Dim list As ListView = f.Controls.Find("ListViewSrc", True)(0)
+            ' The folder typed without its trailing separator and confirmed with Enter.
+            box.Text = path.TrimEnd("/"c)
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, New Object() {New KeyPressEventArgs(ChrW(13))})
+            Assert.Equal("1|さくら園", String.Join("/", list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(0).Text & "|" & i.SubItems(1).Text)))
+            ' 取込開始 (frmMessage's OK), then the closing message.
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each o As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If o.Modal Then o.DialogResult = DialogResult.OK
+                                   Next
+                               End Sub
+            t.Start()
+            CType(f.Controls.Find("comStart", True)(0), Button).PerformClick()
+            t.Stop()
+        End Using
+        HojinTotal.ModuleApplication.DB.Close()
+        Assert.Equal("1|2000", Sqlite(file, "SELECT 施設Code, SUM(残高) FROM M_残高 GROUP BY 施設Code"))
+    End Sub
+
 End Class

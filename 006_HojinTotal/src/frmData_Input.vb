@@ -644,7 +644,7 @@ Partial Friend Class frmData_Input
 						SisetuInfo = Nothing
 						Try
 							'施設ファイルオープン
-							Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(cmbFolderName.Text & SisetuFile.ToString _
+							Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(cmbPath & SisetuFile.ToString _
 																			, System.Text.Encoding.GetEncoding("Shift_Jis"))
 								Csv.TextFieldType = FileIO.FieldType.Delimited
 								Csv.SetDelimiters(",")
@@ -932,7 +932,7 @@ Partial Friend Class frmData_Input
 
 				Try
 					'施設ファイルオープン
-					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(cmbFolderName.Text & SisetuFile.ToString _
+					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(Directory & SisetuFile.ToString _
 																	, System.Text.Encoding.GetEncoding("Shift_Jis"))
 						Csv.TextFieldType = FileIO.FieldType.Delimited
 						Csv.SetDelimiters(",")
@@ -970,7 +970,7 @@ Partial Friend Class frmData_Input
 
 				Try
 					'施設ファイルオープン
-					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(cmbFolderName.Text & SisetuFile.ToString _
+					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(Directory & SisetuFile.ToString _
 																	, System.Text.Encoding.GetEncoding("Shift_Jis"))
 						Csv.TextFieldType = FileIO.FieldType.Delimited
 						Csv.SetDelimiters(",")
@@ -1006,7 +1006,7 @@ Partial Friend Class frmData_Input
 
 				Try
 					'施設ファイルオープン
-					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(cmbFolderName.Text & SisetuFile.ToString _
+					Using Csv As New Microsoft.VisualBasic.FileIO.TextFieldParser(Directory & SisetuFile.ToString _
 																	, System.Text.Encoding.GetEncoding("Shift_Jis"))
 						Csv.TextFieldType = FileIO.FieldType.Delimited
 						Csv.SetDelimiters(",")
