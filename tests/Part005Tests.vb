@@ -47,6 +47,7 @@ Public Class Part005Tests
         Assert.Equal("1|" & csv + 1 & "|" & csv + 1 & vbLf & "2|" & csv & "|" & csv, _
                      Sqlite(mdb, "SELECT 事業区分, COUNT(*), COUNT(DISTINCT 固定コード) FROM M_科目 GROUP BY 事業区分;").Replace(vbCr, ""))
         Assert.Equal(csv.ToString, Sqlite(mdb, "SELECT COUNT(*) FROM M_科目金額 WHERE 事業区分 = 2;"))
+        Assert.Equal("0|諸口", Sqlite(mdb, "SELECT 科目コード, 科目名 FROM M_科目 WHERE 固定コード = 999999 AND 事業区分 = 1;"))
         Assert.Equal("12345|500", Sqlite(mdb, "SELECT 期首残高, 予算額1 FROM M_科目金額 WHERE 固定コード = 10111 AND 事業区分 = 1;"))
         Assert.Equal("A銀行|1", Sqlite(mdb, "SELECT s.科目名, p.親レコード <> 0 FROM M_科目 s, M_科目 p WHERE s.固定コード = 10132 AND p.固定コード = 10131 AND p.事業区分 = 1;"))
         Assert.True(IO.File.Exists(IO.Path.Combine(work, "会計基準_Data/KamokuData.txt")))
