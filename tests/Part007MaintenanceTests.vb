@@ -56,6 +56,8 @@ Public Class Part007MaintenanceTests
         f.Dispose()
         Assert.Equal("10111|20000|0;10131|0|50000;310100|0|20000;610100|50000|0",
                      Part007JudgmentTests.Rows("SELECT 固定コード, 借方計, 貸方計 FROM T_集計 WHERE 固定コード IN (10111, 10131, 310100, 610100) ORDER BY 固定コード"))
+        ' 次期繰越活動増減差額 (990000): income 20,000 less expense 50,000.
+        Assert.Equal("-30000", Part007JudgmentTests.Rows("SELECT 貸方計 - 借方計 FROM T_集計 WHERE 固定コード = 990000"))
     End Sub
 
 End Class
