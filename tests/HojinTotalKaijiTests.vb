@@ -64,16 +64,16 @@ Public Class HojinTotalKaijiTests
     Public Sub FundFileHasOneRowPerFacilityAndTheBudget()
         Dim lines As String() = Save(SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_ID, 0)
         Assert.Equal("IF0001-01" & vbTab & "1234567890123", lines(0))
-        Assert.Contains(lines, Function(l) l.EndsWith("居宅介護料収入" & vbTab & vbTab & "01030201" & vbTab & "園1" & vbTab & "600000"))
-        Assert.Contains(lines, Function(l) l.EndsWith("居宅介護料収入" & vbTab & vbTab & "02120201" & vbTab & "園2" & vbTab & "1200000"))
-        Assert.Contains(lines, Function(l) l.StartsWith("本部拠点" & vbTab & "2" & vbTab) AndAlso l.EndsWith("居宅介護料収入" & vbTab & vbTab & "99999999" & vbTab & vbTab & "2100000"))
+        Assert.Contains(lines, Function(l) l.EndsWith("居宅介護料収入" & vbTab & vbTab & vbTab & "01030201" & vbTab & "園1" & vbTab & "600000"))
+        Assert.Contains(lines, Function(l) l.EndsWith("居宅介護料収入" & vbTab & vbTab & vbTab & "02120201" & vbTab & "園2" & vbTab & "1200000"))
+        Assert.Contains(lines, Function(l) l.StartsWith("本部拠点" & vbTab & "2" & vbTab) AndAlso l.EndsWith("居宅介護料収入" & vbTab & vbTab & vbTab & "99999999" & vbTab & vbTab & "2100000"))
     End Sub
 
     <Fact>
     Public Sub InternalTransactionFileCarriesTheBaseToBaseAmount()
         Dim lines As String() = Save(SysKaiji.ClassZaimuKaiji.enumCsvSerial.CS_NAIBU_ID, 3)
         Assert.Equal("IF0001-04" & vbTab & "1234567890123", lines(0))
-        Assert.Contains(lines, Function(l) l.StartsWith("0" & vbTab & "1" & vbTab) AndAlso l.EndsWith("介護保険事業収入" & vbTab & "40000"))
+        Assert.Contains(lines, Function(l) l.StartsWith("0" & vbTab & "1" & vbTab) AndAlso l.EndsWith("介護保険事業収入" & vbTab & "居宅介護料収入" & vbTab & "40000"))
     End Sub
 
 End Class

@@ -79,20 +79,20 @@ Public Class HojinTotalReportTests
     <Fact>
     Public Sub FundStatementOfTheBaseComparesBudgetAndActual()
         Dim text As String = Print(3, 1)
-        Assert.Contains("**予算額(0,3)" & vbTab & "2100000" & vbLf & "**決算額(0,3)" & vbTab & "1800000" & vbLf & "**差異(0,3)" & vbTab & "300000", text)
+        Assert.Contains("**予算額(0,5)" & vbTab & "2100000" & vbLf & "**決算額(0,5)" & vbTab & "1800000" & vbLf & "**差異(0,5)" & vbTab & "300000", text)
     End Sub
 
     <Fact>
     Public Sub BreakdownPutsEachFacilityInItsColumn()
         Dim text As String = Print(4, 4)
-        Assert.Contains("**経理区分金額1(0,3)" & vbTab & "1200000" & vbLf & "**経理区分金額2(0,3)" & vbTab & "600000", text)
+        Assert.Contains("**経理区分金額1(0,5)" & vbTab & "1200000" & vbLf & "**経理区分金額2(0,5)" & vbTab & "600000", text)
     End Sub
 
     <Fact>
     Public Sub MonthlyTrialBalanceComparesBudgetAndActual()
         Dim text As String = Print(4, 8)
         Assert.StartsWith("[予算管理]", text)
-        Assert.Contains("**予算額(0,3)" & vbTab & "2100000" & vbLf & "**決算額(0,3)" & vbTab & "1800000" & vbLf & "**差異(0,3)" & vbTab & "300000", text)
+        Assert.Contains("**予算額(0,5)" & vbTab & "2100000" & vbLf & "**決算額(0,5)" & vbTab & "1800000" & vbLf & "**差異(0,5)" & vbTab & "300000", text)
     End Sub
 
     ' No consumption tax (M_基本情報 empty): HonsokuABunrui, the income table without its business-type part.

@@ -69,7 +69,7 @@ Public Class Part007AnnualTests
             CType(f.Controls.Find("comPrintJigyou", True)(0), Button).PerformClick()
         End Using
         ' 居宅介護料収入 (row 3): April from H_残高, May from this month's T_集計, one pivot column each.
-        Assert.Contains("**科目名(0,3)" & vbTab & "　　居宅介護料収入" & vbCrLf & "**月金額1(0,3)" & vbTab & "55,000" & vbCrLf & "**月金額2(0,3)" & vbTab & "20,000", text)
+        Assert.Contains("**科目名(0,3)" & vbTab & "　居宅介護料収入" & vbCrLf & "**月金額1(0,3)" & vbTab & "55,000" & vbCrLf & "**月金額2(0,3)" & vbTab & "20,000", text)
     End Sub
 
     <Fact>

@@ -72,9 +72,9 @@ Public Class Part007EntryTests
         f.Dispose()
         Dim view As New AdvanceSoftware.VBReport7.ViewerControl With {.Document = 社福財務.ModuleXlsReport.XlsReport.Document}
         Dim text As String = view.Controls.OfType(Of TextBox)().First().Text
-        Assert.Contains("**科目名(0,4)" & vbTab & "事業活動収入計", text)
-        Assert.Contains("**予算2(0,4)" & vbTab & "1,200,000", text)
-        Assert.Contains("**予算2(0,11)" & vbTab & "800,000", text)
+        Assert.Contains("**科目名(0,6)" & vbTab & "事業活動収入計", text)
+        Assert.Contains("**予算2(0,6)" & vbTab & "1,200,000", text)
+        Assert.Contains("**予算2(0,26)" & vbTab & "800,000", text)
     End Sub
 
     <Fact>
