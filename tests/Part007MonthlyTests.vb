@@ -85,6 +85,8 @@ Public Class Part007MonthlyTests
     <Fact>
     Public Sub JournalPrintsEachVoucherWithItsTotalsAndFundsOnlyAccountsApart()
         OpenMonth()
+        ' 伝票入力 saves an internal transfer's 税率 as Null.
+        社福財務.DB.Execute("UPDATE M_仕訳伝票Sub SET 借方税率 = Null, 貸方税率 = Null WHERE 借方税区分 = 99")
         Dim d As New 社福財務.frmDiaryMenu
         d.Show()
         CType(d.Controls.Find("txtDay", True)(0), NumericUpDown).Value = 1

@@ -294,7 +294,7 @@ Partial Friend Class frmDiaryMenu
                                 XlsReport.Cell("**借方税区分", 0, lngCursor).Value = ArryTaxType.Item(idx1).Substring(idx2 + 1)
 
                                 ' 借方の消費税額を更新
-                                If RS.Fields("借方税率").Value > 0 Then
+                                If Not IsDBNull(RS.Fields("借方税率").Value) AndAlso RS.Fields("借方税率").Value > 0 Then
                                     XlsReport.Cell("**借方税額", 0, lngCursor).Value = RS.Fields("借方税率").Value
                                 End If
                             End If
@@ -314,7 +314,7 @@ Partial Friend Class frmDiaryMenu
                                 XlsReport.Cell("**貸方税区分", 0, lngCursor).Value = ArryTaxType.Item(idx1).Substring(idx2 + 1)
 
                                 ' 貸方の消費税額を更新
-                                If RS.Fields("貸方税率").Value > 0 Then
+                                If Not IsDBNull(RS.Fields("貸方税率").Value) AndAlso RS.Fields("貸方税率").Value > 0 Then
                                     XlsReport.Cell("**貸方税額", 0, lngCursor).Value = RS.Fields("貸方税率").Value
                                 End If
                             End If
