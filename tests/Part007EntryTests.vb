@@ -93,6 +93,17 @@ Public Class Part007EntryTests
         OpenData()
         Dim f As New 社福財務.frmEnt_Zandaka
         f.Show()
+        ' 再計算 (its dialog's 実行) before any row is picked rebuilds the grid without an error.
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each d As 社福財務.frmSys_ReCalculation In Application.OpenForms.OfType(Of 社福財務.frmSys_ReCalculation)().ToArray()
+                                   t.Stop()
+                                   Part007JudgmentTests.Invoke(d, "comExecute_Click", d.comExecute, EventArgs.Empty)
+                               Next
+                           End Sub
+        t.Start()
+        Part007JudgmentTests.Answered(Sub() Ctl(Of Button)(f, "comReView").PerformClick())
+        t.Dispose()
         Dim grid As DataGridView = Ctl(Of DataGridView)(f, "gridZandaka")
         grid.CurrentCell = grid(1, grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(6).Value) = "10111").Index)
         Ctl(Of TextBox)(f, "txtTopZandaka").Text = "500000"

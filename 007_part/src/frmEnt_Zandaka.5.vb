@@ -589,8 +589,9 @@ Partial Friend Class frmEnt_Zandaka
         Dim iKoteiCode As Integer
         Dim blnGyaku As Boolean
 
-        ' Mono raises SelectionChanged while it builds the grid, before any cell is current (as frmEnt_Yosan's twin does).
-        If gridZandaka.CurrentCell Is Nothing Then Exit Sub
+        ' Mono raises SelectionChanged while it builds the grid, before any cell is current (as frmEnt_Yosan's twin does)
+        ' or before SetGridCaption has added the 14 columns read below.
+        If gridZandaka.CurrentCell Is Nothing OrElse gridZandaka.ColumnCount < 14 Then Exit Sub
         i = gridZandaka.CurrentCell.RowIndex
 
         ' Spacer rows, and any row without a numeric fixed code, clear the detail panel and
