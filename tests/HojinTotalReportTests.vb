@@ -16,7 +16,9 @@ Public Class HojinTotalReportTests
         Dim n As String = code.ToString("000") & ".CSV"
         Dim sjis As Text.Encoding = Text.Encoding.GetEncoding("Shift_Jis")
         Dim rows As String = ""
-        For Each a As Integer() In {({10300, 250000}), ({90200, 100000}), ({120100, 500000}), ({310100, 600000}), ({620100, 50000})}
+        For Each a As Integer() In {({10300, 250000}), ({90200, 100000}), ({120100, 500000}), ({310100, 600000}), ({620100, 50000}), ({990000, 550000}), ({990002, 550000})}
+            ' As 007 writes them: the accounts of its chart (ZK) only.
+            If Not Text.RegularExpressions.Regex.IsMatch(zk, "(?m)^\d+," & a(0) & ",") Then Continue For
             rows &= String.Format("{0},1,0,{1},0,{1},2026,4,0,0,0,0,{1},{1},{1},{1}", a(0), a(1) * scale) & vbCrLf
         Next
         IO.File.WriteAllText(IO.Path.Combine(folder, "ZI" & n), code & "," & name & ",1,本部," & name & ",本部,1,0,0" & vbCrLf, sjis)
@@ -74,6 +76,14 @@ Public Class HojinTotalReportTests
         Dim text As String = Print(1, 0)
         Assert.Contains("**負債科目名" & vbTab & " 未払金" & vbLf & "**負債当年度末" & vbTab & "300000" & vbLf, text)
         Assert.Contains("**資産科目名(0,2)" & vbTab & " 事業未収金" & vbLf & "**資産当年度末(0,2)" & vbTab & "750000" & vbLf, text)
+        Assert.Contains("**負債科目名(0,11)" & vbTab & " （うち当期活動増減差額）" & vbLf & "**負債当年度末(0,11)" & vbTab & "1650000" & vbLf, text)
+    End Sub
+
+    ' Each section of both statements prints, down to their last rows.
+    <Fact>
+    Public Sub FundAndActivityStatementsOfTheCorporationPrintEverySection()
+        Assert.Contains("**科目名(0,30)" & vbTab & "当期末支払資金残高 ⑪+⑫" & vbLf, Print(1, 1))
+        Assert.Contains("**科目名(0,35)" & vbTab & "次期繰越活動増減差額 ⑰=⑬+⑭+⑮-⑯" & vbLf, Print(1, 2))
     End Sub
 
     <Fact>
