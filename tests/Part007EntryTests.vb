@@ -28,13 +28,7 @@ Public Class Part007EntryTests
     End Function
 
     Private Shared Sub OpenData()
-        Dim data As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data"))
-        Dim work As String = IO.Path.Combine(IO.Path.GetTempPath(), "zaimu_" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(work)
-        IO.File.Copy(IO.Path.Combine(data, "Zaimu.INI"), IO.Path.Combine(work, "Zaimu.INI"))
-        For Each sql As String In {"schema_kaikei.sql", "seed_kaikei.sql"}
-            Process.Start(New ProcessStartInfo("sqlite3", "-bail """ & IO.Path.Combine(work, "DB_KAIKEI.MDB") & """ "".read '" & data & "/" & sql & "'""") With {.UseShellExecute = False}).WaitForExit()
-        Next
+        Dim work As String = Part007Tests.NewDataFolder()
         社福財務.Data_Folder = work
         社福財務.mdbName = IO.Path.Combine(work, "DB_KAIKEI.MDB")
         社福財務.TempMdbName = IO.Path.Combine(work, "DB_NEXT_KAIKEI.MDB")
