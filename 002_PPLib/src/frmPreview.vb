@@ -78,12 +78,16 @@ Partial Public Class frmPreview
                 If ViewerControl1.EnablePrevButton Then
                     ViewerControl1.ViewPage -= 1
                 End If
+                beforePage = ViewerControl1.ViewPage
+                Me.textPage.Text = beforePage.ToString + " / " + _totalPage.ToString
                 btnPrev.Enabled = ViewerControl1.EnablePrevButton
                 btnNext.Enabled = ViewerControl1.EnableNextButton
             Case Keys.Next
                 If ViewerControl1.EnableNextButton Then
                     ViewerControl1.ViewPage += 1
                 End If
+                beforePage = ViewerControl1.ViewPage
+                Me.textPage.Text = beforePage.ToString + " / " + _totalPage.ToString
                 btnPrev.Enabled = ViewerControl1.EnablePrevButton
                 btnNext.Enabled = ViewerControl1.EnableNextButton
         End Select
