@@ -18,7 +18,7 @@ Module ModuleDataTableToCsv
         ' Append is False, so an existing file is overwritten. Characters that Shift-JIS cannot
         ' represent are written as the encoding's replacement character instead of raising an
         ' error.
-        Dim sw As New StreamWriter(fileName, False, Encoding.GetEncoding("shift_jis"))
+        Using sw As New StreamWriter(fileName, False, Encoding.GetEncoding("shift_jis"))
 
         'ヘッダ情報
         If String.IsNullOrEmpty(Header) = False Then
@@ -76,7 +76,7 @@ Module ModuleDataTableToCsv
         Next
 
 
-        sw.Close()
+        End Using
     End Sub
 
 End Module
