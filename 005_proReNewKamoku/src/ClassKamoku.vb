@@ -213,7 +213,7 @@ Public Class ClassKamoku
         KAMOKU_KIMATU_ZAIRYOU = 660120              '期末材料棚卸高
         KAMOKU_RIYOUSYA_TINGIN = 660200             '利用者負担軽減額
         KAMOKU_GAITYU_GAIBU = 660300                '外注費
-        KAMOKU_GAITYU_NAIBU = 6603100               '内部振替額
+        KAMOKU_GAITYU_NAIBU = 660310                '内部振替額
         KAMOKU_FUKURIKOUSEI = 660400                '附随・複合事業売上総原価
     End Enum
 
