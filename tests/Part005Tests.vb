@@ -54,4 +54,18 @@ Public Class Part005Tests
         IO.Directory.Delete(work, True)
     End Sub
 
+    <Fact>
+    Public Sub WithoutDataFolderSettingTheDatabaseIsBesideTheProgram()
+        Dim folder As String = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "")
+        If folder <> "" Then DeleteSetting("netZaimu", "FILES", "DATA_FOLDER")
+        Try
+            Using f As New proReNew_Kamoku.Form1
+                f.Show()
+                Assert.Equal(IO.Path.GetDirectoryName(Application.ExecutablePath) & "\DB_KAIKEI.MDB", f.Controls.Find("txtDataPath", True)(0).Text)
+            End Using
+        Finally
+            If folder <> "" Then SaveSetting("netZaimu", "FILES", "DATA_FOLDER", folder)
+        End Try
+    End Sub
+
 End Class

@@ -444,9 +444,9 @@ Partial Friend Class Form1
             FirstDay = CType(RetStr, Date)
         Else
             If Now.Month > 3 Then
-                FirstDay = CDate(CStr(Now.Year - 1) & "/4/1")
-            Else
                 FirstDay = CDate(CStr(Now.Year) & "/4/1")
+            Else
+                FirstDay = CDate(CStr(Now.Year - 1) & "/4/1")
             End If
         End If
 
@@ -806,8 +806,8 @@ Partial Friend Class Form1
                     cmd.ActiveConnection = DB
                     cmd.CommandText = sql.ToString
 
-                    cmd.CreateParameter("@固定コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
-                    cmd.CreateParameter("@事業区分", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+                    cmd.Parameters.Append(cmd.CreateParameter("@固定コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput))
+                    cmd.Parameters.Append(cmd.CreateParameter("@事業区分", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput))
 
                     '科目テーブルのクエリー定義
                     sql.Length = 0
@@ -938,7 +938,9 @@ Partial Friend Class Form1
                         RS.Close()
                     End Try
                 Finally
+                    Dim cnCsv As ADODB.Connection = RS_CSV.ActiveConnection
                     RS_CSV.Close()
+                    cnCsv.Close()
                 End Try
 
                 Label1.Text = "後処理１実行中..."
@@ -1035,13 +1037,13 @@ Partial Friend Class Form1
                     cmd.CommandText = sql.ToString
                     ' Parameters are bound by position, so append them in the order they appear in
                     ' the statement.
-                    prm = cmd.CreateParameter("@期首残高", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+                    prm = cmd.CreateParameter("@期首残高", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput)
                     cmd.Parameters.Append(prm)
-                    prm = cmd.CreateParameter("@前年度内部取引_99", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+                    prm = cmd.CreateParameter("@前年度内部取引_99", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput)
                     cmd.Parameters.Append(prm)
-                    prm = cmd.CreateParameter("@前年度内部取引_98", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+                    prm = cmd.CreateParameter("@前年度内部取引_98", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput)
                     cmd.Parameters.Append(prm)
-                    prm = cmd.CreateParameter("@前年度内部取引_97", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+                    prm = cmd.CreateParameter("@前年度内部取引_97", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput)
                     cmd.Parameters.Append(prm)
 
                     ' Each unit is recalculated in its own transaction. An error rolls back only
@@ -1346,8 +1348,8 @@ Partial Friend Class Form1
 
     ''' <summary>
     ''' Reads KamokuData.txt from tempFolder through the Jet text driver. Returns Nothing when the
-    ''' folder or file cannot be opened. The connection is not closed here; it stays open while the
-    ''' recordset is in use.
+    ''' folder or file cannot be opened. On success the connection is not closed here; it stays open
+    ''' while the recordset is in use.
     ''' </summary>
     Private Function OpenCsvKamoku() As ADODB.Recordset
 
@@ -1374,6 +1376,7 @@ Partial Friend Class Form1
             ' AddRecord rely on.
             wk_RS.Open(sql.ToString, cnCsv, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
         Catch ex As Exception
+            If cnCsv.State <> ADODB.ObjectStateEnum.adStateClosed Then cnCsv.Close()
             Return Nothing
         End Try
 
@@ -1513,12 +1516,12 @@ Partial Friend Class Form1
 
         If IsNumeric(SyukeiCode) = True Then
             ' A row is skipped only when 集計先コード is numeric and either code is 90399, or when
-            ' 集計先コード is 10121, 10131, 10141, 10161 or 10171. A Null or non-numeric 集計先コード always
+            ' 集計先コード is 10121, 10131, 10151, 10171 or 10191. A Null or non-numeric 集計先コード always
             ' lets the row be added. For example, 固定コード 90399 with 集計先コード 0 is skipped, while the
             ' same code with an empty 集計先コード is added.
             If CInt(KoteiCode) = 90399 OrElse CInt(SyukeiCode) = 90399 Then
                 ret = True
-            ElseIf CInt(SyukeiCode) = 10121 OrElse CInt(SyukeiCode) = 10131 OrElse CInt(SyukeiCode) = 10141 OrElse CInt(SyukeiCode) = 10161 OrElse CInt(SyukeiCode) = 10171 Then
+            ElseIf CInt(SyukeiCode) = 10121 OrElse CInt(SyukeiCode) = 10131 OrElse CInt(SyukeiCode) = 10151 OrElse CInt(SyukeiCode) = 10171 OrElse CInt(SyukeiCode) = 10191 Then
                 ret = True
             End If
         End If
@@ -1539,9 +1542,9 @@ Partial Friend Class Form1
             .Value = 0
         End With
 
-        mdbName = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "") & "\DB_KAIKEI.MDB"
+        mdbName = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "")
 
-        mdbName = If(mdbName <> "", mdbName, IO.Path.GetDirectoryName(Windows.Forms.Application.ExecutablePath) & "\DB_KAIKEI.MDB")
+        mdbName = If(mdbName <> "", mdbName & "\DB_KAIKEI.MDB", IO.Path.GetDirectoryName(Windows.Forms.Application.ExecutablePath) & "\DB_KAIKEI.MDB")
         LabelKamokuData.Text = "デスクトップ"
         txtDataPath.Text = mdbName
 

@@ -24,6 +24,7 @@ Namespace ADODB
     Public Enum DataTypeEnum
         adInteger = 3
         adDouble = 5
+        adCurrency = 6
         adDate = 7
         adBigInt = 20
         adVarWChar = 202

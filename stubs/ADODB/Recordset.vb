@@ -37,6 +37,12 @@ Namespace ADODB
         Public Property CursorLocation As CursorLocationEnum = CursorLocationEnum.adUseServer
         Public Property CursorType As CursorTypeEnum = CursorTypeEnum.adOpenForwardOnly
 
+        Public ReadOnly Property ActiveConnection As Connection
+            Get
+                Return _conn
+            End Get
+        End Property
+
         Public Sub Open(Optional Source As Object = Nothing, Optional ActiveConnection As Object = Nothing, Optional CursorType As CursorTypeEnum = -1, Optional LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified, Optional Options As Integer = -1)
             If _open Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
             Dim cmd = TryCast(Source, Command)
