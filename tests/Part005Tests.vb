@@ -55,6 +55,27 @@ Public Class Part005Tests
     End Sub
 
     <Fact>
+    Public Sub KamokuFileComparedWithTheLastImport()
+        Dim work As String = Part007Tests.NewDataFolder()
+        Dim file As String = IO.Path.Combine(work, "KamokuData.txt")
+        IO.File.Copy(IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../007_part/data/会計基準_Data/KamokuData.txt")), file)
+        IO.File.SetLastWriteTime(file, New Date(2026, 5, 10, 9, 30, 15, 500))
+        社福財務.DB = New ADODB.Connection
+        社福財務.DB.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(work, "DB_KAIKEI.MDB"))
+        Try
+            Assert.True(proReNew_Kamoku.ModuleKamokuBase.SetKamokuData(file))
+            Dim kd As proReNew_Kamoku.ModuleKamokuBase.stKamokuDate
+            ' The same file again is the same, and a file from the day before at a later hour is older.
+            Assert.Equal(0, proReNew_Kamoku.ModuleKamokuBase.CompareKamokuDate(file, kd))
+            IO.File.SetLastWriteTime(file, New Date(2026, 5, 9, 10, 0, 0))
+            Assert.Equal(-1, proReNew_Kamoku.ModuleKamokuBase.CompareKamokuDate(file, kd))
+        Finally
+            社福財務.DB.Close()
+        End Try
+        IO.Directory.Delete(work, True)
+    End Sub
+
+    <Fact>
     Public Sub WithoutDataFolderSettingTheDatabaseIsBesideTheProgram()
         Dim folder As String = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "")
         If folder <> "" Then DeleteSetting("netZaimu", "FILES", "DATA_FOLDER")

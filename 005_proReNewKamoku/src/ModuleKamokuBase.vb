@@ -298,37 +298,41 @@ Module ModuleKamokuBase
             sSql.AppendLine("FROM")
             sSql.AppendLine("  M_科目基本履歴")
             sSql.AppendLine("WHERE")
-            sSql.AppendLine("  ファイル日付 >= " & (fileDate.Year * 10000 + fileDate.Month * 100 + fileDate.Day).ToString)
-            sSql.AppendLine("  AND ファイル時刻 >= " & (fileDate.Hour * 10000 + fileDate.Minute * 100 + fileDate.Second).ToString)
+            sSql.AppendLine("  (ファイル日付 > " & (fileDate.Year * 10000 + fileDate.Month * 100 + fileDate.Day).ToString)
+            sSql.AppendLine("  OR (ファイル日付 = " & (fileDate.Year * 10000 + fileDate.Month * 100 + fileDate.Day).ToString & " AND ファイル時刻 >= " & (fileDate.Hour * 10000 + fileDate.Minute * 100 + fileDate.Second).ToString & "))")
             sSql.AppendLine("ORDER BY")
             sSql.AppendLine("  ID DESC")
 
             Dim dba As New ADODB.Recordset
             dba.Open(sSql.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+            Try
 
-            ' The rows are ordered by ID DESC, so only the first row, the latest matching import,
-            ' is used.
-            If dba.EOF = False Then
-                KamokuDate.File = fileDate
+                ' The rows are ordered by ID DESC, so only the first row, the latest matching import,
+                ' is used.
+                If dba.EOF = False Then
+                    KamokuDate.File = fileDate.AddTicks(-(fileDate.Ticks Mod TimeSpan.TicksPerSecond))
 
-                Dim iDate As Integer = dba.Fields("ファイル日付").Value
-                Dim iTime As Integer = dba.Fields("ファイル時刻").Value
-                ' The packed values are split by integer division and Mod, so a time of 140509
-                ' becomes 14, 5 and 9. A stored value that is not a real date or time throws here.
-                Dim dateBase As New Date(iDate \ 10000, iDate \ 100 Mod 100, iDate Mod 100, iTime \ 10000, iTime \ 100 Mod 100, iTime Mod 100)
+                    Dim iDate As Integer = dba.Fields("ファイル日付").Value
+                    Dim iTime As Integer = dba.Fields("ファイル時刻").Value
+                    ' The packed values are split by integer division and Mod, so a time of 140509
+                    ' becomes 14, 5 and 9. A stored value that is not a real date or time throws here.
+                    Dim dateBase As New Date(iDate \ 10000, iDate \ 100 Mod 100, iDate Mod 100, iTime \ 10000, iTime \ 100 Mod 100, iTime Mod 100)
 
-                KamokuDate.DataBase = dateBase
+                    KamokuDate.DataBase = dateBase
 
-                'ファイルの時刻とデータベースの時刻を比較する
-                If Date.Compare(KamokuDate.File, KamokuDate.DataBase) = 0 Then
-                    result = 0
-                ElseIf Date.Compare(KamokuDate.File, KamokuDate.DataBase) > 0 Then
-                    result = 1
-                Else
-                    result = -1
+                    'ファイルの時刻とデータベースの時刻を比較する
+                    If Date.Compare(KamokuDate.File, KamokuDate.DataBase) = 0 Then
+                        result = 0
+                    ElseIf Date.Compare(KamokuDate.File, KamokuDate.DataBase) > 0 Then
+                        result = 1
+                    Else
+                        result = -1
+                    End If
+
                 End If
-
-            End If
+            Finally
+                dba.Close()
+            End Try
 
         End If
 
