@@ -201,6 +201,7 @@ Module ModuleMibarai
                                         ' is judged only on the last row of each voucher date,
                                         ' after every row of that date has changed it.
                                         If Not .EOF Then
+                                            MaeMotochouDate = CDate(.Fields("伝票日付").Value)
                                             .MoveNext()
                                             If Not .EOF Then
                                                 If MaeMotochouDate <> .Fields("伝票日付").Value Then
@@ -217,8 +218,8 @@ Module ModuleMibarai
                                         If bLoopOut Then
                                             ' A zero or negative balance at the end of a date
                                             ' means everything so far is covered. All unpaid rows
-                                            ' of this account with ID up to the current row are
-                                            ' marked paid. This uses ID order, not date order.
+                                            ' of this account with ID up to the current row and
+                                            ' no later voucher date are marked paid.
                                             If ZanKarikata <= 0 Then
                                                 ' 相手科目の消し込みをした後，自分の科目で消し込みが行われなかった場合はここで後処理を行う
                                                 ' と言うより，未払科目は常に残高がプラス(借方残/未消込フラグオン)のはずで，
@@ -228,8 +229,12 @@ Module ModuleMibarai
                                                              "WHERE 事業区分 = " & KeiriKubun.Code & _
                                                              " AND 振込済み = False" & _
                                                              " AND (貸方科目 = " & lngFusaiMibarai(i) & " OR 借方科目 = " & lngFusaiMibarai(i) & ")" & _
-                                                             " AND ID <= " & .Fields("ID").Value)
-                                                DB.Execute(SqlUpd.ToString)
+                                                             " AND ID <= " & .Fields("ID").Value & " AND 伝票日付 <= @伝票日付")
+                                                Dim CmdUpd As New ADODB.Command
+                                                CmdUpd.ActiveConnection = DB
+                                                CmdUpd.CommandText = SqlUpd.ToString
+                                                CmdUpd.Parameters("@伝票日付").Value = .Fields("伝票日付").Value
+                                                CmdUpd.Execute()
 
                                                 ii = 0
                                                 Mibarai = Nothing
@@ -277,9 +282,10 @@ Module ModuleMibarai
 
             Debug.Print("MibaraiHandle END " & Now.ToString)
         Catch ex As Exception
-            ' Any error stops the remaining accounts. The message goes to the console only, and
-            ' the caller is not told.
+            ' Any error stops the remaining accounts. The message goes to the console, and the
+            ' error is passed on to the caller.
             Console.Write(ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -333,7 +339,7 @@ Module ModuleMibarai
 
     ''' <summary>
     ''' Builds "事業区分 = k AND ( ID = a OR ID = b ... )" so only the listed rows of this division are
-    ''' marked paid. Errors are swallowed.
+    ''' marked paid. Errors are passed on to the caller.
     ''' </summary>
     Private Sub SetAiteKamokuFurikomiZumi(ByVal KeiriKubun As Integer, ByRef Mibarai() As stMibarai)
         Try
@@ -357,6 +363,7 @@ Module ModuleMibarai
                 DB.Execute(SQL.ToString)
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -407,6 +414,7 @@ Module ModuleMibarai
                 End If
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
