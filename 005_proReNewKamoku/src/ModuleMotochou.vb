@@ -185,6 +185,8 @@ Module ModuleMotochou
 
             End Try
 
+            DB.CommitTrans()
+
             ' Resets the bar, and DoEvents lets the form repaint before returning.
             MyP_Bar.Value = 0
             Application.DoEvents()
@@ -192,7 +194,12 @@ Module ModuleMotochou
             ' Any failure returns False after showing the message. RS is still closed by the inner
             ' Finally.
             RV = False
+            If RSM.EditMode <> ADODB.EditModeEnum.adEditNone Then RSM.CancelUpdate()
+            DB.RollbackTrans()
             MessageBox.Show(ex.Message & vbCrLf & "再計算に失敗しました。", "再計算", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            RSS.Close()
+            RSM.Close()
         End Try
 
         Return RV
