@@ -7,7 +7,7 @@ Partial Module ModuleZandaka
     Public TempTotalCode As Integer
     Public TempFlag As Boolean
 
-    Public Sub GetGUSSZ(ByVal KeiriKubun As Short, ByVal Result_L As Decimal, ByVal Result_R As Decimal, ByVal TargetYear As Integer, ByVal TargetMonth As Integer)
+    Public Sub GetGUSSZ(ByVal KeiriKubun As Short, ByRef Result_L As Decimal, ByRef Result_R As Decimal, ByVal TargetYear As Integer, ByVal TargetMonth As Integer)
         Result_L = 0
         Result_R = 0
 
