@@ -130,13 +130,13 @@ Partial Module ModuleZandaka
                                             ' parent.
                                             If Not sagaku_password.EOF Then
 
-                                                cmd_update.Parameters("@固定コード").Value = Kotei_Code
-                                                cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
-                                                cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
-                                                cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_98").Value)))
-                                                cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
-                                                cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
-                                                cmd_update.Execute()
+                                                    cmd_update.Parameters("@固定コード").Value = Kotei_Code
+                                                    cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_98").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
+                                                    cmd_update.Execute()
 
                                             End If
                                         Finally
@@ -150,7 +150,7 @@ Partial Module ModuleZandaka
                                         sagaku_password = cmd_select_sagaku.Execute
 
                                         Try
-
+                                            If Not sagaku_password.EOF Then
                                             cmd_update.Parameters("@固定コード").Value = 980903
                                             cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
                                             cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
@@ -158,7 +158,7 @@ Partial Module ModuleZandaka
                                             cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
                                             cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
                                             cmd_update.Execute()
-
+                                            End If
                                         Finally
                                             sagaku_password.Close()
                                         End Try
