@@ -55,7 +55,7 @@ Partial Module ModuleZandaka
         T_DB = New Recordset
         ' T_DB is opened updatable on this division's rows only. Every later ADOFindFirst result
         ' replaces it, so all finds and inserts stay within this division.
-        T_DB.Open(wSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic, CommandTypeEnum.adCmdTableDirect)
+        T_DB.Open(wSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic, CommandTypeEnum.adCmdText)
 
         Dim TotalCodeDummy As Integer
         Dim SS0820 As Decimal
@@ -165,6 +165,7 @@ Partial Module ModuleZandaka
                                     '***** 科目データ作成 *****
                                     T_DB = ADOFindFirst(T_DB, "固定コード = " & T_Main.Fields("借方科目").Value.ToString)
                                     If T_DB.EOF Then
+                                        ID = ID + 1
                                         T_DB.AddNew()
                                         T_DB.Fields("ID").Value = ID
                                         T_DB.Fields("固定コード").Value = T_Main.Fields("借方科目").Value
@@ -225,6 +226,7 @@ Partial Module ModuleZandaka
 
                                     Catch ex As Exception
                                         Console.Write(ex.Message)
+                                        TotalCode = 0
                                     End Try
 
                                 Loop
@@ -258,6 +260,7 @@ Partial Module ModuleZandaka
 
                                         Catch ex As Exception
                                             Console.Write(ex.Message)
+                                            TotalCode = 0
                                         End Try
 
                                     Loop
@@ -324,6 +327,7 @@ Partial Module ModuleZandaka
 
                                     Catch ex As Exception
                                         Console.Write(ex.Message)
+                                        TotalCode = 0
                                     End Try
 
                                 Loop
@@ -356,6 +360,7 @@ Partial Module ModuleZandaka
 
                                         Catch ex As Exception
                                             Console.Write(ex.Message)
+                                            TotalCode = 0
                                         End Try
 
                                     Loop
@@ -794,8 +799,8 @@ Partial Module ModuleZandaka
                 ' amounts and taxes at 0.
                 T_DB = ADOFindFirst(T_DB, "固定コード = " & 850000)
                 If T_DB.EOF = False Then
-                    WarikakeKari1 = T_DB.Fields("借方計").Value
-                    WarikakeKasi1 = T_DB.Fields("貸方計").Value
+                    WarikakeKari1 = If(IsDBNull(T_DB.Fields("借方計").Value), 0, T_DB.Fields("借方計").Value)
+                    WarikakeKasi1 = If(IsDBNull(T_DB.Fields("貸方計").Value), 0, T_DB.Fields("貸方計").Value)
                     stWarikake1.Tax99 = If(IsDBNull(T_DB.Fields("内部取引_99").Value), 0, T_DB.Fields("内部取引_99").Value)
                     stWarikake1.Tax98 = If(IsDBNull(T_DB.Fields("内部取引_98").Value), 0, T_DB.Fields("内部取引_98").Value)
                     stWarikake1.Tax97 = If(IsDBNull(T_DB.Fields("内部取引_97").Value), 0, T_DB.Fields("内部取引_97").Value)
@@ -810,8 +815,8 @@ Partial Module ModuleZandaka
                 stWarikake2.Tax91 = 0
                 T_DB = ADOFindFirst(T_DB, "固定コード = " & 860000)
                 If T_DB.EOF = False Then
-                    WarikakeKari2 = T_DB.Fields("借方計").Value
-                    WarikakeKasi2 = T_DB.Fields("貸方計").Value
+                    WarikakeKari2 = If(IsDBNull(T_DB.Fields("借方計").Value), 0, T_DB.Fields("借方計").Value)
+                    WarikakeKasi2 = If(IsDBNull(T_DB.Fields("貸方計").Value), 0, T_DB.Fields("貸方計").Value)
                     stWarikake2.Tax99 = If(IsDBNull(T_DB.Fields("内部取引_99").Value), 0, T_DB.Fields("内部取引_99").Value)
                     stWarikake2.Tax98 = If(IsDBNull(T_DB.Fields("内部取引_98").Value), 0, T_DB.Fields("内部取引_98").Value)
                     stWarikake2.Tax97 = If(IsDBNull(T_DB.Fields("内部取引_97").Value), 0, T_DB.Fields("内部取引_97").Value)
@@ -826,8 +831,8 @@ Partial Module ModuleZandaka
                 stWarikake3.Tax91 = 0
                 T_DB = ADOFindFirst(T_DB, "固定コード = " & 870000)
                 If T_DB.EOF = False Then
-                    WarikakeKari3 = T_DB.Fields("借方計").Value
-                    WarikakeKasi3 = T_DB.Fields("貸方計").Value
+                    WarikakeKari3 = If(IsDBNull(T_DB.Fields("借方計").Value), 0, T_DB.Fields("借方計").Value)
+                    WarikakeKasi3 = If(IsDBNull(T_DB.Fields("貸方計").Value), 0, T_DB.Fields("貸方計").Value)
                     stWarikake3.Tax99 = If(IsDBNull(T_DB.Fields("内部取引_99").Value), 0, T_DB.Fields("内部取引_99").Value)
                     stWarikake3.Tax98 = If(IsDBNull(T_DB.Fields("内部取引_98").Value), 0, T_DB.Fields("内部取引_98").Value)
                     stWarikake3.Tax97 = If(IsDBNull(T_DB.Fields("内部取引_97").Value), 0, T_DB.Fields("内部取引_97").Value)
@@ -842,8 +847,8 @@ Partial Module ModuleZandaka
                 stWarikake4.Tax91 = 0
                 T_DB = ADOFindFirst(T_DB, "固定コード = " & 880000)
                 If T_DB.EOF = False Then
-                    WarikakeKari4 = T_DB.Fields("借方計").Value
-                    WarikakeKasi4 = T_DB.Fields("貸方計").Value
+                    WarikakeKari4 = If(IsDBNull(T_DB.Fields("借方計").Value), 0, T_DB.Fields("借方計").Value)
+                    WarikakeKasi4 = If(IsDBNull(T_DB.Fields("貸方計").Value), 0, T_DB.Fields("貸方計").Value)
                     stWarikake4.Tax99 = If(IsDBNull(T_DB.Fields("内部取引_99").Value), 0, T_DB.Fields("内部取引_99").Value)
                     stWarikake4.Tax98 = If(IsDBNull(T_DB.Fields("内部取引_98").Value), 0, T_DB.Fields("内部取引_98").Value)
                     stWarikake4.Tax97 = If(IsDBNull(T_DB.Fields("内部取引_97").Value), 0, T_DB.Fields("内部取引_97").Value)
@@ -856,8 +861,8 @@ Partial Module ModuleZandaka
                 ' inside stJigyouTotal.
                 T_DB = ADOFindFirst(T_DB, "固定コード = " & 980901)
                 If T_DB.EOF = False Then
-                    FurikaeKari = T_DB.Fields("借方計").Value
-                    FurikaeKasi = T_DB.Fields("貸方計").Value
+                    FurikaeKari = If(IsDBNull(T_DB.Fields("借方計").Value), 0, T_DB.Fields("借方計").Value)
+                    FurikaeKasi = If(IsDBNull(T_DB.Fields("貸方計").Value), 0, T_DB.Fields("貸方計").Value)
                 End If
 
                 ' The carry-forward amount is the 980903 totals plus rows 850000, 860000, 870000,
@@ -1047,7 +1052,7 @@ Partial Module ModuleZandaka
                 If T_DB.EOF Then
                     T_DB.AddNew()
                     T_DB.Fields("ID").Value = ID
-                    T_DB.Fields("固定コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JIKI_KURIKOSI
+                    T_DB.Fields("固定コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_JUNSISAN_GOKEI
                     T_DB.Fields("科目コード").Value = DBNull.Value
                     T_DB.Fields("事業区分").Value = KeiriKubun
                 End If
