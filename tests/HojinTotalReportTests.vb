@@ -54,9 +54,10 @@ Public Class HojinTotalReportTests
         Next
     End Sub
 
-    ' 印刷 of report button totalType in menu mode (SubMenuMode); the preview's cells as text.
-    Private Shared Function Print(ByVal mode As Integer, ByVal totalType As Integer) As String
+    ' 印刷 of report button totalType in menu mode (SubMenuMode), after extra SQL if any; the preview's cells as text.
+    Private Shared Function Print(ByVal mode As Integer, ByVal totalType As Integer, Optional ByVal sql As String = "") As String
         OpenImported()
+        If sql <> "" Then HojinTotal.ModuleApplication.DB.Execute(sql)
         HojinTotal.ModuleApplication.SubMenuMode = mode
         Using f As New HojinTotal.frmRptReady
             f.Show()
@@ -96,6 +97,14 @@ Public Class HojinTotalReportTests
     Public Sub BreakdownPutsEachFacilityInItsColumn()
         Dim text As String = Print(4, 4)
         Assert.Contains("**経理区分金額1(0,5)" & vbTab & "1200000" & vbLf & "**経理区分金額2(0,5)" & vbTab & "600000", text)
+    End Sub
+
+    ' Five groups fill one page of six columns with 内部取引消去, so 法人合計 heads the next page only.
+    <Fact>
+    Public Sub BreakdownPutsTheColumnPastAFullPageOnTheNextPage()
+        Dim text As String = Print(1, 3, "INSERT INTO M_グループ (Code, 用紙サイズ, グループ名, グループデータ, 種別, 表示順番, グループ名_2) VALUES (3, 0, '三', '001001', 1, 3, ''), (4, 0, '四', '001001', 1, 4, ''), (5, 0, '五', '001001', 1, 5, '')")
+        Assert.Contains("**経理区分名1" & vbTab & "法人合計" & vbLf, text)
+        Assert.DoesNotContain("**経理区分名7", text)
     End Sub
 
     <Fact>

@@ -170,7 +170,7 @@ Public Class BreakDown
                     For cntL = 0 To MaxCols - 1 Step 1
                     Next cntL
                 Else
-                    For cntL = 0 To MaxCols - 1 Step 1
+                    For cntL = 0 To Math.Min(MaxCols - 1, UBound(KeiriInfo) - colIndex) Step 1
                         ''  科目金額入力
                         If KeiriInfo(colIndex + cntL).SisetuKeiri(0).SisetuCode > 0 Then
                             If KeiriInfo(colIndex + cntL).SisetuKeiri(0).keiriCode > 0 Then
@@ -191,7 +191,7 @@ Public Class BreakDown
                 If KamokuJouhouArray.Item(j).TotalFlag = True Then
                     XlsReport.Cell("**科目名0", 0, NowLines).Attr.BackColor = AdvanceSoftware.VBReport7.xlColor.xlColorAqua
                     XlsReport.Cell("A" & NowLines + 7 & ":R" & NowLines + 7).Attr.MergeCells = True
-                    For jj = 0 To MaxCols Step 1
+                    For jj = 0 To MaxCols - 1 Step 1
                         XlsReport.Cell("**経理区分金額" & (jj + 1).ToString, 0, NowLines).Attr.BackColor = AdvanceSoftware.VBReport7.xlColor.xlColorAqua
                     Next
                 End If
@@ -201,7 +201,7 @@ Public Class BreakDown
             ' Once the last unit has been written, colIndex passes the bound and the Do loop ends.
             colIndex = colIndex + MaxCols
             '' 最終列まで出力したら終了
-            If colIndex < UBound(KeiriInfo) Then
+            If colIndex <= UBound(KeiriInfo) Then
 
                 If NewPrint = False Then
                     ' In the sheet-per-page layout, page numbers keep counting across unit groups.
@@ -302,7 +302,7 @@ Public Class BreakDown
 
 
             Dim k As Integer
-            For k = 0 To Me.MaxCols Step 1
+            For k = 0 To Me.MaxCols - 1 Step 1
                 'カラム分登録
                 If k + Col < UBound(KeiriInfo) + 1 Then
                     ' If both titles are present, they fill two rows, with the second one row
@@ -367,7 +367,7 @@ Public Class BreakDown
 
 
         Dim k As Integer
-        For k = 0 To Me.MaxCols Step 1
+        For k = 0 To Me.MaxCols - 1 Step 1
             'カラム分登録
             If k + Col < UBound(KeiriInfo) + 1 Then
                 If KeiriInfo(k + Col).colTitle1.Trim <> "" And KeiriInfo(k + Col).colTitle2.Trim <> "" Then
