@@ -262,7 +262,7 @@ Public Class ClassKamoku
         KAMOKU_KIMATU_ZAIRYOU = 660120                      '材料-期末材料棚卸高
         KAMOKU_RIYOUSYA_TINGIN = 660200                     '利用者負担軽減額
         KAMOKU_GAITYU_GAIBU = 660300                        '外部注
-        KAMOKU_GAITYU_NAIBU = 6603100                       '内部注
+        KAMOKU_GAITYU_NAIBU = 660310                        '内部注
         KAMOKU_FUKURIKOUSEI = 660400                        '複合月(福祉用具)-事業費合計
     End Enum
 
