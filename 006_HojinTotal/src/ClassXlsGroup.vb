@@ -145,10 +145,10 @@ Public Class ClassXlsGroup
                         If rs.EOF Then
                             nextRec = True
                         Else
-                            ' With no following row, or a following Code below 0, the header has
-                            ' no detail rows and nextRec stays True, so only the heading page is
-                            ' produced.
-                            If (If(IsDBNull(rs.Fields("Code").Value), 0, rs.Fields("Code").Value) < 0) Then
+                            ' With no following row, a following Code below 0, or a following
+                            ' header row, the header has no detail rows and nextRec stays True, so
+                            ' only the heading page is produced.
+                            If (If(IsDBNull(rs.Fields("Code").Value), 0, rs.Fields("Code").Value) < 0) OrElse If(IsDBNull(rs.Fields("表示順番").Value), 0, rs.Fields("表示順番").Value) = 0 Then
                                 nextRec = True
                             End If
                         End If
@@ -428,11 +428,11 @@ Public Class ClassXlsGroup
 
         sql = New System.Text.StringBuilder
         sql.AppendLine("SELECT")
-        ' The maximum comes from M_グループ even though the rows read are K_開示拠点. The cap at the
-        ' increment keeps Value in range whatever the two counts are.
+        ' The maximum comes from K_開示拠点, the rows read below. The cap at the increment keeps
+        ' Value in range.
         sql.AppendLine("  COUNT(Code) AS レコード数")
         sql.AppendLine("FROM")
-        sql.AppendLine("  M_グループ")
+        sql.AppendLine("  K_開示拠点")
 
         Dim rs2 As New ADODB.Recordset
         rs2.Open(sql.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
@@ -484,7 +484,7 @@ Public Class ClassXlsGroup
                         If rs.EOF Then
                             nextRec = True
                         Else
-                            If (If(IsDBNull(rs.Fields("Code").Value), 0, rs.Fields("Code").Value) < 0) Then
+                            If (If(IsDBNull(rs.Fields("Code").Value), 0, rs.Fields("Code").Value) < 0) OrElse If(IsDBNull(rs.Fields("表示順番").Value), 0, rs.Fields("表示順番").Value) = 0 Then
                                 nextRec = True
                             End If
                         End If
