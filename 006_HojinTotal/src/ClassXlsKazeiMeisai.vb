@@ -309,6 +309,8 @@ Public Class ClassXlsKazeiMeisai
                         LinCount = 0
                         'ページヘッダー
                         NextPageRepeat(PageCount)
+                        oldServiceMergeCells = LinCount
+                        oldSiteMergeCells = LinCount
                     End If
 
                     'サービス集計
@@ -688,13 +690,13 @@ Public Class ClassXlsKazeiMeisai
 
         ' Consecutive entries with the same SisetuCode are folded into one term. Example, with the
         ' table prefix omitted: entries (5,3), (5,4), (7,1) give AND ( (施設Code=5 AND (事業区分 IN (3,
-        ' 4))) OR (施設Code=7 AND (事業区分 IN (1))) ). This branch reads from index 1. A negative
+        ' 4))) OR (施設Code=7 AND (事業区分 IN (1))) ). This branch reads from index 0. A negative
         ' UBound adds no facility filter, so every facility for the month is returned.
         If UBound(KeiriInfo(1).SisetuKeiri) > 0 Then
             strSQL.AppendLine(" AND (")
-            For i = 1 To UBound(KeiriInfo(1).SisetuKeiri)
+            For i = 0 To UBound(KeiriInfo(1).SisetuKeiri)
                 If oldBuka <> KeiriInfo(1).SisetuKeiri(i).SisetuCode Then
-                    If i > 1 Then
+                    If i > 0 Then
                         ' This closes the previous facility's IN list and both of its groups
                         ' before the OR. It is skipped for the first entry.
                         tmp &= "))) OR"

@@ -620,12 +620,11 @@ jmpEnd:
         If UBound(KeiriInfo(1).SisetuKeiri) > 0 Then
             ' 施設が複数の時 2009.07.03
             s.AppendLine(" AND (")
-            ' In this branch the loop starts at 1, so element 0 is not read.
-            For i = 1 To UBound(KeiriInfo(1).SisetuKeiri)
+            For i = 0 To UBound(KeiriInfo(1).SisetuKeiri)
                 ' SisetuCode starts at 0, so the first entry opens a new group whenever its code
                 ' is not 0.
                 If SisetuCode <> KeiriInfo(1).SisetuKeiri(i).SisetuCode Then
-                    If i > 1 Then
+                    If i > 0 Then
                         strKomonji = strKomonji & "))) OR"
                     End If
                     If strKomonji <> "" Then s.AppendLine(strKomonji)
