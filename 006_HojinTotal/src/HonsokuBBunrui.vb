@@ -277,14 +277,14 @@ Public Class HonsokuBBunrui
 
 
             Lkazei = syunyu.Kazei + syunyu.Kazei111 + syunyu.Kazei112 + syunyu.Kazei113 + syunyu.Kazei114 + syunyu.Kazei115
-            ' 課税_8 takes the same total as XlsPrint plus Kazei1101 to Kazei1151, while Lkazei10
+            ' 課税_8 takes the same total as XlsPrint plus Kazei1101 to Kazei1161, while Lkazei10
             ' and Lkazei8k below feed the _10 and _K8 columns. With the figures Kazei 100,
             ' Kazei111 200, Kazei1111 50 and Kazei1112 30, 課税_8 is 350 and 課税_10 is 30.
             Lkazei = Lkazei + syunyu.Kazei116
-            Lkazei = Lkazei + (syunyu.Kazei1101 + syunyu.Kazei1111 + syunyu.Kazei1121 + syunyu.Kazei1131 + syunyu.Kazei1141 + syunyu.Kazei1151)
+            Lkazei = Lkazei + (syunyu.Kazei1101 + syunyu.Kazei1111 + syunyu.Kazei1121 + syunyu.Kazei1131 + syunyu.Kazei1141 + syunyu.Kazei1151 + syunyu.Kazei1161)
 
-            Lkazei10 = syunyu.Kazei1102 + syunyu.Kazei1112 + syunyu.Kazei1122 + syunyu.Kazei1132 + syunyu.Kazei1142 + syunyu.Kazei1152
-            Lkazei8k = syunyu.Kazei1103 + syunyu.Kazei1113 + syunyu.Kazei1123 + syunyu.Kazei1133 + syunyu.Kazei1143 + syunyu.Kazei1153
+            Lkazei10 = syunyu.Kazei1102 + syunyu.Kazei1112 + syunyu.Kazei1122 + syunyu.Kazei1132 + syunyu.Kazei1142 + syunyu.Kazei1152 + syunyu.Kazei1162
+            Lkazei8k = syunyu.Kazei1103 + syunyu.Kazei1113 + syunyu.Kazei1123 + syunyu.Kazei1133 + syunyu.Kazei1143 + syunyu.Kazei1153 + syunyu.Kazei1163
 
             ' ﾌｫｰﾏｯﾄ設定
             XlsReport.Cell("**T／B1", NOT_FLAG, iLine).Attr.Format = BaseInfo.repFormat
