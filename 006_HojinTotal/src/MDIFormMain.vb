@@ -345,6 +345,8 @@ skip_ad:
                     ' The original file is overwritten only after compaction has succeeded; on an
                     ' error it is left untouched.
                     My.Computer.FileSystem.MoveFile(srcDBPath, srcDBName, True)
+                    mForm.Close()
+                    mForm.Dispose()
                 Catch ex As Exception
                     If (mForm Is Nothing) = False Then
                         mForm.Close()
