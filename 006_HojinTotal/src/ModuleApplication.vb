@@ -106,7 +106,7 @@ Module ModuleApplication
     Public Function GetApplicationTitle(ByVal frm As System.Windows.Forms.Form) As String
         Dim p As System.Diagnostics.Process
         For Each p In System.Diagnostics.Process.GetProcesses()
-            If p.MainWindowHandle <> IntPtr.Zero Then
+            If p.Id = System.Diagnostics.Process.GetCurrentProcess().Id AndAlso p.MainWindowHandle <> IntPtr.Zero Then
                 Return p.MainWindowTitle
             End If
         Next p
