@@ -660,8 +660,12 @@ Module ModuleDB_Update
         ' Restrictions are catalog, schema and table name. Nothing leaves catalog and schema
         ' unfiltered.
         REC = DB.OpenSchema(ADODB.SchemaEnum.adSchemaTables, New Object() {Nothing, Nothing, TableName})
-        If REC.EOF = False Then Return True
-        Return False
+        Try
+            If REC.EOF = False Then Return True
+            Return False
+        Finally
+            REC.Close()
+        End Try
 
     End Function
 
@@ -672,8 +676,12 @@ Module ModuleDB_Update
         ' Restrictions are catalog, schema, table and column name. A row means the column exists
         ' on that table.
         REC = DB.OpenSchema(ADODB.SchemaEnum.adSchemaColumns, New Object() {Nothing, Nothing, TableName, FieldName})
-        If REC.EOF = False Then Return True
-        Return False
+        Try
+            If REC.EOF = False Then Return True
+            Return False
+        Finally
+            REC.Close()
+        End Try
 
     End Function
 
@@ -685,7 +693,7 @@ Module ModuleDB_Update
         REC = DB.OpenSchema(ADODB.SchemaEnum.adSchemaColumns, New Object() {Nothing, Nothing, TableName, FieldName})
         Try
             If REC.EOF = False Then
-                If REC.Fields("COLUMN_NAME").Type = FieldEnum Then
+                If REC.Fields("DATA_TYPE").Value = FieldEnum Then
                     Return True
                 Else
                     Return False
