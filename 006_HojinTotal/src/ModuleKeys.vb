@@ -72,10 +72,10 @@ Module ModuleKeys
 
         CtrlC = Chr(3)
 
-        ' Ctrl+C arrives as Chr(3), so copying keeps the selection. Any other key clears the
+        ' Ctrl+C arrives as Chr(3), so copying keeps the selection. Any printable key clears the
         ' selection first, so the length check below counts the text without it.
-        If textBox.SelectionLength > 0 AndAlso key <> CtrlC Then
-            'テキストボックスで文字が選択されて、コピー(Ctrl+C)以外の場合は、
+        If textBox.SelectionLength > 0 AndAlso key <> CtrlC AndAlso key >= " "c Then
+            'テキストボックスで文字が選択されて、印字可能な文字が入力された場合は、
             '選択文字列を消去する
 
             'KeyDown中に、テキストボックスの選択文字列を解除するため、
