@@ -1253,8 +1253,8 @@ Partial Module ModuleReport
         '施設残高をClose
         If BaseInfo.repUsed = False Then
             ' Facility recordsets exist only when BaseInfo.repUsed is False.
-            For SisoToriY = 1 To UBound(SisoToriTrs, 1)
-                For SisoToriZ = 1 To UBound(SisoToriTrs, 2)
+            For SisoToriY = 0 To UBound(SisoToriTrs, 1)
+                For SisoToriZ = 0 To UBound(SisoToriTrs, 2)
                     SisoToriTrs(SisoToriY, SisoToriZ).Close()
                     SisoToriTrs(SisoToriY, SisoToriZ) = Nothing
                 Next
