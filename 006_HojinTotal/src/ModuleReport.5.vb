@@ -157,6 +157,8 @@ Partial Module ModuleReport
                     ''データが読み込まれた場合
                     TYear = If(IsNumeric(rs.Fields("Year").Value), CInt(rs.Fields("Year").Value), Today.Year)
                     sMonth = If(IsNumeric(rs.Fields("Month").Value), CInt(rs.Fields("Month").Value), Today.Month)
+                Else
+                    TYear = Today.Year
                 End If
             Finally
                 rs.Close()
@@ -278,6 +280,8 @@ Partial Module ModuleReport
                 'データが読み込まれた場合
                 TYear = If(IsNumeric(rs.Fields("Year").Value), CInt(rs.Fields("Year").Value), Today.Year)
                 sMonth = If(IsNumeric(rs.Fields("Month").Value), CInt(rs.Fields("Month").Value), Today.Month)
+            Else
+                TYear = Today.Year
 
             End If
         Finally
@@ -378,6 +382,8 @@ Partial Module ModuleReport
                 'データが読み込まれた場合
                 TYear = If(IsNumeric(rs.Fields("Year").Value), CInt(rs.Fields("Year").Value), Today.Year)
                 sMonth = If(IsNumeric(rs.Fields("Month").Value), CInt(rs.Fields("Month").Value), Today.Month)
+            Else
+                TYear = Today.Year
             End If
         Finally
             rs.Close()
@@ -470,6 +476,8 @@ Partial Module ModuleReport
                 'データが読み込まれた場合
                 TYear = If(IsNumeric(rs.Fields("Year").Value), CInt(rs.Fields("Year").Value), Today.Year)
                 sMonth = If(IsNumeric(rs.Fields("Month").Value), CInt(rs.Fields("Month").Value), Today.Month)
+            Else
+                TYear = Today.Year
             End If
         Finally
             rs.Close()
