@@ -24,6 +24,7 @@ Partial Module ModuleReport
 		If AfterYear = 0 And AfterMonth = 0 Then
 			' URS has repCols + 1 slots indexed by KeiriInfo position, so UBound(KeiriInfo) must
 			' not exceed BaseInfo.repCols.
+			CloseURS()
 			URS = New ADODB.Recordset(BaseInfo.repCols) {}
 
 			For UBoundKEIRI = 0 To UBound(KeiriInfo)
@@ -35,7 +36,7 @@ Partial Module ModuleReport
 					Case 99999
 						strSQL.AppendLine("SELECT")
 						strSQL.AppendLine(" 固定コード,")
-						If PrintType < 9 Then
+						If Not CheckYosanPrintType() Then
 							strSQL.AppendLine(" Sum(内部取引_99) AS 残高の合計,")
 						Else
 							strSQL.AppendLine(" Sum(予算内部取引_99集計) AS 予算の合計")
@@ -43,7 +44,7 @@ Partial Module ModuleReport
 					Case 99998
 						strSQL.AppendLine("SELECT")
 						strSQL.AppendLine(" 固定コード,")
-						If PrintType < 9 Then
+						If Not CheckYosanPrintType() Then
 							strSQL.AppendLine(" Sum(内部取引_98) AS 残高の合計,")
 						Else
 							strSQL.AppendLine(" Sum(予算内部取引_98集計) AS 予算の合計")
@@ -51,7 +52,7 @@ Partial Module ModuleReport
 					Case 99997
 						strSQL.AppendLine("SELECT")
 						strSQL.AppendLine(" 固定コード,")
-						If PrintType < 9 Then
+						If Not CheckYosanPrintType() Then
 							strSQL.AppendLine(" Sum(内部取引_97) AS 残高の合計,")
 						Else
 							strSQL.AppendLine(" Sum(予算内部取引_97集計) AS 予算の合計")
@@ -208,7 +209,7 @@ Partial Module ModuleReport
 						' code. A facility that reappears later opens a second OR group, which
 						' matches the same rows.
 						If intNowSisetuCode <> KeiriInfo(UBoundKEIRI).SisetuKeiri(UBoundSISETU).SisetuCode Then
-							If UBoundSISETU > 0 Then
+							If NowSisetuWhereField <> "" Then
 								NowSisetuWhereField = NowSisetuWhereField + "))) OR"
 							End If
 
@@ -289,6 +290,16 @@ Partial Module ModuleReport
 		Return False
 	End Function
 
+	''' <summary>
+	''' 開いている印刷用のレコードセットを閉じます。
+	''' </summary>
+	Private Sub CloseURS()
+		If URS Is Nothing Then Exit Sub
+		For Each rs As ADODB.Recordset In URS
+			If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+		Next
+	End Sub
+
 
 	''' <summary>
 	''' 予算の印刷に必要なデータを取得します。
@@ -297,6 +308,7 @@ Partial Module ModuleReport
 		' ReDim without Preserve drops the recordsets from SetUtiwakeKingaku. Only slot 1
 		' (prior-year or budget figures) and slot 2 (current figures) are filled, and only
 		' KeiriInfo(1) is used as the filter.
+		CloseURS()
 		ReDim URS(2)
 		Dim UBoundSISETU As Integer
 		Dim dbRecCnt As Integer
@@ -328,11 +340,11 @@ Partial Module ModuleReport
 			strSQL.AppendLine("  M_予算")
 		Else
 			Select Case PrintType
-				Case -1, 1, 2
+				Case -1, 1
 					strSQL.AppendLine("  SUM(前年度内部取引_97差額残高) AS 前年度残高の合計")
-				Case 3
+				Case 2
 					strSQL.AppendLine("  SUM(前年度内部取引_98差額残高) AS 前年度残高の合計")
-				Case -4, 4
+				Case -4, 3, 4
 					strSQL.AppendLine("  SUM(前年度内部取引_99差額残高) AS 前年度残高の合計")
 				Case Else
 					strSQL.AppendLine("  SUM(前年度残高) AS 前年度残高の合計")
@@ -396,7 +408,13 @@ Partial Module ModuleReport
 				strSQL.AppendLine(" 固定コード,")
 				strSQL.AppendLine(" SUM(式内部取引_97差額) AS 残高の合計")
 
-			Case -4, 4
+			Case 2
+				'残高
+				strSQL.AppendLine("SELECT")
+				strSQL.AppendLine(" 固定コード,")
+				strSQL.AppendLine(" SUM(式内部取引_98差額) AS 残高の合計")
+
+			Case -4, 3, 4
 				'残高
 				strSQL.AppendLine("SELECT")
 				strSQL.AppendLine(" 固定コード,")
@@ -453,7 +471,11 @@ Partial Module ModuleReport
 
 		'施設、科目等で絞込
 		If UBound(KeiriInfo(1).SisetuKeiri) > 0 Then
-			strSQL.AppendLine(" AND (")
+			If PrintType = -1 Or PrintType = -4 Or PrintType = -5 Or (PrintType >= 1 And PrintType < 9) Or (PrintType >= 13 And PrintType < 18) Then
+				strSQL.AppendLine(" AND (")
+			Else
+				strSQL.AppendLine("(")
+			End If
 			For UBoundSISETU = 0 To UBound(KeiriInfo(1).SisetuKeiri)
 				If intNowSisetuCode <> KeiriInfo(1).SisetuKeiri(UBoundSISETU).SisetuCode Then
 					If UBoundSISETU > 0 Then
@@ -496,7 +518,7 @@ Partial Module ModuleReport
 		URS(2).Open(strSQL.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 		URS(2).Fields("固定コード").Properties("Optimize").Value = True
 
-		TotalKingaku(year, month, Kaiji, KaijiGroupNo)
+		If TotalKingaku(year, month, Kaiji, KaijiGroupNo) = False Then Return False
 
 		SetYosan = True
 	End Function
