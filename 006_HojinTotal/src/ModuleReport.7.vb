@@ -109,7 +109,7 @@ Partial Module ModuleReport
                         If KeiriInfo(1).SisetuKeiri(i).SisetuCode > 0 Then
 
                             If sisetuCode <> KeiriInfo(1).SisetuKeiri(i).SisetuCode And KeiriInfo(1).SisetuKeiri(i).keiriCode > 0 Then
-                                If i > 0 Then
+                                If group1 <> "" Then
                                     group1 += ")))" & " OR"
                                 End If
                                 If group1 <> "" Then
@@ -294,7 +294,7 @@ Partial Module ModuleReport
                         If KeiriInfo(1).SisetuKeiri(i).SisetuCode > 0 And KeiriInfo(1).SisetuKeiri(i).keiriCode > 0 Then
 
                             If sisetuCode <> KeiriInfo(1).SisetuKeiri(i).SisetuCode Then
-                                If i > 0 Then
+                                If group1 <> "" Then
                                     group1 += ")))" & " OR"
                                 End If
                                 If group1 <> "" Then

@@ -144,7 +144,7 @@ Partial Module ModuleReport
                                 ' the previous entry. Entries of one facility must be adjacent, or
                                 ' that facility gets more than one group.
                                 If i <> KeiriInfo(1).SisetuKeiri(SisetuCode).SisetuCode And KeiriInfo(1).SisetuKeiri(SisetuCode).keiriCode > 0 Then
-                                    If SisetuCode > 0 Then
+                                    If WorkBuf <> "" Then
                                         WorkBuf = WorkBuf & ")))" & " OR"
                                     End If
                                     If WorkBuf <> "" Then
