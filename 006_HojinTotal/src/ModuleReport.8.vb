@@ -160,7 +160,7 @@ Partial Module ModuleReport
                                     WhereWork = WhereWork & ", M_簡易課税収入.事業区分 = " & KeiriInfo(1).SisetuKeiri(SisetuCode).keiriCode.ToString & ", " & j.ToString
                                 Else
                                     WorkBuf = WorkBuf & "M_簡易課税収入.事業区分 IN (" & KeiriInfo(1).SisetuKeiri(SisetuCode).keiriCode
-                                    WhereWork = WhereWork & "M_簡易課税収入.事業区分 = " & KeiriInfo(1).SisetuKeiri(SisetuCode).keiriCode.ToString & ", " & j.ToString
+                                    WhereWork = WhereWork & If(WhereWork <> "", ", ", "") & "M_簡易課税収入.事業区分 = " & KeiriInfo(1).SisetuKeiri(SisetuCode).keiriCode.ToString & ", " & j.ToString
                                 End If
                                 j = j + 1
                             End If
@@ -266,7 +266,7 @@ Partial Module ModuleReport
             Return rtnKingaku
         End If
 
-        If PrintType = -1 OrElse PrintType = -4 OrElse PrintType = -5 Then
+        If PrintType = 1 OrElse PrintType = 4 OrElse PrintType = -1 OrElse PrintType = -4 OrElse PrintType = -5 Then
             ' ReDim without Preserve empties TRS, so any slot not reopened below is Nothing. Index
             ' 4 holds the budget or prior-year totals.
             ReDim TRS(4)
