@@ -71,7 +71,7 @@ Partial Friend Class frmGetData
         Else
 
             Drive1.Drive = GetDataPath
-            Dir1.Path = Path.GetDirectoryName(GetDataPath)
+            Dir1.Path = GetDataPath
 
         End If
         ' This must follow the Dir1.Path assignments, because Dir1_Change rewrites txtPath with
