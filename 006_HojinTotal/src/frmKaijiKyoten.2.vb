@@ -69,9 +69,9 @@ Partial Friend Class frmKaijiKyoten
 
             With EditGrid
 
-                ' When no rows of this type exist yet, the loop is skipped and nothing is added or
-                ' deleted.
-                If wrs.EOF = False Then
+                ' The loop runs even when no rows of this type exist yet, so filled groups are added
+                ' on the first save.
+                If wrs.State = ObjectStateEnum.adStateOpen Then
                     f = False
                     ' Columns come in groups of three, walked right to left; the header of column
                     ' i holds the group's code, and column i+2 decides whether the group counts as
