@@ -200,7 +200,7 @@ Partial Friend Class frmKaijiKyoten
                             Else
                                 ' Right: the partner is the next group's Code, or a fresh ID when
                                 ' the next group is blank.
-                                If IsNumeric(EditGrid.Columns(a + 1).HeaderCell.Value) Then
+                                If a + 1 < EditGrid.ColumnCount AndAlso IsNumeric(EditGrid.Columns(a + 1).HeaderCell.Value) Then
                                     targetCol = EditGrid.Columns(a + 1).HeaderCell.Value
                                 Else
                                     targetCol = MGroupMAXID()
@@ -250,8 +250,10 @@ Partial Friend Class frmKaijiKyoten
             ' The selection follows the moved group by one group width, three columns.
             If Index = enumMoveButton.Left Then
                 EditGrid(a - 3, 0).Selected = True
-            Else
+            ElseIf a + 3 < EditGrid.ColumnCount Then
                 EditGrid(a + 3, 0).Selected = True
+            Else
+                EditGrid(EditGrid.ColumnCount - 1, 0).Selected = True
             End If
 
             ' The grid is reloaded from the database so the new orders decide the column
@@ -384,12 +386,17 @@ Partial Friend Class frmKaijiKyoten
                             a.AppendLine("  AND 種別=" & EditCodeType.ToString)
                             rs = New ADODB.Recordset
                             rs.Open(a.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                            b = (Col - 2) \ 3 + 1
+                            j = .ColumnCount \ 3 + 1
                             For i = b + 1 To j - 1
                                 rs.Filter = "表示順番=" & i
                                 If Not rs.EOF Then
                                     rs.Fields("表示順番").Value = CInt(rs.Fields("表示順番").Value) - 1
+                                    rs.Update()
                                 End If
                             Next
+                            rs.Close()
+                            rs = Nothing
                             EditGrid(Col, 0).Selected = True
                             EditGridView(CStr(EditCodeType))
                         End If
