@@ -130,7 +130,7 @@ Partial Friend Class frmKaijiKyoten
                                                 If EditGrid.Item(NewCol_i * 3 + 2, RowNo).Visible = True Then
                                                     EditGrid.Item(NewCol_i * 3 + 2, RowNo).Selected = True
                                                     '表示範囲外なら表示
-                                                    If (EditGrid.DisplayedRowCount(False) + EditGrid.FirstDisplayedScrollingRowIndex) < RowNo Then
+                                                    If (EditGrid.DisplayedRowCount(False) + EditGrid.FirstDisplayedScrollingRowIndex) <= RowNo Then
                                                         EditGrid.FirstDisplayedScrollingRowIndex = RowNo - EditGrid.DisplayedRowCount(False) + 1
                                                     End If
                                                 End If
@@ -281,7 +281,7 @@ Partial Friend Class frmKaijiKyoten
 
                 RowNo = 0
                 For Col_i = 0 To .ColumnCount - 2 Step 3
-                    For ROw_i = 0 To .RowCount - 1
+                    For ROw_i = 0 To .RowCount
                         If ROw_i > 0 Then
                             ' Array row n goes to grid row n-1, and the first all-empty entry ends
                             ' the group.
