@@ -170,9 +170,13 @@ Partial Friend Class frmKaijiKyoten
                         Finally
                             EditGrid.ResumeLayout()
                         End Try
+                    Else
+                        EditGrid.ResumeLayout()
                     End If
                 Finally
-                    EditGrid(rColIndex, 0).Selected = True  '> ActiveCellをｾﾙの生成前に設定すると、なぜかEditGridのobjectVisibleが落ちるため移動
+                    If rColIndex < EditGrid.ColumnCount Then
+                        EditGrid(rColIndex, 0).Selected = True  '> ActiveCellをｾﾙの生成前に設定すると、なぜかEditGridのobjectVisibleが落ちるため移動
+                    End If
                     EditGrid.Enabled = True
                     KeiriRS.Close()
                     KeiriRS = Nothing
@@ -653,7 +657,7 @@ Err_:
 
 
     Private Function ColTitleSet() As Integer
-        EditGrid.ResumeLayout()
+        EditGrid.SuspendLayout()
         Try
             Dim RS As ADODB.Recordset
             Dim SQL As String
