@@ -26,7 +26,7 @@ Partial Friend Class frmKaijiKyoten
             Exit Function
         End If
 
-        Ret = MsgBox("「" & Trim(GroupGrid.Item(2, SaveIndex).Value) & "」" & " を" & "削除します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, Me.Text)
+        Ret = MsgBox("「" & Trim(GroupGrid.Item(2, SaveIndex).Value) & "」" & " を" & "削除します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text)
         If Ret = MsgBoxResult.Yes Then
 
 
@@ -354,7 +354,7 @@ Partial Friend Class frmKaijiKyoten
                     Try
                         Do Until rsData1.EOF
 
-                            If rsData1.Fields("経理区分名").Value <> "" Or IsDBNull(rsData1.Fields("経理区分名").Value) = False Then
+                            If IsDBNull(rsData1.Fields("経理区分名").Value) = False Then
                                 ' Rows whose division code is 0 are never added as children.
                                 If rsData1.Fields("経理区分Code").Value <> 0 Then
                                     ' This relies on the parent node added in the first pass under
@@ -395,7 +395,7 @@ Partial Friend Class frmKaijiKyoten
     Private Sub SelectedCell(Optional ByRef Row_i As Integer = 1, Optional ByRef Col_i As Integer = 0)
         Try
             With EditGrid
-                EditGrid.Item(Row_i, Col_i * 3 + 2).Selected = True
+                EditGrid.Item(Col_i * 3 + 2, Row_i).Selected = True
             End With
         Catch
             Err.Clear()
