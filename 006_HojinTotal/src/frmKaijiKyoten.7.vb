@@ -135,7 +135,7 @@ Partial Friend Class frmKaijiKyoten
                 iCol = .CurrentCell.ColumnIndex : iRow = .CurrentCell.RowIndex
                 ' Clicks on headers are excluded by the check above. The column must be 2 or more
                 ' for the offset of two to stay in range.
-                If IsNumeric(EditGrid.Columns(iCol - 2).HeaderCell.Value) Then
+                If iCol >= 2 AndAlso IsNumeric(EditGrid.Columns(iCol - 2).HeaderCell.Value) Then
                     Col_i = IIf((Not IsDBNull(EditGrid.Columns(iCol - 2).HeaderCell.Value)), EditGrid.Columns(iCol - 2).HeaderCell.Value, 0)
                     SetColTitle(iCol)
                 Else
@@ -164,12 +164,12 @@ Partial Friend Class frmKaijiKyoten
     End Sub
 
     ''' <summary>
-    ''' Col_i must be 2 or more, because the code is read from the header of the column two places
-    ''' to the left. A negative index into Columns throws.
+    ''' The code is read from the header of the column two places to the left. For Col_i below 2
+    ''' there is no such column, and the titles are cleared.
     ''' </summary>
     Private Sub SetColTitle(ByVal Col_i As Integer)
         Dim Col As Integer
-        If IsNumeric(EditGrid.Columns(Col_i - 2).HeaderCell.Value) Then
+        If Col_i >= 2 AndAlso IsNumeric(EditGrid.Columns(Col_i - 2).HeaderCell.Value) Then
             Col = If((Not IsDBNull(EditGrid.Columns(Col_i - 2).HeaderCell.Value)), EditGrid.Columns(Col_i - 2).HeaderCell.Value, 0)
 
             '-------------------------------------------------
