@@ -137,6 +137,8 @@ Partial Friend Class frmKaijiKyoten
                 rs.Update()
             End If
         Next
+        rs.Close()
+        rs = Nothing
 
         EditGrid.Item(Col_i, 0).Selected = True
         EditGridView(CStr(EditCodeType))
@@ -361,7 +363,7 @@ Partial Friend Class frmKaijiKyoten
                 Value = ""
             End If
 
-            If CDbl(Value) <> DirectCast(ComboBoxKaijiBunrui.Items.Item(ComboBoxKaijiBunrui.SelectedIndex), ModuleComboBox.ComboItem).Data Then
+            If Value = "" OrElse CDbl(Value) <> DirectCast(ComboBoxKaijiBunrui.Items.Item(ComboBoxKaijiBunrui.SelectedIndex), ModuleComboBox.ComboItem).Data Then
                 bChage = True
             End If
 
