@@ -221,7 +221,7 @@ Partial Public Class frmKaijiSave
         rec = New ADODB.Recordset
         rec.Open(sb.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Try
-            If rec.EOF = False Then
+            If rec.EOF = False AndAlso Not IsDBNull(rec.Fields("MIN_MONTH").Value) Then
                 rtn.StartMonth = CInt(rec.Fields("MIN_MONTH").Value)
                 rtn.EndMonth = CInt(rec.Fields("MAX_MONTH").Value)
             End If
@@ -489,7 +489,7 @@ Partial Public Class frmKaijiSave
             Return True
         End If
         If Kamoku.Name.IndexOf("その他の活動収入計") >= 0 OrElse _
-            Kamoku.Name.IndexOf("その他の活動収入計") >= 0 Then
+            Kamoku.Name.IndexOf("その他の活動支出計") >= 0 Then
             Return True
         End If
         If Kamoku.Name.IndexOf("収支差額") >= 0 Then
@@ -712,7 +712,7 @@ Partial Public Class frmKaijiSave
                     End If
                 ElseIf kamoku.Type >= 0 Then
                     '項目行
-                    If i < KamokuJouhouArray.Count - 1 Then
+                    If kamokuIdx_1 < KamokuJouhouArray.Count - 1 Then
                         ' KamokuKakkoIndex returns 2 when the next row is a breakdown line. Such a
                         ' row fails the "= 1" test below and is not written in this pass.
                         kakkoIdx_1 = KamokuKakkoIndex(kamokuIdx_1)
@@ -798,7 +798,7 @@ Continue_i:
                         End If
                         kamokuName_G = kamokuName_G.TrimStart(New Char() {"＜"c}).Trim(New Char() {"＞"c}).TrimStart(New Char() {"（"c}).TrimEnd(New Char() {"の"c, "部"c, "）"c}).Trim(New Char() {"△"c})
                         ColKamokuName(addKamoku) = KamokuTrim(StrConv(kamokuName_G, VbStrConv.Wide).Replace("　", ""))
-                        For j = 1 To ColKamokuName.Length - 1
+                        For j = addKamoku + 1 To ColKamokuName.Length - 1
                             ColKamokuName(j) = ""
                         Next
                     Else
@@ -1453,8 +1453,8 @@ Continue_i:
                         skip = PL_CheckSpecialKamoku(kamoku_G)
                         If skip OrElse PL_Zengetu > 0 Then
                             '前期繰越
-                            ColKamokuName(kamoku_G.Type + 1) = PL_ConvertKamoku(kamoku_G).Name
-                            For j = kamoku_G.Type + 2 To ColKamokuName.Length - 1
+                            ColKamokuName(kamoku_G.Type + PL_Zengetu + 1) = PL_ConvertKamoku(kamoku_G).Name
+                            For j = kamoku_G.Type + PL_Zengetu + 2 To ColKamokuName.Length - 1
                                 ColKamokuName(j) = ""
                             Next
                         Else
@@ -2131,7 +2131,7 @@ Continue_i:
         Else
             value = cmb_Bunrui.Text
         End If
-        font = New Font(value, cmb_Bunrui.Font.Size)
+        font = New Font(cmb_Bunrui.Font.FontFamily, cmb_Bunrui.Font.Size)
         ' 文字色を変える
         brush = New SolidBrush(e.ForeColor)
         ' 項目を描画する
@@ -2180,8 +2180,10 @@ Continue_i:
         ControlPaint.DrawBorder3D(e.Graphics, e.ClipRectangle, Border3DStyle.Raised)
     End Sub
     Private Sub PanelBunrui_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PanelBunrui.Paint
-        e.Graphics.DrawLine(New Pen(Color.Blue, 1), e.ClipRectangle.Left + 4, e.ClipRectangle.Top, e.ClipRectangle.Width - 4, e.ClipRectangle.Top)
-        e.Graphics.DrawLine(New Pen(Color.Blue, 1), e.ClipRectangle.Left + 4, e.ClipRectangle.Bottom - 1, e.ClipRectangle.Width - 4, e.ClipRectangle.Bottom - 1)
+        Using linePen As New Pen(Color.Blue, 1)
+            e.Graphics.DrawLine(linePen, e.ClipRectangle.Left + 4, e.ClipRectangle.Top, e.ClipRectangle.Width - 4, e.ClipRectangle.Top)
+            e.Graphics.DrawLine(linePen, e.ClipRectangle.Left + 4, e.ClipRectangle.Bottom - 1, e.ClipRectangle.Width - 4, e.ClipRectangle.Bottom - 1)
+        End Using
     End Sub
 #End Region
 
