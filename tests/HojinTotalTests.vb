@@ -55,6 +55,47 @@ Public Class HojinTotalTests
     End Sub
 
     <Fact>
+    Public Sub RenamingAStoredWorkCategoryRewritesItsRow()
+        Dim file As String = OpenShippedDatabase()
+        Using f As New HojinTotal.frmMas_GroupSyurouEdit
+            f.Show()
+            Dim grid As DataGridView = f.Controls.Find("DataGridViewList", True)(0)
+            ' Category 2 (row 1), which no group uses yet, gets a new short name and the row is left.
+            grid.CurrentCell = grid.Rows(1).Cells(1)
+            grid.EndEdit()
+            grid.Rows(1).Cells(1).Value = "継続Ａ型"
+            GetType(HojinTotal.frmMas_GroupSyurouEdit).GetMethod("DataGridViewList_RowValidated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {grid, New DataGridViewCellEventArgs(1, 1)})
+        End Using
+        HojinTotal.ModuleApplication.DB.Close()
+        Assert.Equal("2|就労継続支援Ａ型|継続Ａ型", Sqlite(file, """SELECT 就労分類ID, 就労分類名称, 就労分類短縮 FROM M_就労分類 WHERE 就労分類ID = 2;"""))
+    End Sub
+
+    <Fact>
+    Public Sub AStartDayPastTheMonthsEndIsRefusedOnSave()
+        Dim file As String = OpenShippedDatabase()
+        HojinTotal.ModuleApplication.DB.Execute("INSERT INTO M_基本情報 (Code, 期首日) VALUES (1, #2000/04/01#)")
+        HojinTotal.ModuleApplication.DB.Execute("INSERT INTO M_残高 (施設Code, Year, Month) VALUES (1, 2026, 4)")
+        Using f As New HojinTotal.frmMas_Basic
+            f.Show()
+            f.TextBoxNumber.Text = "1234567890123"
+            f.txtStartMonth.Text = "4"
+            f.txtStartDay.Text = "31"
+            ' 登録, then the message about the start day.
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each o As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If o.Modal Then o.DialogResult = DialogResult.OK
+                                   Next
+                               End Sub
+            t.Start()
+            f.comEntery.PerformClick()
+            t.Stop()
+        End Using
+        HojinTotal.ModuleApplication.DB.Close()
+        Assert.Equal("2000-04-01 00:00:00|", Sqlite(file, """SELECT 期首日, 法人番号 FROM M_基本情報;"""))
+    End Sub
+
+    <Fact>
     Public Sub ClosingAfterAnImportCompactsTheFileInPlace()
         Dim file As String = OpenShippedDatabase()
         HojinTotal.ModuleApplication.DB.Execute("INSERT INTO M_基本情報 (Code, 法人名) VALUES (1, 'テスト会')")

@@ -27,7 +27,9 @@ Partial Friend Class frmMas_Basic
     Private Sub comClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comClose.Click
         ' Close raises FormClosing, which asks about unsaved edits before the form goes away.
         Me.Close()
-        Me.Dispose()
+        If Not Me.Visible Then
+            Me.Dispose()
+        End If
     End Sub
 
     Private Sub comEntery_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comEntery.Click
@@ -50,6 +52,7 @@ Partial Friend Class frmMas_Basic
         End If
 
         Dim dtStartDay As Date
+        Dim saved As Boolean = False
         Dim rs As ADODB.Recordset
 
         Dim sb As System.Text.StringBuilder
@@ -59,9 +62,11 @@ Partial Friend Class frmMas_Basic
             ' Year 2000 only carries month and day, and being a leap year it accepts 2/29. For
             ' example, month "4" and day "1" give "2000/4/1". DispData reads back only the month
             ' and day, so the year is never shown.
-            dtStartDay = CDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text)
+            If IsDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text) Then
+                dtStartDay = CDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text)
+            End If
 
-            If Not IsDate(dtStartDay) Then
+            If Not IsDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text) Then
                 VB.MsgBox("期首日の値が不正です。", MsgBoxStyle.Critical, Me.Text)
                 With txtStartMonth
                     .SelectionStart = 0
@@ -138,6 +143,7 @@ Partial Friend Class frmMas_Basic
                 ' Writes the new or edited row. An error here still runs the inner Finally that
                 ' closes the recordset.
                 rs.Update()
+                saved = True
 
             Finally
 
@@ -148,11 +154,13 @@ Partial Friend Class frmMas_Basic
         Finally
 
             ' This block runs on every exit from the outer Try, including the early Exit Sub, so
-            ' the flag is cleared and the globals reloaded either way.
-            ItemChanged = False
-            ' Printing is enabled once a record has been saved. DispData disables it while no
-            ' record exists.
-            comPrint.Enabled = True
+            ' the globals are reloaded either way. The flag is cleared only after a save.
+            If saved Then
+                ItemChanged = False
+                ' Printing is enabled once a record has been saved. DispData disables it while no
+                ' record exists.
+                comPrint.Enabled = True
+            End If
 
             ' データの再取得
             Call GetStartFinalDay(StartDay, FinalDay, -1)
@@ -321,8 +329,12 @@ Partial Friend Class frmMas_Basic
                 ' Yes runs the same path as the 登録 button, including the corporate number prompts
                 ' and the start-date check.
                 Call comEntery_Click(comEntery, New System.EventArgs())
+                If ItemChanged = True Then
+                    Cancel = True
+                End If
             ElseIf result = System.Windows.Forms.DialogResult.Cancel Then
                 Cancel = True
+                eventArgs.Cancel = Cancel
                 Exit Sub
             End If
         End If
