@@ -66,9 +66,9 @@ Partial Friend Class frmMas_Group2
             SetRedraw(EditGrid.Handle, 0)
 
             With EditGrid
-                ' When no rows of this type exist yet, the loop is skipped and nothing is inserted
-                ' or deleted.
-                If Not rs.EOF Then
+                ' The loop runs whenever the recordset is open, including when no rows of this type
+                ' exist yet.
+                If rs.State = ObjectStateEnum.adStateOpen Then
                     flag = False
                     ' Walks the three-column groups from right to left. i is the first column of
                     ' each group, and its header holds the group code.
