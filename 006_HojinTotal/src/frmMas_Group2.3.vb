@@ -42,7 +42,7 @@ Partial Friend Class frmMas_Group2
                         '更正する施設グループコード 
                         Kind = ""
                         '行位置
-                        For lngRowNo = 1 To .RowCount - 1
+                        For lngRowNo = 0 To .RowCount - 1
                             If EditGrid(lngColumnNo, lngRowNo).Value <> "" Then
                                 Kind = Kind & EditGrid(lngColumnNo, lngRowNo).Value.ToString
                                 Kind = Kind & ","
@@ -210,7 +210,7 @@ Partial Friend Class frmMas_Group2
                             ' For Right, if the next triple has no numeric code, the partner is a
                             ' new code from MGroupMAXID. intMoveLast keeps this group's old order
                             ' for that new row.
-                            If Not IsNumeric(EditGrid.Columns(intCol + 1).HeaderCell.Value) Then
+                            If intCol + 1 >= EditGrid.ColumnCount OrElse Not IsNumeric(EditGrid.Columns(intCol + 1).HeaderCell.Value) Then
                                 intOrgCode = MGroupMAXID()
                             Else
                                 intOrgCode = EditGrid.Columns(intCol + 1).HeaderCell.Value
@@ -264,8 +264,10 @@ Partial Friend Class frmMas_Group2
             ' The selection follows the moved group by one triple before the grid is rebuilt.
             If Index = enumMoveButton.Left Then
                 EditGrid.Item(intCol - 3, 0).Selected = True
-            Else
+            ElseIf intCol + 3 < EditGrid.ColumnCount Then
                 EditGrid.Item(intCol + 3, 0).Selected = True
+            Else
+                EditGrid.Item(EditGrid.ColumnCount - 1, 0).Selected = True
             End If
 
             EditGridView(CStr(EditCodeType))
@@ -408,12 +410,17 @@ Partial Friend Class frmMas_Group2
 
                             Dim rsM_Group As New ADODB.Recordset
                             rsM_Group.Open(retmsg.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
+                            lngTitleNo = (intColNo - 2) \ 3 + 1
+                            lngLastCol = .ColumnCount \ 3 + 1
                             For i = lngTitleNo + 1 To lngLastCol - 1
                                 rsM_Group.Filter = "表示順番=" & i
                                 If Not rsM_Group.EOF Then
                                     rsM_Group.Fields("表示順番").Value = CInt(rsM_Group.Fields("表示順番").Value) - 1
+                                    rsM_Group.Update()
                                 End If
                             Next
+                            rsM_Group.Close()
+                            rsM_Group = Nothing
 
                             EditGrid.Item(intColNo, 0).Selected = True
 
@@ -425,7 +432,7 @@ Partial Friend Class frmMas_Group2
                         'クリックされた行の「項目」データをクリア（グリッド描画用）
                         EditGrid.Rows(lngRowNo).Cells(intColNo - 2).Value = ""
                         strKind = ""
-                        ' Unlike EditGridEntryWithMGroup, this reads from row 0 and skips gaps
+                        ' Unlike EditGridEntryWithMGroup, this skips gaps
                         ' instead of stopping at them.
                         For i = 0 To .RowCount - 1
                             If EditGrid.Item(intColNo - 2, i).Value <> "" Then
@@ -566,6 +573,7 @@ Partial Friend Class frmMas_Group2
             End With
         Finally
             ' Runs on every path, including when a delete throws.
+            EditGrid.Enabled = True
             SetRedraw(EditGrid.Handle, True)
             EditGrid.Refresh()
         End Try
