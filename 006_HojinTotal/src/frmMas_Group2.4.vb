@@ -159,7 +159,7 @@ Partial Friend Class frmMas_Group2
                                                     ' area, making it the last visible row. With 20
                                                     ' visible rows from row 0 and TagPos 25, the first
                                                     ' row becomes 6.
-                                                    If EditGrid.DisplayedRowCount(False) + EditGrid.FirstDisplayedScrollingRowIndex < TagPos Then
+                                                    If EditGrid.DisplayedRowCount(False) + EditGrid.FirstDisplayedScrollingRowIndex <= TagPos Then
 
                                                         EditGrid.FirstDisplayedScrollingRowIndex = TagPos - EditGrid.DisplayedRowCount(False) + 1
 
@@ -338,7 +338,7 @@ Partial Friend Class frmMas_Group2
 
                 i2 = 0
                 For i = 0 To .ColumnCount - 2 Step +3
-                    For j = 0 To .RowCount - 1
+                    For j = 0 To .RowCount
 
                         If j > 0 Then
                             ' Unset slots hold Nothing, which compares equal to "", so the
@@ -371,6 +371,7 @@ Partial Friend Class frmMas_Group2
 
                 ' ColPos now points at the name column of the inserted blank group.
                 EditGrid(ColPos, 0).Selected = True
+                Rtn = True
 
             Else
                 MsgBox("項目を選択して下さい。", MsgBoxStyle.Critical, Text)
@@ -378,6 +379,8 @@ Partial Friend Class frmMas_Group2
             End If
 
         End With
+
+        Return Rtn
 
     End Function
 
