@@ -186,11 +186,16 @@ Partial Friend Class frmMas_Group2
                         Finally
                             EditGrid.ResumeLayout()
                         End Try
+                    Else
+                        EditGrid.ResumeLayout()
                     End If
                 Finally
                     ' Runs whether or not RS had records, so the remembered column is reselected
-                    ' and all three recordsets are closed even after an error.
-                    EditGrid(Col_i2, 0).Selected = True
+                    ' while the grid still has it, and all three recordsets are closed even after
+                    ' an error.
+                    If Col_i2 < EditGrid.ColumnCount Then
+                        EditGrid(Col_i2, 0).Selected = True
+                    End If
                     EditGrid.Enabled = True
 
                     RCD.Close()
@@ -314,7 +319,7 @@ Partial Friend Class frmMas_Group2
         refCodeMaxType.Open(CType(strSQL, StringBuilder).ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Try
 
-            getMAXType = refCodeMaxType.Fields("種別の最大").Value + 1
+            getMAXType = If(IsDBNull(refCodeMaxType.Fields("種別の最大").Value), 0, refCodeMaxType.Fields("種別の最大").Value) + 1
         Finally
             refCodeMaxType.Close()
             refCodeMaxType = Nothing
@@ -527,11 +532,13 @@ Partial Friend Class frmMas_Group2
 
         Try
 
-            ' Expects the name record written by cmbGroupName_Leave to exist already. An empty
+            ' Saved only when the name record written by cmbGroupName_Leave exists. An empty
             ' title is not saved, and the stored one stays.
-            upRecordset.Fields("印刷タイトル").Value = cmbPrintTitle.Text
+            If upRecordset.EOF = False Then
+                upRecordset.Fields("印刷タイトル").Value = cmbPrintTitle.Text
 
-            upRecordset.Update()
+                upRecordset.Update()
+            End If
 
         Finally
             upRecordset.Close()
