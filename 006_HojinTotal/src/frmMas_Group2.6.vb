@@ -271,7 +271,7 @@ Partial Friend Class frmMas_Group2
             DB.CommitTrans()
         Catch ex As Exception
             DB.RollbackTrans()
-            MessageBox.Show(Me, "データベースの更新に失敗しました。", 16)
+            MessageBox.Show(Me, "データベースの更新に失敗しました。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -437,7 +437,7 @@ Partial Friend Class frmMas_Group2
                         Try
                             Do While rs2.EOF = False
 
-                                If (rs2.Fields("経理区分名").Value <> "") Or (Not IsDBNull(rs2.Fields("経理区分名").Value)) Then
+                                If (Not IsDBNull(rs2.Fields("経理区分名").Value)) AndAlso (rs2.Fields("経理区分名").Value <> "") Then
                                     If rs2.Fields("経理区分Code").Value <> 0 Then
                                         ' A child key adds "-" and the division code, as in
                                         ' "Key_12-3", so it never equals a parent key. Find
@@ -481,7 +481,7 @@ Partial Friend Class frmMas_Group2
     Private Sub SelectedCell(Optional ByRef Row_i As Integer = 1, Optional ByRef Col_i As Integer = 0)
         Try
             With EditGrid
-                EditGrid(Row_i, Col_i * 3 + 2).Selected = True
+                EditGrid(Col_i * 3 + 2, Row_i).Selected = True
             End With
         Catch ex As Exception
             Err.Clear()
