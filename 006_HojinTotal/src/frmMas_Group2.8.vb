@@ -346,6 +346,8 @@ Partial Friend Class frmMas_Group2
             End If
 
         Next
+        RS.Close()
+        RS = Nothing
 
         ' This selects the cell at the deleted column's position on row 0 before the grid is
         ' rebuilt.
