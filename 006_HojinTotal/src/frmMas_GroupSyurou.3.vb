@@ -272,8 +272,8 @@ Partial Class frmMas_GroupSyurou
                                 If objRecord.EOF = False Then
                                     ' The stored previous group is pushed one place to the right.
                                     objRecord.Fields("表示順番").Value = objRecord.Fields("表示順番").Value + 1
+                                    objRecord.Update()
                                 End If
-                                objRecord.Update()
                             Finally
                                 objRecord.Close()
                                 objRecord = Nothing
@@ -304,7 +304,7 @@ Partial Class frmMas_GroupSyurou
                             Else
                                 ' CurCol + 1 is the first column of the next group. If it has no
                                 ' Code, a new ID is used and that row is added below.
-                                If IsNumeric(EditGrid.Columns(CurCol + 1).HeaderCell.Value) = False Then
+                                If CurCol + 1 >= EditGrid.ColumnCount OrElse IsNumeric(EditGrid.Columns(CurCol + 1).HeaderCell.Value) = False Then
                                     TmpID = MGroupMAXID()
                                 Else
                                     TmpID = EditGrid.Columns(CurCol + 1).HeaderCell.Value
@@ -357,8 +357,10 @@ Partial Class frmMas_GroupSyurou
                 End If
                 If Index = enumMoveButton.Left Then
                     EditGrid.Item(CurCol - 3, 0).Selected = True
-                Else
+                ElseIf CurCol + 3 < EditGrid.ColumnCount Then
                     EditGrid.Item(CurCol + 3, 0).Selected = True
+                Else
+                    EditGrid.Item(EditGrid.ColumnCount - 1, 0).Selected = True
                 End If
                 ' Reloads the grid for this type after the selection has moved.
                 EditGridView(CStr(EditCodeType))
