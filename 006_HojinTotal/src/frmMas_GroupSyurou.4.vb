@@ -126,12 +126,18 @@ Partial Friend Class frmMas_GroupSyurou
 
                             sql.Open(SQL_TXT.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
+                            startRow = (Col_i - 2) \ 3 + 1
+                            EndRow = .ColumnCount \ 3 + 1
+
                             For j = startRow + 1 To EndRow - 1
                                 sql.Filter = "表示順番=" & j
                                 If Not sql.EOF Then
                                     sql.Fields("表示順番").Value = CInt(sql.Fields("表示順番").Value) - 1
+                                    sql.Update()
                                 End If
                             Next
+                            sql.Close()
+                            sql = Nothing
 
                             .Item(Col_i, 0).Selected = True
                             EditGridView(CStr(EditCodeType))
@@ -317,6 +323,7 @@ Partial Friend Class frmMas_GroupSyurou
 
 
         Finally
+            Me.EditGrid.Enabled = True
             Call SetRedraw(EditGrid.Handle, -1)
             EditGrid.Refresh()
         End Try
@@ -476,7 +483,7 @@ Partial Friend Class frmMas_GroupSyurou
                                             ' Scrolls so the new row is the bottom visible row.
                                             ' With 20 rows displayed and AddRowPosition 30, the
                                             ' first displayed row becomes 11.
-                                            If .DisplayedRowCount(False) + .FirstDisplayedScrollingRowIndex < AddRowPosition Then
+                                            If .DisplayedRowCount(False) + .FirstDisplayedScrollingRowIndex <= AddRowPosition Then
                                                 .FirstDisplayedScrollingRowIndex = AddRowPosition - .DisplayedRowCount(False) + 1
                                             End If
                                         End If
@@ -630,7 +637,7 @@ Partial Friend Class frmMas_GroupSyurou
 
                 ColPosition = 0
                 For i = 0 To .ColumnCount - 2 Step 3
-                    For j = 0 To .RowCount - 1
+                    For j = 0 To .RowCount
                         If j > 0 Then
                             ' Unset array entries are Nothing, which compares equal to "". The
                             ' inserted slot therefore stops at its first data row.
