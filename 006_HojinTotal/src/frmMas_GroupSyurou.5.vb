@@ -391,7 +391,9 @@ Partial Friend Class frmMas_GroupSyurou
                 Finally
                     ' Selects row 0 of the column that was current before the reload, so the
                     ' cursor stays in the same column.
-                    EditGrid(ColumnIndex, 0).Selected = True '選択可にする
+                    If ColumnIndex < EditGrid.ColumnCount Then
+                        EditGrid(ColumnIndex, 0).Selected = True '選択可にする
+                    End If
 
                     EditGrid.Enabled = True                  'フォームを使用可
                     RS_Count.Close()
@@ -538,7 +540,7 @@ Partial Friend Class frmMas_GroupSyurou
         RS.Open(strSQL.ToString, DB, 0, 1)
         Try
             ' Gives the highest 種別 plus one, the type code a new group would use.
-            getMAXType = RS.Fields("種別の最大").Value + 1
+            getMAXType = If(IsDBNull(RS.Fields("種別の最大").Value), 0, RS.Fields("種別の最大").Value) + 1
         Finally
             RS.Close()
             RS = Nothing
@@ -759,8 +761,10 @@ Partial Friend Class frmMas_GroupSyurou
         RS.Open(strSQL.ToString, DB, 2, 2)
         Try
             'データベースの読み込み
-            RS.Fields("印刷タイトル").Value = cmb.Text
-            RS.Update()
+            If Not RS.EOF Then
+                RS.Fields("印刷タイトル").Value = cmb.Text
+                RS.Update()
+            End If
         Finally
             RS.Close()
         End Try
