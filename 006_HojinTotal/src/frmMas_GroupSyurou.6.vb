@@ -251,7 +251,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         ' Rows without a numeric 種別 in column 0 are not groups and are ignored.
         If IsNumeric(GroupGrid.Item(0, i).Value) Then
-            If MsgBox("「" & Trim(CStr(GroupGrid.Item(1, i).Value)) & "」 を削除します。よろしいですか？", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) = MsgBoxResult.Yes Then
+            If MsgBox("「" & Trim(CStr(GroupGrid.Item(1, i).Value)) & "」 を削除します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) = MsgBoxResult.Yes Then
                 ' Disables the top frame and the tree, the same state the form starts in.
                 FrameTop.Enabled = False
                 TreeView1.Enabled = False
@@ -595,7 +595,7 @@ Partial Friend Class frmMas_GroupSyurou
                     oRsKeiri.Open(strSQL.ToString(), DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                     Try
                         Do Until oRsKeiri.EOF  ' 経理区分毎
-                            If oRsKeiri.Fields("経理区分名").Value <> "" Or IsDBNull(oRsKeiri.Fields("経理区分名").Value) = False Then
+                            If IsDBNull(oRsKeiri.Fields("経理区分名").Value) = False AndAlso oRsKeiri.Fields("経理区分名").Value <> "" Then
                                 If oRsKeiri.Fields("経理区分Code").Value <> 0 Then
                                     ' Child keys are "Key_" plus the facility Code, a hyphen and
                                     ' the division code. The parent node with key "Key_" plus Code
@@ -634,7 +634,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         Try
             With EditGrid
-                EditGrid.Item(Row_i, (Col_i * 3) + 2).Selected = True
+                EditGrid.Item((Col_i * 3) + 2, Row_i).Selected = True
             End With
         Catch ex As Exception
             Err.Clear()
