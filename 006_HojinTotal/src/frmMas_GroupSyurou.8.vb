@@ -531,6 +531,8 @@ Partial Friend Class frmMas_GroupSyurou
                 NewRecSet.Update()
             End If
         Next
+        NewRecSet.Close()
+        NewRecSet = Nothing
 
         EditGrid(Col_i, 0).Selected = True
         EditGridView(CStr(EditCodeType))
@@ -620,7 +622,7 @@ Partial Friend Class frmMas_GroupSyurou
             txt = cmb.Text
         End If
 
-        Dim fnt As New Font(txt, cmb.Font.Size)
+        Dim fnt As New Font(cmb.Font.FontFamily, cmb.Font.Size)
         Dim b As New SolidBrush(e.ForeColor)
 
         ' Centres the text vertically; a 20-pixel item with 14-pixel text gives an offset of 3.
