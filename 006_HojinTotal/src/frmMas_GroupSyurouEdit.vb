@@ -110,7 +110,7 @@ Partial Public Class frmMas_GroupSyurouEdit
                 ' filled nothing is written, because RowValidating has already cancelled the
                 ' leave.
                 If BunruiName <> "" AndAlso ShortName <> "" Then
-                    If CheckSyurouID(.CurrentRow.Index + 1) = False Then
+                    If ExistsSyurouBunrui(.CurrentRow.Index + 1) = False Then
                         '新規
                         Dim sql As New System.Text.StringBuilder
                         sql.AppendLine("INSERT INTO M_就労分類 (")
@@ -169,7 +169,7 @@ Partial Public Class frmMas_GroupSyurouEdit
                         cmd.Execute()
                         ErrorRow = -1
                     Else
-                        If MessageBox.Show(Me, CStr(.CurrentRow.Index + 1) & "行目はすでに使用されているため削除できません。" & vbCrLf & "再度この行を表示しますか？", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information) = True Then
+                        If MessageBox.Show(Me, CStr(.CurrentRow.Index + 1) & "行目はすでに使用されているため削除できません。" & vbCrLf & "再度この行を表示しますか？", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                             Call GetSyurouBunrui(WorkRow)
                         End If
                     End If
@@ -204,6 +204,27 @@ Partial Public Class frmMas_GroupSyurouEdit
             rs.Close()
         End Try
     End Function
+
+    ''' <summary>
+    ''' True when M_就労分類 already has a row with 就労分類ID equal to ID.
+    ''' </summary>
+    Private Function ExistsSyurouBunrui(ByVal ID As Integer) As Boolean
+        ExistsSyurouBunrui = False
+        Dim cmd As New Command
+        cmd.ActiveConnection = DB
+        cmd.CommandText = "SELECT 就労分類ID FROM M_就労分類 WHERE 就労分類ID = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("ID", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 0, ID))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        Try
+            ExistsSyurouBunrui = Not rs.EOF
+        Finally
+            rs.Close()
+        End Try
+    End Function
+
+    Private Sub MoveToCell(ByVal cell As DataGridViewCell)
+        DataGridViewList.CurrentCell = cell
+    End Sub
 
     ''' <summary>
     ''' Reloads both names of a row from M_就労分類. If no record exists, the cells are left as they
@@ -310,9 +331,9 @@ Partial Public Class frmMas_GroupSyurouEdit
                     Dim ShortName As String = CStr(If(WorkRow.Cells(enumGrid.ShortName).Value IsNot Nothing, WorkRow.Cells(enumGrid.ShortName).Value, ""))
 
                     If BunruiName = "" Then '分類名が無ければ分類名にカーソル移動
-                        .CurrentCell = .Rows(WorkRow.Index).Cells(enumGrid.BunruiName)
+                        .BeginInvoke(New Action(Of DataGridViewCell)(AddressOf MoveToCell), .Rows(WorkRow.Index).Cells(enumGrid.BunruiName))
                     ElseIf ShortName = "" Then '最低１項目入力されていれば短縮名にカーソル移動
-                        .CurrentCell = .Rows(WorkRow.Index).Cells(enumGrid.ShortName)
+                        .BeginInvoke(New Action(Of DataGridViewCell)(AddressOf MoveToCell), .Rows(WorkRow.Index).Cells(enumGrid.ShortName))
                     End If
                 Else
                     Dim WorkRow As DataGridViewRow = .CurrentRow
@@ -321,9 +342,9 @@ Partial Public Class frmMas_GroupSyurouEdit
 
                     If BunruiName <> "" OrElse ShortName <> "" Then
                         If BunruiName = "" Then '分類名が無ければ分類名にカーソル移動
-                            .CurrentCell = .Rows(WorkRow.Index).Cells(enumGrid.BunruiName)
+                            .BeginInvoke(New Action(Of DataGridViewCell)(AddressOf MoveToCell), .Rows(WorkRow.Index).Cells(enumGrid.BunruiName))
                         ElseIf ShortName = "" Then '最低１項目入力されていれば短縮名にカーソル移動
-                            .CurrentCell = .Rows(WorkRow.Index).Cells(enumGrid.ShortName)
+                            .BeginInvoke(New Action(Of DataGridViewCell)(AddressOf MoveToCell), .Rows(WorkRow.Index).Cells(enumGrid.ShortName))
                         End If
                     End If
                 End If
