@@ -84,6 +84,11 @@ Partial Public Class frmRptReady
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
         '       着手手順３－０．月次データ存在チェック
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
+        ' With no months listed there is no monthly data to print.
+        If cmbMonth.Items.Count = 0 Then
+            MessageBox.Show("月次データはありませんでした。" & vbCrLf & "集計年月を確認してください。", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
         TempYear = cmbMonth.Text.Substring(0, 4)
         TempMonth = cmbMonth.Text.Substring(4, 2)
         FirstDate = TempYear & "/" & TempMonth & "/01"

@@ -389,9 +389,14 @@ Partial Public Class frmRptReady
             '決算年月イベント
             AddHandler Me.cmbMonth.SelectedIndexChanged, AddressOf Me.cmbMonth_SelectedIndexChanged
 
-            ' Requires cmbMonth.Text to start with six digits, year then month. The day is fixed
-            ' at 1, giving "YYYY/MM/1" for the era formatting below.
-            RepDate = Me.cmbMonth.Text.Substring(0, 4) & "/" & Me.cmbMonth.Text.Substring(4, 2) & "/1"
+            ' Requires the month text to start with six digits, year then month. With no months
+            ' listed, the current year and month are used. The day is fixed at 1, giving
+            ' "YYYY/MM/1" for the era formatting below.
+            Dim MonthText As String = Me.cmbMonth.Text
+            If Me.cmbMonth.Items.Count = 0 Then
+                MonthText = Today.ToString("yyyyMM")
+            End If
+            RepDate = MonthText.Substring(0, 4) & "/" & MonthText.Substring(4, 2) & "/1"
 
             prmList = New System.Text.StringBuilder
             prmList.AppendLine("SELECT")
@@ -426,8 +431,8 @@ Partial Public Class frmRptReady
             ' The start month and day are always 4 and 1, whatever the data says.
             Me.lblTitleStartMonth.Text = 4
             Me.lblTitleStartDay.Text = 1
-            Me.lblTitleEndYear.Text = Me.cmbMonth.Text.Substring(0, 4)
-            Me.TitleMonth.Value = Me.cmbMonth.Text.Substring(4, 2)
+            Me.lblTitleEndYear.Text = MonthText.Substring(0, 4)
+            Me.TitleMonth.Value = MonthText.Substring(4, 2)
 
             '最終頁印刷
             GetPrtLastDay()
