@@ -309,9 +309,9 @@ Partial Public Class frmRptReady
         ' Stays -1 when the text is not a valid yyyymm date.
         Dim nRet As Integer = -1
 
-        strYear = combo.Text.Substring(0, 4)
-        strMonth = combo.Text.Substring(4, 2)
         Try
+            strYear = combo.Text.Substring(0, 4)
+            strMonth = combo.Text.Substring(4, 2)
             Date.Parse(strYear & "/" & strMonth & "/1")
             nRet = Integer.Parse(strYear) * 100 + Integer.Parse(strMonth)
         Catch ex As Exception
@@ -330,10 +330,13 @@ Partial Public Class frmRptReady
         If cmb.SelectedIndex >= 0 Then
             ym = cmb.SelectedItem
             If IsNumeric(ym) Then
-                ' The remainder gives the month, e.g. 202404 Mod 100 = 4. Setting TitleMonth then
-                ' runs its ValueChanged handler, which works out the year.
+                ' The quotient gives the year and the remainder the month, e.g. 202404 gives 2024
+                ' and 4. Setting TitleMonth then runs its ValueChanged handler for that year.
                 Dim idst As Integer = ym Mod 100
+                lblTitleEndYear.Text = CStr(ym \ 100)
+                TempPrtMonth = idst
                 TitleMonth.Value = idst
+                GetPrtLastDay()
             End If
         End If
     End Sub
