@@ -165,7 +165,7 @@ Public Class ClassComboMonth
 
 		End If
 
-		Dim DrawFont As New Font(FontStr, combo.Font.Size)
+		Dim DrawFont As New Font(combo.Font.FontFamily, combo.Font.Size)
 		Dim ForeColor As New SolidBrush(e.ForeColor)
 		Dim Pos As Single
 		Pos = (e.Bounds.Height - e.Graphics.MeasureString(FontStr, DrawFont).Height) / 2
@@ -191,11 +191,10 @@ Public Class ClassComboMonth
 		Dim yyyy, mm As String
 		Dim nowYearMonth As Integer = -1
 
-		yyyy = combo.Text.Substring(0, 4)
-		mm = combo.Text.Substring(4, 2)
-
 		' yyyymmが日付パース出来れば処理継続
 		Try
+			yyyy = combo.Text.Substring(0, 4)
+			mm = combo.Text.Substring(4, 2)
 			Date.Parse(yyyy & "/" & mm & "/1")
 			nowYearMonth = Integer.Parse(yyyy) * 100 + Integer.Parse(mm)
 		Catch ex As Exception
