@@ -201,7 +201,7 @@ Public Class ClassKamokuBS
                     End If
 
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
                 ' Resets the sequential reader so Kamoku starts at the first entry.
