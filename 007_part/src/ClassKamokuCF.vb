@@ -76,7 +76,7 @@ Public Class ClassKamokuCF
             SQL.AppendLine("WHERE")
             ' Only the columns SetOutKamoku reads are fetched. This recordset serves only lookups
             ' by 固定コード.
-            SQL.AppendLine("  事業区分 = " & BusinessType.ToString)
+            SQL.AppendLine("  事業区分 = " & KeiriKubun.ToString)
             SQL.AppendLine("  AND 使用 = True")
 
             GenericRS = New ADODB.Recordset
@@ -469,7 +469,7 @@ Public Class ClassKamokuCF
                             End If
 
                         Catch ex As Exception
-
+                            Throw
                         End Try
 
                         ' Walking always starts from the first item after construction.
