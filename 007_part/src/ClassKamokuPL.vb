@@ -416,30 +416,34 @@ Public Class ClassKamokuPL
                                                         ElseIf TmpKamoku.Votes = 5 Then
                                                             SQL = "固定コード = " & 980600
                                                             ADOFindFirst(RSCommon, SQL)
-                                                            _kihonKamoku.KoteiCode = RSCommon.Fields("固定コード").Value
-                                                            _kihonKamoku.KamokuCode = If(IsDBNull(RSCommon.Fields("科目コード").Value) = True, 0, CInt(RSCommon.Fields("科目コード").Value))
-                                                            _kihonKamoku.Syubetu = If(IsDBNull(RSCommon.Fields("種別").Value) = True, 0, CInt(RSCommon.Fields("種別").Value))
-                                                            _kihonKamoku.KamokuName = RSCommon.Fields("科目名").Value.ToString
-                                                            _kihonKamoku.PrintKamokuName = RSCommon.Fields("印刷科目名").Value.ToString
-                                                            _kihonKamoku.ParentRecord = RSCommon.Fields("親レコード").Value
-                                                            _kihonKamoku.KijunKamoku = If(IsDBNull(RSCommon.Fields("基準科目").Value) = True, 0, CInt(RSCommon.Fields("基準科目").Value))
-                                                            _kihonKamoku.Votes = 99
-                                                            _kihonKamoku.PrintFlag = True
-                                                            _kihonKamoku.Kingaku = New ArrayList()
-                                                            _kamokuList.Add(_kihonKamoku)
+                                                            If RSCommon.EOF = False Then
+                                                                _kihonKamoku.KoteiCode = RSCommon.Fields("固定コード").Value
+                                                                _kihonKamoku.KamokuCode = If(IsDBNull(RSCommon.Fields("科目コード").Value) = True, 0, CInt(RSCommon.Fields("科目コード").Value))
+                                                                _kihonKamoku.Syubetu = If(IsDBNull(RSCommon.Fields("種別").Value) = True, 0, CInt(RSCommon.Fields("種別").Value))
+                                                                _kihonKamoku.KamokuName = RSCommon.Fields("科目名").Value.ToString
+                                                                _kihonKamoku.PrintKamokuName = RSCommon.Fields("印刷科目名").Value.ToString
+                                                                _kihonKamoku.ParentRecord = RSCommon.Fields("親レコード").Value
+                                                                _kihonKamoku.KijunKamoku = If(IsDBNull(RSCommon.Fields("基準科目").Value) = True, 0, CInt(RSCommon.Fields("基準科目").Value))
+                                                                _kihonKamoku.Votes = 99
+                                                                _kihonKamoku.PrintFlag = True
+                                                                _kihonKamoku.Kingaku = New ArrayList()
+                                                                _kamokuList.Add(_kihonKamoku)
+                                                            End If
                                                             SQL = "固定コード = " & 980700
                                                             ADOFindFirst(RSCommon, SQL)
-                                                            _kihonKamoku.KoteiCode = RSCommon.Fields("固定コード").Value
-                                                            _kihonKamoku.KamokuCode = If(IsDBNull(RSCommon.Fields("科目コード").Value) = True, 0, CInt(RSCommon.Fields("科目コード").Value))
-                                                            _kihonKamoku.Syubetu = If(IsDBNull(RSCommon.Fields("種別").Value) = True, 0, CInt(RSCommon.Fields("種別").Value))
-                                                            _kihonKamoku.KamokuName = RSCommon.Fields("科目名").Value.ToString
-                                                            _kihonKamoku.PrintKamokuName = RSCommon.Fields("印刷科目名").Value.ToString
-                                                            _kihonKamoku.ParentRecord = RSCommon.Fields("親レコード").Value
-                                                            _kihonKamoku.KijunKamoku = If(IsDBNull(RSCommon.Fields("基準科目").Value) = True, 0, CInt(RSCommon.Fields("基準科目").Value))
-                                                            _kihonKamoku.Votes = 99
-                                                            _kihonKamoku.PrintFlag = True
-                                                            _kihonKamoku.Kingaku = New ArrayList()
-                                                            _kamokuList.Add(_kihonKamoku)
+                                                            If RSCommon.EOF = False Then
+                                                                _kihonKamoku.KoteiCode = RSCommon.Fields("固定コード").Value
+                                                                _kihonKamoku.KamokuCode = If(IsDBNull(RSCommon.Fields("科目コード").Value) = True, 0, CInt(RSCommon.Fields("科目コード").Value))
+                                                                _kihonKamoku.Syubetu = If(IsDBNull(RSCommon.Fields("種別").Value) = True, 0, CInt(RSCommon.Fields("種別").Value))
+                                                                _kihonKamoku.KamokuName = RSCommon.Fields("科目名").Value.ToString
+                                                                _kihonKamoku.PrintKamokuName = RSCommon.Fields("印刷科目名").Value.ToString
+                                                                _kihonKamoku.ParentRecord = RSCommon.Fields("親レコード").Value
+                                                                _kihonKamoku.KijunKamoku = If(IsDBNull(RSCommon.Fields("基準科目").Value) = True, 0, CInt(RSCommon.Fields("基準科目").Value))
+                                                                _kihonKamoku.Votes = 99
+                                                                _kihonKamoku.PrintFlag = True
+                                                                _kihonKamoku.Kingaku = New ArrayList()
+                                                                _kamokuList.Add(_kihonKamoku)
+                                                            End If
                                                         End If
                                                         '大区分名追加
                                                         With _kihonKamoku
