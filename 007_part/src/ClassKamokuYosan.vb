@@ -26,7 +26,7 @@ Public Class ClassKamokuYosan
     End Structure
 
     Private Title() As stTitle = {New stTitle(0, "＜事業活動による収支＞"), _
-                                  New stTitle(1, "＜施設施設整備等による収支＞"), _
+                                  New stTitle(1, "＜施設整備等による収支＞"), _
                                   New stTitle(2, "＜その他の活動による収支＞")}
 
     Private _kamokuList As New ArrayList
