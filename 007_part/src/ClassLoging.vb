@@ -286,7 +286,11 @@ Public Class ClassLoging
                 End If
 
             Finally
-                rs.Close()
+                If (rs.State <> ADODB.ObjectStateEnum.adStateClosed) Then rs.Close()
+                If (isConnect) Then
+                    LOG_DB.Close()
+                    isConnect = False
+                End If
             End Try
 
         End With
@@ -324,18 +328,22 @@ Public Class ClassLoging
             .AppendLine("  R_LOG")
             .AppendLine("WHERE")
             .AppendLine("  LOG_NO = " & LogNo.ToString)
-            .AppendLine("GROUP BY")
-            .AppendLine("  COMPUTER_NAME = '" & _computerName & "'")
+            .AppendLine("  AND COMPUTER_NAME <> '" & _computerName & "'")
 
             Dim rs As New ADODB.Recordset
-            rs.Open(.ToString, LOG_DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
             Try
+                rs.Open(.ToString, LOG_DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+
                 If (Not (rs.EOF)) Then
                     loginCount = CInt(rs.Fields("ログイン数").Value)
                 End If
             Finally
-                rs.Close()
+                If (rs.State <> ADODB.ObjectStateEnum.adStateClosed) Then rs.Close()
+                If (isConnect) Then
+                    LOG_DB.Close()
+                    isConnect = False
+                End If
             End Try
 
         End With
