@@ -114,9 +114,9 @@ Public Class ClassStrings
         Dim result As Integer = key
 
         '選択文字列があれば、それを削除する
-        If (textBox.SelectionLength > 0 AndAlso key <> 3) Then
-            ' The selection is removed first, except for key code 3, so that the check below
-            ' measures the text without it.
+        If (textBox.SelectionLength > 0 AndAlso (key < 0 OrElse key >= 32)) Then
+            ' The selection is removed first, except for control codes below space, so that the
+            ' check below measures the text without it. Double-byte codes from Asc are negative.
             textBox.SelectedText = ""
         End If
 
