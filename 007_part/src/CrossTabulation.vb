@@ -601,19 +601,21 @@ Public Class CrossTabulation
             '**************************************************
             '* 集計一括未払リストの金額を合計する
             '**************************************************
+            colKeiriKubunSum = 0
             For Each idxMibList In CType(_mishuIkkatuListAllMiNo(i), List(Of RowSum))
-                ' colKeiriKubunSum is cleared only once before the loop, so each No gets the sum
-                ' of its own and all earlier Nos' summary rows.
+                ' colKeiriKubunSum is cleared for each No, so each No gets the sum of its own
+                ' summary rows only.
                 colKeiriKubunSum = colKeiriKubunSum + idxMibList.RowKingaku
             Next idxMibList
             '*********************************************************************************
             '* 仮払消費税用貸方要素を追加する
             '**********************************************************************************
             _jikashiList = CreateJiDenpyoKashikata(CType(BusinessType, String), crossTabuCase, miNo)
+            _jiResistTotalKin2Page = 0
             ' Nothing means no tax credit rows, and then only the summary rows are used.
             If _jikashiList IsNot Nothing Then
                 For Each kashiIdxMibList In _jikashiList
-                    ' _jiResistTotalKin2Page is not reset here, so it accumulates over all Nos.
+                    ' _jiResistTotalKin2Page is reset above, so it holds this No's tax credit total.
                     _jiResistTotalKin2Page = _jiResistTotalKin2Page + kashiIdxMibList.RowKingaku
                 Next
             End If
@@ -796,16 +798,14 @@ Public Class CrossTabulation
                     ' row-heading fields come before the pivot columns in RS.Fields, as the
                     ' crosstab SELECT lists them first.
                     ThisRowTotal = CType(ThisRowTotal + If(IsDBNull(RSf.Value), 0, RSf.Value), System.Decimal)
-                    ' FindLast is given OrderLast, which returns the No itself as a String. That
-                    ' String is converted to Boolean, so every non-zero numeric No counts as a
-                    ' match and FindLast returns the No added most recently. That No was added by
-                    ' the 未払No field earlier in this same record.
-                    row.PrtMiNo = _printMiNoList.FindLast(AddressOf OrderLast)
+                    ' The No comes from _createMiNo, which the 未払No field set earlier in this
+                    ' same record.
+                    row.PrtMiNo = CType(_createMiNo, String)
                     row.RowKingaku = ThisRowTotal
                     '*****************************
                     '* 集計額を小計として追加
                     '*****************************
-                    colSum.PrtMiNo = _printMiNoList.FindLast(AddressOf OrderLast)
+                    colSum.PrtMiNo = CType(_createMiNo, String)
                     '*****************************************
                     '* 経理区分
                     '*****************************************
@@ -816,7 +816,7 @@ Public Class CrossTabulation
                     colSum.Kingaku = CType(If(IsDBNull(RSf.Value), 0, RSf.Value), System.Decimal)
                     _colList.Add(colSum)
 
-                    lineColSum.PrtMiNo = _printMiNoList.FindLast(AddressOf OrderLast)
+                    lineColSum.PrtMiNo = CType(_createMiNo, String)
                     lineColSum.RowKoteiCode_L = kariKotei
                     lineColSum.RowKamokuCode_L = kariKamoku
                     lineColSum.RowKamokuMei_L = kamokuMei
@@ -875,7 +875,7 @@ Public Class CrossTabulation
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function OrderLast(ByVal value As String) As String
-        ' Used only as the FindLast predicate in SetCrossTabulationData.
+        ' Returns the value it is given.
         Return value
     End Function
 
@@ -1066,18 +1066,18 @@ Public Class CrossTabulation
                     ' The amount inserted at the own column is this No's payable total, read
                     ' through Item(0). This needs the positive-total row from above and throws
                     ' ArgumentOutOfRangeException without it.
-                    oldSumObject = CType(_colSumArryAllMiNo(0), Decimal())
+                    oldSumObject = CType(_colSumArryAllMiNo(CInt(miNoIdx)), Decimal())
                     oldSumList = New List(Of Decimal)(CType(oldSumObject, IEnumerable(Of Decimal)))
                     '追加した区分の位置に金額も追加する
                     oldSumList.Insert(branchIndex, mibaraiUriMaSortListRowCount.Item(0).RowKingaku)
                     '******************************************************************
                     '* 改めて _colSumArryAllMiNo を初期化,再セット
                     '******************************************************************
-                    _colSumArryAllMiNo.Clear()
-                    ' From here _colSumArryAllMiNo holds one List(Of Decimal): the first No's
+                    _colSumArryAllMiNo.RemoveAt(CInt(miNoIdx))
+                    ' From here this No's entry in _colSumArryAllMiNo is a List(Of Decimal): its
                     ' column totals with the payable total inserted at the own column.
                     ' CreateKamokuPrintData reads index 0.
-                    _colSumArryAllMiNo.Add(oldSumList)
+                    _colSumArryAllMiNo.Insert(CInt(miNoIdx), oldSumList)
                 End If
                 '***************************************************************************
                 '* 未払№順に並び替え済みのリストを追加
@@ -1552,7 +1552,12 @@ Public Class CrossTabulation
             '****************************************************
             '* 登録用に集計する
             '****************************************************
-            SetCrossTabulation(CrossTabuType.Resist)
+            Try
+                SetCrossTabulation(CrossTabuType.Resist)
+            Catch
+                DB.RollbackTrans()
+                Throw
+            End Try
             If _mishuIkkatuListAllMiNo.Count > 0 Then
                 Dim idxDenp As Integer
                 Dim RS As ADODB.Recordset
@@ -3338,11 +3343,12 @@ Public Class CrossTabulation
         page1tmp = New List(Of ColSum)
 
         If result.Count > 0 Then
-            ' Each 事業区分 has one cell per crosstab row, so every key yields the same number of
-            ' chunks, and result.Count divides by the key count. Example: 3 keys of 120 rows at 51
-            ' per page give 9 chunks and 3 row pages. CInt rounds, so unequal chunk counts would
-            ' change the page count.
-            idx = CInt(result.Count / (keiriList.Count))
+            ' The row page count is the highest page number among the chunks. Example: 3 keys of
+            ' 120 rows at 51 per page give chunks up to page 3, so 3 row pages.
+            idx = 0
+            For Each chunk As List(Of ColSum) In result
+                idx = Max(idx, CInt(chunk(0).PageNo))
+            Next
             For mdPage As Integer = 1 To idx
                 page1tmp = New List(Of ColSum)
                 For Each pageRowItem As List(Of ColSum) In result
