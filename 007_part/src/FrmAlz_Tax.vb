@@ -862,7 +862,7 @@ Partial Public Class FrmAlz_Tax
                 XlsReport.Cell("**第1種_10", 0, int3).Value = GokeiSyouhizei1.Zei_10
             End If
             If GokeiSyouhizei1.Zei_K8 <> 0 Then
-                XlsReport.Cell("**第1種_K8", 0, int3).Attr.Format = "#,##0#"
+                XlsReport.Cell("**第1種_K8", 0, int3).Attr.Format = "#,##0"
                 XlsReport.Cell("**第1種_K8", 0, int3).Value = GokeiSyouhizei1.Zei_K8
             End If
             If GokeiSyouhizei2.Zei_8 <> 0 Then
