@@ -101,23 +101,23 @@ Public Class ListViewItemComparer
 		Dim itemx As ListViewItem = CType(x, ListViewItem)
 		Dim itemy As ListViewItem = CType(y, ListViewItem)
 
+		Dim cmpMode As ComparerMode = _mode
 		If Not _columnModes Is Nothing _
 			AndAlso _columnModes.Length > _column Then
-			_mode = _columnModes(_column)
+			cmpMode = _columnModes(_column)
 		End If
 
 		' 列毎の値を比較する
-		Select Case _mode
+		Select Case cmpMode
 			Case ComparerMode.String
 				result = String.Compare(itemx.SubItems(_column).Text, _
 					itemy.SubItems(_column).Text)
 			Case ComparerMode.Integer
-				Try
-					result = Int32.Parse(itemx.SubItems(_column).Text) - _
-						Int32.Parse(itemy.SubItems(_column).Text)
-				Catch
-					result = Int32.Parse(itemx.SubItems(_column).Text) - 0
-				End Try
+				Dim vx As Integer = 0
+				Dim vy As Integer = 0
+				Int32.TryParse(itemx.SubItems(_column).Text, vx)
+				Int32.TryParse(itemy.SubItems(_column).Text, vy)
+				result = vx.CompareTo(vy)
 			Case ComparerMode.DateTime
 				result = DateTime.Compare(DateTime.Parse(itemx.SubItems(_column).Text), _
 					DateTime.Parse(itemy.SubItems(_column).Text))
