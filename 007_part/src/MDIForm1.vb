@@ -109,9 +109,9 @@ Partial Friend Class MDIForm1
                     FirstDay = KubunStr
                 Else
                     If VB.DateAndTime.Now.Month > 3 Then
-                        FirstDay = VB.DateAndTime.Now.Year - 1 & "/4/1"
-                    Else
                         FirstDay = VB.DateAndTime.Now.Year & "/4/1"
+                    Else
+                        FirstDay = VB.DateAndTime.Now.Year - 1 & "/4/1"
                     End If
                 End If
                 Result = GetiniFile("CoData", "FinalDay", INIFilePath, KubunStr)
