@@ -507,6 +507,7 @@ Public Class MibaraiMeisaiCheckClass
             Dim _existMdb As New ADODB.Connection()
 
             DBOpen(_existMdb, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdbName)
+            _rtnMdb.Close()
             Return _existMdb
 
         End If
