@@ -69,14 +69,16 @@ Partial Public Class MibaraiPrint
             sql.AppendLine("  M_月次一括未払入力明細.貸方科目コード AS 業者コード,")
             sql.AppendLine("  SUM(M_月次一括未払入力明細.貸方金額) AS 未払合計")
             sql.AppendLine("FROM")
-            sql.AppendLine("  ((M_月次一括未払入力明細 INNER JOIN M_月次一括未払 ON M_月次一括未払入力明細.未払No = M_月次一括未払.未払No)")
+            sql.AppendLine("  (((M_月次一括未払入力明細 INNER JOIN M_月次一括未払 ON M_月次一括未払入力明細.未払No = M_月次一括未払.未払No)")
             ' The WHERE below tests M_科目業者.事業区分. Rows whose credit account has no M_科目 row
             ' therefore drop out despite the LEFT JOIN.
             sql.AppendLine("  LEFT JOIN M_科目 AS M_科目業者 ON M_月次一括未払入力明細.貸方固定コード = M_科目業者.固定コード)")
+            sql.AppendLine("  LEFT JOIN M_科目 AS M_支出科目 ON M_月次一括未払入力明細.借方固定コード = M_支出科目.固定コード)")
             sql.AppendLine("WHERE")
             ' Only batches whose 登録区別 is null or 0 are printed.
             sql.AppendLine("  (M_月次一括未払.登録区別 IS NULL OR M_月次一括未払.登録区別 = 0)")
             sql.AppendLine("  AND M_科目業者.事業区分 = " & MibaraiKeiriKubun.ToString)
+            sql.AppendLine("  AND M_支出科目.事業区分 = " & MibaraiKeiriKubun.ToString)
             sql.AppendLine("GROUP BY")
             sql.AppendLine("  M_月次一括未払入力明細.貸方固定コード,")
             sql.AppendLine("  M_月次一括未払入力明細.貸方科目コード")
@@ -135,6 +137,7 @@ Partial Public Class MibaraiPrint
             End Try
         Finally
             RS_SIHARAI_SYOKO.Close()
+            If RS_SUM_Gyosya IsNot Nothing AndAlso RS_SUM_Gyosya.State = ObjectStateEnum.adStateOpen Then RS_SUM_Gyosya.Close()
         End Try
     End Sub
 
@@ -168,11 +171,13 @@ Partial Public Class MibaraiPrint
             sql.AppendLine("  M_月次一括未払入力明細.貸方科目コード AS 業者コード,")
             sql.AppendLine("  SUM(M_月次一括未払入力明細.貸方金額) AS 未払合計")
             sql.AppendLine("FROM")
-            sql.AppendLine("  ((M_月次一括未払入力明細 INNER JOIN M_月次一括未払 ON M_月次一括未払入力明細.未払No = M_月次一括未払.未払No)")
+            sql.AppendLine("  (((M_月次一括未払入力明細 INNER JOIN M_月次一括未払 ON M_月次一括未払入力明細.未払No = M_月次一括未払.未払No)")
             sql.AppendLine("  LEFT JOIN M_科目 AS M_科目業者 ON M_月次一括未払入力明細.貸方固定コード = M_科目業者.固定コード)")
+            sql.AppendLine("  LEFT JOIN M_科目 AS M_支出科目 ON M_月次一括未払入力明細.借方固定コード = M_支出科目.固定コード)")
             sql.AppendLine("WHERE")
             sql.AppendLine("  (M_月次一括未払.登録区別 IS NULL OR M_月次一括未払.登録区別 = 0)")
             sql.AppendLine("  AND M_科目業者.事業区分 = " & MibaraiKeiriKubun.ToString)
+            sql.AppendLine("  AND M_支出科目.事業区分 = " & MibaraiKeiriKubun.ToString)
             sql.AppendLine("  AND M_月次一括未払入力明細.貸方固定コード = " & koteiCode.ToString)
             sql.AppendLine("GROUP BY")
             sql.AppendLine("  M_月次一括未払入力明細.貸方固定コード,")
@@ -226,6 +231,7 @@ Partial Public Class MibaraiPrint
             End Try
         Finally
             RS_SIHARAI_SYOKO.Close()
+            If RS_SUM_Gyosya IsNot Nothing AndAlso RS_SUM_Gyosya.State = ObjectStateEnum.adStateOpen Then RS_SUM_Gyosya.Close()
         End Try
     End Sub
 
@@ -931,6 +937,9 @@ Partial Public Class MibaraiPrint
                 PrtLine += 2
             Catch ex As Exception
                 Console.Write(ex.Message)
+                xls.Page.End()
+                xls.Report.End()
+                MessageBox.Show(FormThis, ex.Message, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End Try
             ' The guard keeps the value from passing Maximum.
