@@ -28,10 +28,10 @@ Partial Module ModuleCsv
                     If Comma = Com_Start - 1 Then
                         '次のコンマまでづつCsv項目と連結
                         i = i + 1
-                        Do
+                        Do Until Mid(Com_String, i, 1) = "," Or i > Len(Com_String)
                             Csv_Item = Csv_Item & Mid(Com_String, i, 1)
                             i = i + 1
-                        Loop Until Mid(Com_String, i, 1) = "," Or i > Len(Com_String)
+                        Loop
                         Exit Do
                     End If
                 End If
@@ -40,10 +40,10 @@ Partial Module ModuleCsv
         Else
             If InStr(Com_String, ",") > 0 Then
                 If i < Len(Com_String) Then
-                    Do
+                    Do Until Mid(Com_String, i, 1) = "," Or i > Len(Com_String)
                         Csv_Item = Csv_Item & Mid(Com_String, i, 1)
                         i = i + 1
-                    Loop Until Mid(Com_String, i, 1) = "," Or i > Len(Com_String)
+                    Loop
                 End If
             Else
                 ' A line with no comma is a single field and is returned whole.
