@@ -552,6 +552,7 @@ Partial Module ModuleCsv
         If System.IO.File.Exists(TempFolder & CSV_Name1) = True Then
             System.IO.File.Delete(TempFolder & CSV_Name1)
         End If
+        Dim incomeCsvOk As Boolean = True
         FileNo = FreeFile()
         ' FileClose in the Finally block releases this file number even if the header write
         ' throws.
@@ -660,9 +661,10 @@ Partial Module ModuleCsv
 
                 End Try
             Catch ex As Exception
-                ' Errors are only written to the console. The file keeps the rows already written,
-                ' and the expenditure export still runs.
+                ' Errors are written to the console and the result stays -1. The file keeps the rows
+                ' already written, and the expenditure export still runs.
                 Console.Write(ex.Message)
+                incomeCsvOk = False
             End Try
             '
             '  ＣＳＶファイル完成
@@ -746,8 +748,8 @@ Partial Module ModuleCsv
                         '  Loop now for next 支出分類表
                     Loop
                     ' The only place the result becomes 0: it is set after every expenditure row
-                    ' is written. A failure in the income CSV body does not prevent it.
-                    BuildCSV_Tax = 0
+                    ' is written, and only if the income CSV was completed.
+                    If incomeCsvOk Then BuildCSV_Tax = 0
                 Finally
 
                     rc.Close()
