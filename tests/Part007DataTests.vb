@@ -54,6 +54,18 @@ Public Class Part007DataTests
     End Sub
 
     <Fact>
+    Public Sub UpdateFromVersion10FillsTheNewTotalColumnWithZero()
+        Dim db As ADODB.Connection = MakeDatabase()
+        db.Execute("INSERT INTO T_集計 (ID, Year, Month, 事業区分, 固定コード, 借方計, 貸方計) VALUES (1, 2026, 4, 1, 310100, 0, 55000)")
+        db.Execute("ALTER TABLE T_集計 DROP COLUMN 課税収入_116")
+        db.Execute("UPDATE バージョン SET バージョン番号 = 10 WHERE ID = 1")
+        社福財務.ModuleDatabase.DB_Update(db)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT 課税収入_116 FROM T_集計 WHERE ID = 1", db, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Assert.Equal(Of Object)(0D, rs.Fields(0).Value)
+    End Sub
+
+    <Fact>
     Public Sub CurrentBalanceIsStoredBalancePlusThisMonthSignedBy処理区分()
         Dim db As ADODB.Connection = MakeDatabase()
         db.Execute("UPDATE M_科目金額 SET 残高 = 1000 WHERE 固定コード = 10111")

@@ -59,6 +59,7 @@ Module ModuleDatabase
                     nVer = 0
                 End If
             End With
+            rs.Close()
         Else
             ' バージョン管理テーブルの作成
             sqlText = New System.Text.StringBuilder
@@ -517,7 +518,7 @@ Module ModuleDatabase
             Catch
             End Try
             Try
-                DB.Execute("UPDATE RPT_収入分類表 SET 課税_116 Money = 0 WHERE 課税_116 Money IS NULL")
+                DB.Execute("UPDATE RPT_収入分類表 SET 課税_116 = 0 WHERE 課税_116 IS NULL")
             Catch
             End Try
         End If
@@ -529,7 +530,7 @@ Module ModuleDatabase
             Catch
             End Try
             Try
-                DB.Execute("UPDATE T_集計 ADD 課税収入_116 Money = 0 WHERE 課税収入_116 Money IS NULL")
+                DB.Execute("UPDATE T_集計 SET 課税収入_116 = 0 WHERE 課税収入_116 IS NULL")
             Catch
             End Try
         End If
@@ -1569,27 +1570,27 @@ Module ModuleDatabase
         ''												（項目が存在しない場合はレコードの更新は出来ません）
         ''											"課税_111"
         Try
-            DB.Execute("UPDATE RPT_収入分類表 SET 課税_111 Money = 0 WHERE 課税_111 Money IS NULL")
+            DB.Execute("UPDATE RPT_収入分類表 SET 課税_111 = 0 WHERE 課税_111 IS NULL")
         Catch
         End Try
         ''											"課税_112"
         Try
-            DB.Execute("UPDATE RPT_収入分類表 SET 課税_112 Money = 0 WHERE 課税_112 Money IS NULL")
+            DB.Execute("UPDATE RPT_収入分類表 SET 課税_112 = 0 WHERE 課税_112 IS NULL")
         Catch
         End Try
         ''											"課税_113"
         Try
-            DB.Execute("UPDATE RPT_収入分類表 SET 課税_113 Money = 0 WHERE 課税_113 Money IS NULL")
+            DB.Execute("UPDATE RPT_収入分類表 SET 課税_113 = 0 WHERE 課税_113 IS NULL")
         Catch
         End Try
         ''											"課税_114"
         Try
-            DB.Execute("UPDATE RPT_収入分類表 SET 課税_114 Money = 0 WHERE 課税_114 Money IS NULL")
+            DB.Execute("UPDATE RPT_収入分類表 SET 課税_114 = 0 WHERE 課税_114 IS NULL")
         Catch
         End Try
         ''											"課税_115"
         Try
-            DB.Execute("UPDATE RPT_収入分類表 SET 課税_115 Money = 0 WHERE 課税_115 Money IS NULL")
+            DB.Execute("UPDATE RPT_収入分類表 SET 課税_115 = 0 WHERE 課税_115 IS NULL")
         Catch
         End Try
 
@@ -1652,54 +1653,54 @@ Module ModuleDatabase
         ''												（項目が存在しない場合はレコードの更新は出来ません）
         ''											"内部取引_99"
         Try
-            DB.Execute("UPDATE T_集計 SET内部取引_99 Money = 0 WHERE 内部取引_99 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 内部取引_99 = 0 WHERE 内部取引_99 IS NULL")
         Catch
         End Try
         ''											"内部取引_98"
         Try
-            DB.Execute("UPDATE T_集計 SET内部取引_98 Money = 0 WHERE 内部取引_98 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 内部取引_98 = 0 WHERE 内部取引_98 IS NULL")
         Catch
         End Try
         ''											"内部取引_97"
         Try
-            DB.Execute("UPDATE T_集計 SET内部取引_97 Money = 0 WHERE 内部取引_97 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 内部取引_97 = 0 WHERE 内部取引_97 IS NULL")
         Catch
         End Try
         ''											"内部取引_91"
         Try
-            DB.Execute("UPDATE T_集計 SET内部取引_91 Money = 0 WHERE 内部取引_91 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 内部取引_91 = 0 WHERE 内部取引_91 IS NULL")
         Catch
         End Try
 
         ''											"課税収入_111"
         Try
-            DB.Execute("UPDATE T_集計 ADD 課税収入_111 Money = 0 WHERE 課税収入_111 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 課税収入_111 = 0 WHERE 課税収入_111 IS NULL")
         Catch
         End Try
         ''											"課税収入_112"
         Try
-            DB.Execute("UPDATE T_集計 ADD 課税収入_112 Money = 0 WHERE 課税収入_112 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 課税収入_112 = 0 WHERE 課税収入_112 IS NULL")
         Catch
         End Try
         ''											"課税収入_113"
         Try
-            DB.Execute("UPDATE T_集計 ADD 課税収入_113 Money = 0 WHERE 課税収入_113 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 課税収入_113 = 0 WHERE 課税収入_113 IS NULL")
         Catch
         End Try
         ''											"課税収入_114"
         Try
-            DB.Execute("UPDATE T_集計 ADD 課税収入_114 Money = 0 WHERE 課税収入_114 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 課税収入_114 = 0 WHERE 課税収入_114 IS NULL")
         Catch
         End Try
         ''											"課税収入_115"
         Try
-            DB.Execute("UPDATE T_集計 ADD 課税収入_115 Money = 0 WHERE 課税収入_115 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 課税収入_115 = 0 WHERE 課税収入_115 IS NULL")
         Catch
         End Try
 
         ''											"不課税_05"
         Try
-            DB.Execute("UPDATE T_集計 ADD 不課税_05 Money = 0 WHERE 不課税_05 Money IS NULL")
+            DB.Execute("UPDATE T_集計 SET 不課税_05 = 0 WHERE 不課税_05 IS NULL")
         Catch
         End Try
 
