@@ -69,7 +69,7 @@ Module ModuleNendoKousin
                 If cRecord.EOF = False Then
                     ' MIN without GROUP BY returns exactly one row, and its value is Null when
                     ' M_月次締 is empty.
-                    RtnValue = If(cRecord.Fields("翌年").Value = oprtYear, True, False)
+                    RtnValue = If(Not IsDBNull(cRecord.Fields("翌年").Value) AndAlso cRecord.Fields("翌年").Value = oprtYear, True, False)
                 End If
             Finally
                 cRecord.Close()
@@ -436,6 +436,7 @@ Module ModuleNendoKousin
         Dim SinDB As New ADODB.Connection
         DBOpen(SinDB, "Provider=Microsoft.Jet.OLEDB.4.0;" _
                         & "Data Source=" & NewDB_Name)
+        Try
 
         sql = New System.Text.StringBuilder
         sql.AppendLine("SELECT")
@@ -1351,9 +1352,11 @@ Module ModuleNendoKousin
             cRsYosa.Close()
         End Try
 
-        ' SinDB is closed only on this normal path, and P_Bar is returned to 0.
-        SinDB.Close()
+        ' P_Bar is returned to 0, and SinDB is closed on every path.
         P_Bar.Value = 0
+        Finally
+            SinDB.Close()
+        End Try
     End Sub
 
     ''' <summary>
