@@ -366,10 +366,10 @@ Partial Module ModuleReCalculation
 
                         ' An error in a month is only written to the console and is never shown to
                         ' the user.
-                        dtmTo = DateAdd(DateInterval.Month, 1, dtmTo)
                     Catch ex As Exception
                         Console.Write(ex.Message)
                     End Try
+                    dtmTo = DateAdd(DateInterval.Month, 1, dtmTo)
                 Loop Until (DateDiff(DateInterval.Day, dtmTo, CDate(MyFinalDate)) <= 0)
             End If
 
