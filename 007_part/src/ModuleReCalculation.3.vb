@@ -229,6 +229,12 @@ Partial Module ModuleReCalculation
             ' goes on.
             DB.RollbackTrans()
             MessageBox.Show(ex.Message & vbCrLf & "再計算に失敗しました。", "再計算", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            RS_S.Close()
+            If RS_B.EditMode <> ADODB.EditModeEnum.adEditNone Then
+                RS_B.CancelUpdate()
+            End If
+            RS_B.Close()
         End Try
     End Sub
 End Module

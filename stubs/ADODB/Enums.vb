@@ -43,6 +43,11 @@ Namespace ADODB
     Public Enum SearchDirectionEnum
         adSearchForward = 1
     End Enum
+    Public Enum EditModeEnum
+        adEditNone = 0
+        adEditInProgress = 1
+        adEditAdd = 2
+    End Enum
     Public Enum AffectEnum
         adAffectCurrent = 1
     End Enum

@@ -395,6 +395,18 @@ Namespace ADODB
             Return r.Key
         End Function
 
+        Public ReadOnly Property EditMode As EditModeEnum
+            Get
+                Return If(_edit Is Nothing, EditModeEnum.adEditNone, If(_adding, EditModeEnum.adEditAdd, EditModeEnum.adEditInProgress))
+            End Get
+        End Property
+
+        ''' <summary>Forgets the row being added or the edits not yet written.</summary>
+        Public Sub CancelUpdate()
+            _edit = Nothing
+            _adding = False
+        End Sub
+
         Public Sub Delete(Optional AffectRecords As AffectEnum = AffectEnum.adAffectCurrent)
             If _lock = LockTypeEnum.adLockReadOnly Then Throw New InvalidOperationException("Current Recordset does not support updating. This may be a limitation of the provider, or of the selected locktype.")
             If _adding Then
