@@ -48,7 +48,7 @@ Partial Module ModuleReCalculation
         Dim T_記録Set As New ADODB.Recordset
         ' The dynamic, optimistic cursor allows rows to be both located with ADOFindFirst and
         ' added or updated in place.
-        T_記録Set.Open(str.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic, CommandTypeEnum.adCmdTableDirect)
+        T_記録Set.Open(str.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic, CommandTypeEnum.adCmdText)
 
         Dim MAX_ID As Integer
         ' New rows take IDs counted up from this value.
@@ -129,6 +129,7 @@ Partial Module ModuleReCalculation
                                     ' code yet, so a new row is created before the amount is
                                     ' added.
                                     If T_記録Set.EOF Then
+                                        MAX_ID = MAX_ID + 1
                                         T_記録Set.AddNew()
                                         T_記録Set.Fields("ID").Value = MAX_ID
                                         T_記録Set.Fields("固定コード").Value = T_記録SetAFP.Fields("借方科目").Value
@@ -180,6 +181,8 @@ Partial Module ModuleReCalculation
                                         SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                     Catch ex As Exception
                                         Console.Write(ex.Message)
+                                        JustCode = 0
+                                        SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                     End Try
                                 Loop
 
@@ -210,6 +213,8 @@ Partial Module ModuleReCalculation
                                             SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                         Catch ex As Exception
                                             Console.Write(ex.Message)
+                                            JustCode = 0
+                                            SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                         End Try
                                     Loop
                                     ' Clearing the flag here keeps the extra chain limited to the
@@ -263,6 +268,8 @@ Partial Module ModuleReCalculation
                                         SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                     Catch ex As Exception
                                         Console.Write(ex.Message)
+                                        JustCode = 0
+                                        SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                     End Try
                                 Loop
                                 If TempFlag = True Then
@@ -288,6 +295,8 @@ Partial Module ModuleReCalculation
                                             SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                         Catch ex As Exception
                                             Console.Write(ex.Message)
+                                            JustCode = 0
+                                            SetCode = ParentCode.GetTotalCode(SetCode, JustCode)
                                         End Try
                                     Loop
                                     TempTotalCode = 0
@@ -811,8 +820,8 @@ Partial Module ModuleReCalculation
                 MaxName1 = "固定コード = " & "850000"
                 T_記録Set = ADOFindFirst(T_記録Set, MaxName1)
                 If T_記録Set.EOF = False Then
-                    Temp = T_記録Set.Fields("借方計").Value
-                    Temp3 = T_記録Set.Fields("貸方計").Value
+                    Temp = IIf(IsDBNull(T_記録Set.Fields("借方計").Value) = True, 0, T_記録Set.Fields("借方計").Value)
+                    Temp3 = IIf(IsDBNull(T_記録Set.Fields("貸方計").Value) = True, 0, T_記録Set.Fields("貸方計").Value)
                     D.Tax99 = IIf(IsDBNull(T_記録Set.Fields("内部取引_99").Value) = True, 0, T_記録Set.Fields("内部取引_99").Value)
                     D.Tax98 = IIf(IsDBNull(T_記録Set.Fields("内部取引_98").Value) = True, 0, T_記録Set.Fields("内部取引_98").Value)
                     D.Tax97 = IIf(IsDBNull(T_記録Set.Fields("内部取引_97").Value) = True, 0, T_記録Set.Fields("内部取引_97").Value)
@@ -832,8 +841,8 @@ Partial Module ModuleReCalculation
                 MaxName1 = "固定コード = " & "860000"
                 T_記録Set = ADOFindFirst(T_記録Set, MaxName1)
                 If T_記録Set.EOF = False Then
-                    Temp4 = T_記録Set.Fields("借方計").Value
-                    Temp5 = T_記録Set.Fields("貸方計").Value
+                    Temp4 = IIf(IsDBNull(T_記録Set.Fields("借方計").Value) = True, 0, T_記録Set.Fields("借方計").Value)
+                    Temp5 = IIf(IsDBNull(T_記録Set.Fields("貸方計").Value) = True, 0, T_記録Set.Fields("貸方計").Value)
                     F.Tax99 = IIf(IsDBNull(T_記録Set.Fields("内部取引_99").Value) = True, 0, T_記録Set.Fields("内部取引_99").Value)
                     F.Tax98 = IIf(IsDBNull(T_記録Set.Fields("内部取引_98").Value) = True, 0, T_記録Set.Fields("内部取引_98").Value)
                     F.Tax97 = IIf(IsDBNull(T_記録Set.Fields("内部取引_97").Value) = True, 0, T_記録Set.Fields("内部取引_97").Value)
@@ -850,8 +859,8 @@ Partial Module ModuleReCalculation
                 MaxName1 = "固定コード = " & "870000"
                 T_記録Set = ADOFindFirst(T_記録Set, MaxName1)
                 If T_記録Set.EOF = False Then
-                    Temp11 = T_記録Set.Fields("借方計").Value
-                    Temp12 = T_記録Set.Fields("貸方計").Value
+                    Temp11 = IIf(IsDBNull(T_記録Set.Fields("借方計").Value) = True, 0, T_記録Set.Fields("借方計").Value)
+                    Temp12 = IIf(IsDBNull(T_記録Set.Fields("貸方計").Value) = True, 0, T_記録Set.Fields("貸方計").Value)
                     G.Tax99 = IIf(IsDBNull(T_記録Set.Fields("内部取引_99").Value) = True, 0, T_記録Set.Fields("内部取引_99").Value)
                     G.Tax98 = IIf(IsDBNull(T_記録Set.Fields("内部取引_98").Value) = True, 0, T_記録Set.Fields("内部取引_98").Value)
                     G.Tax97 = IIf(IsDBNull(T_記録Set.Fields("内部取引_97").Value) = True, 0, T_記録Set.Fields("内部取引_97").Value)
@@ -868,8 +877,8 @@ Partial Module ModuleReCalculation
                 MaxName1 = "固定コード = " & "880000"
                 T_記録Set = ADOFindFirst(T_記録Set, MaxName1)
                 If T_記録Set.EOF = False Then
-                    Temp13 = T_記録Set.Fields("借方計").Value
-                    Temp14 = T_記録Set.Fields("貸方計").Value
+                    Temp13 = IIf(IsDBNull(T_記録Set.Fields("借方計").Value) = True, 0, T_記録Set.Fields("借方計").Value)
+                    Temp14 = IIf(IsDBNull(T_記録Set.Fields("貸方計").Value) = True, 0, T_記録Set.Fields("貸方計").Value)
                     H.Tax99 = IIf(IsDBNull(T_記録Set.Fields("内部取引_99").Value) = True, 0, T_記録Set.Fields("内部取引_99").Value)
                     H.Tax98 = IIf(IsDBNull(T_記録Set.Fields("内部取引_98").Value) = True, 0, T_記録Set.Fields("内部取引_98").Value)
                     H.Tax97 = IIf(IsDBNull(T_記録Set.Fields("内部取引_97").Value) = True, 0, T_記録Set.Fields("内部取引_97").Value)
@@ -887,8 +896,8 @@ Partial Module ModuleReCalculation
                 MaxName1 = "固定コード = " & "980901"
                 T_記録Set = ADOFindFirst(T_記録Set, MaxName1)
                 If T_記録Set.EOF = False Then
-                    Temp15 = T_記録Set.Fields("借方計").Value
-                    Temp16 = T_記録Set.Fields("貸方計").Value
+                    Temp15 = IIf(IsDBNull(T_記録Set.Fields("借方計").Value) = True, 0, T_記録Set.Fields("借方計").Value)
+                    Temp16 = IIf(IsDBNull(T_記録Set.Fields("貸方計").Value) = True, 0, T_記録Set.Fields("貸方計").Value)
                 End If
 
                 ' 981000's debit is 980903's debit (Temp7), plus the debits of 850000, 860000,
@@ -1077,7 +1086,7 @@ Partial Module ModuleReCalculation
                 If T_記録Set.EOF Then
                     T_記録Set.AddNew()
                     T_記録Set.Fields("ID").Value = MAX_ID
-                    T_記録Set.Fields("固定コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JIKI_KURIKOSI
+                    T_記録Set.Fields("固定コード").Value = 990200
                     T_記録Set.Fields("科目コード").Value = System.DBNull.Value
                     T_記録Set.Fields("事業区分").Value = BusinessType
                 End If
