@@ -220,6 +220,7 @@ Partial Module ModuleReCalculation
                                 ' This needs the keyset cursor, because a forward-only one cannot
                                 ' MovePrevious. b is set only on a date's last entry, so same-day
                                 ' entries net out before the balance is judged.
+                                dtDate = RSMibarai.Fields("伝票日付").Value
                                 If RSMibarai.EOF = False Then
                                     RSMibarai.MoveNext()
                                     If RSMibarai.EOF = False Then
@@ -242,13 +243,16 @@ Partial Module ModuleReCalculation
                                     If WK_ZanL <= 0 Then
                                         '支払い
                                         Dim TestSQL As New StringBuilder
-                                        ' The cutoff is by ID, not by date order, so any unpaid
-                                        ' row of this account with an ID at or below the current
-                                        ' one is marked, whatever its voucher date. Rows already
+                                        ' Any unpaid row of this account with an ID at or below
+                                        ' the current one and a voucher date not after the
+                                        ' current one is marked. Rows already
                                         ' marked paid are left alone.
-                                        TestSQL.AppendLine("UPDATE M_元帳 SET 振込済み = True" & " WHERE 事業区分 = " & BusinessType.ToString & " AND 振込済み = False" & " AND (貸方科目 = " & ListMibaraiCode(i) & " OR 借方科目 = " & ListMibaraiCode(i) & ")" & " AND ID <= " & RSMibarai.Fields("ID").Value)
-
-                                        DB.Execute(TestSQL.ToString)
+                                        TestSQL.AppendLine("UPDATE M_元帳 SET 振込済み = True" & " WHERE 事業区分 = " & BusinessType.ToString & " AND 振込済み = False" & " AND (貸方科目 = " & ListMibaraiCode(i) & " OR 借方科目 = " & ListMibaraiCode(i) & ")" & " AND ID <= " & RSMibarai.Fields("ID").Value & " AND 伝票日付 <= @伝票日付")
+                                        Dim TestCmd As New ADODB.Command
+                                        TestCmd.ActiveConnection = DB
+                                        TestCmd.CommandText = TestSQL.ToString
+                                        TestCmd.Parameters("@伝票日付").Value = RSMibarai.Fields("伝票日付").Value
+                                        TestCmd.Execute()
                                         ' WK_ZanL is not reset here, so an overpayment carries
                                         ' forward. A balance of -200 followed by a 150 credit ends
                                         ' the day at -50 and settles again.
@@ -270,8 +274,7 @@ Partial Module ModuleReCalculation
                                         End If
                                     End If
                                 End If
-                                ' Keeps the current row's date for the next row's day-boundary
-                                ' check.
+                                ' Keeps the current row's date.
                                 dtDate = RSMibarai.Fields("伝票日付").Value
                                 RSMibarai.MoveNext()
                             Loop Until RSMibarai.EOF = True
@@ -313,10 +316,14 @@ Partial Module ModuleReCalculation
 
         RS = New ADODB.Recordset
         RS.Open(SQL.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
-        If RS.EOF = False Then
-            TougetsuZandaka = RS.Fields("当月残高").Value
-            Return True
-        End If
+        Try
+            If RS.EOF = False Then
+                TougetsuZandaka = RS.Fields("当月残高").Value
+                Return True
+            End If
+        Finally
+            RS.Close()
+        End Try
         TougetsuZandaka = 0
         Return False
     End Function
