@@ -336,7 +336,7 @@ Partial Module ModuleReCalculation
             ' then 200 at index 1, which reaches 500, so the split index is 1. Elements 1 and 2 go
             ' to AmariMibarai, element 0 is marked transferred, and Mibarai ends up holding the
             ' two remainder elements.
-            If MoicMotochoIDSuu > 0 Then
+            If MoicMotochoIDSuu >= 0 Then
 
                 'あまり分を配列にセット
                 ReDim AmariMibarai(UBound(Mibarai) - MoicMotochoIDSuu)
@@ -369,8 +369,8 @@ Partial Module ModuleReCalculation
 
             Else
 
-                ' A split index of 0 (the price is reached only at element 0) or -1 (never
-                ' reached) comes here and empties Mibarai without marking any row.
+                ' A split index of -1 (never reached) comes here and empties Mibarai without
+                ' marking any row.
                 Erase Mibarai
 
             End If
