@@ -87,14 +87,14 @@ Module ModuleXlsReport
         _xlsReport.Cell("B2").RowHeight = 15 'Ver.31.7 2015/7/10 税理士不要変更
         _xlsReport.Cell("B3").RowHeight = 15 'Ver.31.7 2015/7/10 税理士不要変更
         _xlsReport.Cell("B4").RowHeight = 15 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B1").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B1").Attr.FontPoint = 12 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B2").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B2").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B3").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B3").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B4").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
-        XlsReport.Cell("B4").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B1").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B1").Attr.FontPoint = 12 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B2").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B2").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B3").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B3").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B4").Attr.FontName = "ＭＳ ゴシック" 'Ver.31.7 2015/7/10 税理士不要変更
+        _xlsReport.Cell("B4").Attr.FontPoint = 9 'Ver.31.7 2015/7/10 税理士不要変更
 
         Return
     End Sub
@@ -386,6 +386,7 @@ Module ModuleXlsReport
             Loop
         Finally
             rR.Close()
+            r1.Close()
         End Try
 
 
