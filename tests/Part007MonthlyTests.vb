@@ -136,6 +136,20 @@ Public Class Part007MonthlyTests
     End Sub
 
     <Fact>
+    Public Sub EachTaxCategoryOfTheUsersListKeepsItsCode()
+        ' With 課税区分 set by the user, 伝票入力's tax combos list these entries, each saved as GetTaxCode's code.
+        社福財務.KazeiKubunUser = True
+        Try
+            社福財務.SetHonsokuKazei()
+            For Each item As String In 社福財務.ArryTaxType
+                Assert.Equal(CInt(item.Split(":"c)(0)), 社福財務.GetTaxCode(item))
+            Next
+        Finally
+            社福財務.KazeiKubunUser = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OutlineTotalsAskForTheTextFirst()
         OpenMonth()
         Assert.Equal({"摘要を入力してください。"}, Click(New 社福財務.frmMon_OutLine, "comPrint"))

@@ -257,6 +257,7 @@ Partial Module ModuleZaimu
                 regeditKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
                 If regeditKey IsNot Nothing Then
                     Dim obj() As Byte = CType(regeditKey.GetValue("UserPreferencesMask"), Byte())
+                    regeditKey.Close()
                     ' The length check guards the byte read; a value shorter than six bytes skips
                     ' the change.
                     If obj.Length > 5 AndAlso (obj(4) And &H80) = 0 Then
@@ -387,12 +388,16 @@ Partial Module ModuleZaimu
         SaveSetting(ExeName, "FILES", _
                     "APP_PATH", My.Application.Info.DirectoryPath)
 
-        ' The main window runs only after a successful login; a cancelled login simply leaves
-        ' Main.
+        ' The main window runs only after a successful login; a cancelled login restores the
+        ' switch mode and leaves Main.
         If GetDataCancel = False Then
             If frmLogIn.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 System.Windows.Forms.Application.Run(New MDIForm1)
+
+            Else
+
+                RestoreUseLegacySwitchMode()
 
             End If
 
@@ -1133,28 +1138,33 @@ Partial Module ModuleZaimu
             BackCode = 0
 
         ElseIf TaxCode = "01  :課税支出に係る特定収入" Then
+            BackCode = 1
 
         ElseIf TaxCode = "01 :課税支出に係る特定収入" Then
 
             BackCode = 1
 
         ElseIf TaxCode = "02  :使途不特定の特定収入" Then
+            BackCode = 2
 
         ElseIf TaxCode = "02 :使途不特定の特定収入" Then
 
             BackCode = 2
 
         ElseIf TaxCode = "03  :特定収入以外の収入" Then
+            BackCode = 3
 
         ElseIf TaxCode = "03 :特定収入以外の収入" Then
 
             BackCode = 3
         ElseIf TaxCode = "05  :不課税" Then
+            BackCode = 5
 
         ElseIf TaxCode = "05 :不課税" Then
 
             BackCode = 5
         ElseIf TaxCode = "11  :課税収入" Then
+            BackCode = 11
 
         ElseIf TaxCode = "11 :課税収入" Then
 
@@ -1184,11 +1194,13 @@ Partial Module ModuleZaimu
             BackCode = 116
 
         ElseIf TaxCode = "31  :非課税収入" Then
+            BackCode = 31
 
         ElseIf TaxCode = "31 :非課税収入" Then
 
             BackCode = 31
         ElseIf TaxCode = "51  :課税売上に係る課税支出" Then
+            BackCode = 51
 
         ElseIf TaxCode = "51 :課税売上に係る課税支出" Then
 
@@ -1203,6 +1215,7 @@ Partial Module ModuleZaimu
 
             BackCode = 5103
         ElseIf TaxCode = "61  :非課税売上に係る課税支出" Then
+            BackCode = 61
 
         ElseIf TaxCode = "61 :非課税売上に係る課税支出" Then
 
@@ -1217,6 +1230,7 @@ Partial Module ModuleZaimu
 
             BackCode = 6103
         ElseIf TaxCode = "71  :共通課税支出" Then
+            BackCode = 71
 
         ElseIf TaxCode = "71 :共通課税支出" Then
 
@@ -1231,29 +1245,34 @@ Partial Module ModuleZaimu
 
             BackCode = 7103
         ElseIf TaxCode = "81  :課税支出外" Then
+            BackCode = 81
 
         ElseIf TaxCode = "81 :課税支出外" Then
 
             BackCode = 81
         ElseIf TaxCode = "90  :課税区分が未確定取引" Then
+            BackCode = 90
 
         ElseIf TaxCode = "90 :課税区分が未確定取引" Then
 
             BackCode = 90
-        ElseIf TaxCode = "99 :内部取引(サービス区分間)" Then
+        ElseIf TaxCode = "99 :内部取引(サービス区分間)" Or TaxCode = "99  :内部取引(サービス区分間)" Then
 
             BackCode = 99
         ElseIf TaxCode = "98  :内部取引(拠点区分間)" Then
+            BackCode = 98
 
         ElseIf TaxCode = "98 :内部取引(拠点区分間)" Then
 
             BackCode = 98
         ElseIf TaxCode = "97  :内部取引(事業区分間)" Then
+            BackCode = 97
 
         ElseIf TaxCode = "97 :内部取引(事業区分間)" Then
 
             BackCode = 97
         ElseIf TaxCode = "91  :内部取引" Then
+            BackCode = 91
 
         ElseIf TaxCode = "91 :内部取引" Then
 
@@ -1712,6 +1731,7 @@ Partial Module ModuleZaimu
         For i As Integer = startIndex + 1 To value.GetLength(1) - 1
             If value(0, i) = searchData Then
                 FindRecordPos = i
+                Exit Function
             End If
         Next
 
@@ -1994,7 +2014,7 @@ Partial Module ModuleZaimu
 
                             RS_T.AddNew()
                             RS_T.Fields("固定コード").Value = RS_Kamoku.Fields("固定コード").Value
-                            RS_T.Fields("事業区分").Value = BusinessType
+                            RS_T.Fields("事業区分").Value = JigyouKubun
 
                         End If
 
@@ -2350,16 +2370,16 @@ Partial Module ModuleZaimu
                     Application.DoEvents()
 
                 Catch ex As Exception
-                    ' Exit Sub still runs the Finally block that closes the recordsets, but it
+                    ' Throw still runs the Finally block that closes the recordsets, but it
                     ' skips the T_集計 delete below. When one account fails, T_集計 keeps its rows.
-                    Exit Sub
+                    Throw
                 End Try
 
             Loop
 
         Finally
             RS_Kamoku.Close()
-            RS_T.Clone(-1)
+            RS_T.Close()
             RS_Temp.Close()
             RS_Zan.Close()
 
@@ -2482,7 +2502,7 @@ Partial Module ModuleZaimu
             SmrB_Str(Counter) = ""
         Next Counter
 
-        For Counter = 0 To 11
+        For Counter = 0 To 15
             SmrA_1(Counter) = 0
             SmrA_2(Counter) = 0
             SmrA_3(Counter) = 0
