@@ -324,11 +324,12 @@ Module ModuleZaimuShare
     WORK_PATH_NAME = PathName
     WORK_CHR = 0
 
-    Do Until WORK_POINT = Len(WORK_PATH_NAME)
-      WORK_CHR = WORK_CHR + 1
-      WORK_PATH_NAME = Right(WORK_PATH_NAME, Len(WORK_PATH_NAME) - WORK_POINT)
-      WORK_POINT = WORK_POINT + InStr(1, WORK_PATH_NAME, "\")
+    Do
+      WORK_CHR = InStr(WORK_POINT + 1, WORK_PATH_NAME, "\")
+      If WORK_CHR = 0 Then Exit Do
+      WORK_POINT = WORK_CHR
     Loop
+    If WORK_POINT > 0 Then PathName = Left(WORK_PATH_NAME, WORK_POINT - 1)
 
   End Sub
 
@@ -395,7 +396,7 @@ Module ModuleZaimuShare
         System.Windows.Forms.Application.DoEvents()
       Loop While RCode = 259 '259はプロセスがまだ終了していない事を示す
 
-      ShellMoveing = True
+      ShellMoveing = False
     End If
 
     SuccessCode = CloseHandle(RetHwnd)
