@@ -65,7 +65,7 @@ Module ModuleZaimuShare
                         EntriB = InStr(nBuff, "=")
                         ' Keys are compared case-sensitively and without trimming around "=", so
                         ' "Name = x" does not match "Name".
-                        If Microsoft.VisualBasic.Left(nBuff, EntriB - 1) = EntryName Then
+                        If EntriB > 0 AndAlso Microsoft.VisualBasic.Left(nBuff, EntriB - 1) = EntryName Then
                             If ClassNameFind Then
                                 '項目がある
                                 getStr = Mid(nBuff, EntriB + 1)
