@@ -201,35 +201,35 @@ Friend Class frmAlz_Change
 
         Dim I As Short
         For I = 0 To 11
-            BS_Jiki(11) = 0
-            BS_Touki(11) = 0
-            BS_JyunShisan(11) = 0
-            BS_Fusai_JyunShisan(11) = 0
+            BS_Jiki(I) = 0
+            BS_Touki(I) = 0
+            BS_JyunShisan(I) = 0
+            BS_Fusai_JyunShisan(I) = 0
 
-            CS1_In(11) = 0
-            CS1_Out(11) = 0
-            CS2_In(11) = 0
-            CS2_Out(11) = 0
-            CS3_In(11) = 0
-            CS3_Out(11) = 0
-            CS_Touki(11) = 0
-            CS_Zenki(11) = 0
-            CS_ToukiMatu(11) = 0
+            CS1_In(I) = 0
+            CS1_Out(I) = 0
+            CS2_In(I) = 0
+            CS2_Out(I) = 0
+            CS3_In(I) = 0
+            CS3_Out(I) = 0
+            CS_Touki(I) = 0
+            CS_Zenki(I) = 0
+            CS_ToukiMatu(I) = 0
 
-            PL1_In(11) = 0
-            PL1_Out(11) = 0
-            PL2_In(11) = 0
-            PL2_Out(11) = 0
-            PL3_In(11) = 0
-            PL3_Out(11) = 0
-            PL_Touki(11) = 0
-            PL_Zenki(11) = 0
-            PL_ToukiMatu(11) = 0
-            PL_KihonOut(11) = 0
-            PL_KihonIn(11) = 0
-            PL_SonotaOut(11) = 0
-            PL_SonotaIn(11) = 0
-            PL_Jiki(11) = 0
+            PL1_In(I) = 0
+            PL1_Out(I) = 0
+            PL2_In(I) = 0
+            PL2_Out(I) = 0
+            PL3_In(I) = 0
+            PL3_Out(I) = 0
+            PL_Touki(I) = 0
+            PL_Zenki(I) = 0
+            PL_ToukiMatu(I) = 0
+            PL_KihonOut(I) = 0
+            PL_KihonIn(I) = 0
+            PL_SonotaOut(I) = 0
+            PL_SonotaIn(I) = 0
+            PL_Jiki(I) = 0
 
         Next I
 
@@ -283,6 +283,7 @@ Friend Class frmAlz_Change
             ' Column names are Year × 100 + Month, so month 4 of any year gives a name ending in
             ' 04. CreateFieldIndex(RS_Z) recovers the month with Mod 100.
             sqlBuilder.AppendLine("(Q_集計金額_前.Year * 100) + Q_集計金額_前.Month")
+            If RS_Z IsNot Nothing AndAlso RS_Z.State <> ADODB.ObjectStateEnum.adStateClosed Then RS_Z.Close()
             RS_Z = New ADODB.Recordset
             ' With a client-side cursor, ADO supplies a static cursor whatever type is requested,
             ' so every recordset here can be searched repeatedly with ADOFindFirst.
@@ -300,6 +301,7 @@ Friend Class frmAlz_Change
             sqlBuilder.AppendLine("  Q_集計金額_当")
             sqlBuilder.AppendLine("WHERE")
             sqlBuilder.AppendLine("  事業区分 = " & BusinessType.ToString)
+            If RS_Z_N IsNot Nothing AndAlso RS_Z_N.State <> ADODB.ObjectStateEnum.adStateClosed Then RS_Z_N.Close()
             RS_Z_N = New ADODB.Recordset
             RS_Z_N.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             RS_Z_N.Open(sqlBuilder.ToString, DB, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
@@ -321,6 +323,7 @@ Friend Class frmAlz_Change
             ' Pivot columns are named by bare month number ("1" to "12"). A month with no postings
             ' has no column.
             sqlBuilder.AppendLine("  H_残高.Month")
+            If RS_L IsNot Nothing AndAlso RS_L.State <> ADODB.ObjectStateEnum.adStateClosed Then RS_L.Close()
             RS_L = New ADODB.Recordset
             RS_L.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             RS_L.Open(sqlBuilder.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
@@ -340,6 +343,7 @@ Friend Class frmAlz_Change
             sqlBuilder.AppendLine("  H_残高.固定コード")
             sqlBuilder.AppendLine("PIVOT")
             sqlBuilder.AppendLine("  H_残高.Month")
+            If RS_R IsNot Nothing AndAlso RS_R.State <> ADODB.ObjectStateEnum.adStateClosed Then RS_R.Close()
             RS_R = New ADODB.Recordset
             RS_R.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             RS_R.Open(sqlBuilder.ToString, DB, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
@@ -359,6 +363,7 @@ Friend Class frmAlz_Change
 
             sqlBuilder.AppendLine("GROUP BY")
             sqlBuilder.AppendLine("  T_集計.固定コード")
+            If RS_N IsNot Nothing AndAlso RS_N.State <> ADODB.ObjectStateEnum.adStateClosed Then RS_N.Close()
             RS_N = New ADODB.Recordset
             RS_N.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             RS_N.Open(sqlBuilder.ToString, DB, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockReadOnly)
@@ -658,6 +663,7 @@ Friend Class frmAlz_Change
         If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
             MessageBox.Show(Me, XlsReport.ErrorMessage, My.Application.Info.ProductName, _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _viewerControl.Dispose()
             Exit Sub
         End If
 
@@ -672,9 +678,35 @@ Friend Class frmAlz_Change
 
                 Dim BorderColor As AdvanceSoftware.VBReport7.xlColor
 
+                ' Thirteen zeros stand in when the account holds no amounts. Otherwise the array
+                ' stored by the button handler (one slot per FieldList entry) replaces it.
+                Dim kingaku(12) As Decimal
+
+
+                If kamoku.Kingaku.Count > 0 Then
+                    kingaku = CType(kamoku.Kingaku.Item(0), Decimal())
+                End If
+
+                ' In used-only mode, a row prints if it has any amount or PrintFlag is set.
+                Dim printsRow As Boolean = _optKamokuView_0.Checked OrElse CheckKingakuAllZero(kingaku) OrElse kamoku.PrintFlag
+
+                ' A shaded row that does not fit starts the next page here, so its shading lands
+                ' on the new page.
+                If kamoku.Votes <> 0 AndAlso printsRow AndAlso rowCount > 51 Then
+                    PageNo = PageNo + 1
+                    rowCount = 0
+                    XlsReport.Page.End()
+                    If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
+                        MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, _
+                                    MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        _viewerControl.Dispose()
+                        Exit Sub
+                    End If
+                End If
+
                 ' Row shading goes by Votes: 99 uses one colour, any other nonzero value another,
                 ' and 0 leaves the row unshaded.
-                If rowCount < 52 AndAlso kamoku.Votes <> 0 Then
+                If rowCount < 52 AndAlso kamoku.Votes <> 0 AndAlso printsRow Then
                     If kamoku.Votes = 99 Then
                         BorderColor = CType(1879048214, AdvanceSoftware.VBReport7.xlColor)
 
@@ -712,15 +744,6 @@ Friend Class frmAlz_Change
 
                 End If
 
-                ' Thirteen zeros stand in when the account holds no amounts. Otherwise the array
-                ' stored by the button handler (one slot per FieldList entry) replaces it.
-                Dim kingaku(12) As Decimal
-
-
-                If kamoku.Kingaku.Count > 0 Then
-                    kingaku = CType(kamoku.Kingaku.Item(0), Decimal())
-                End If
-
                 If _optKamokuView_0.Checked = True Then
 
                     ' A page holds rows 0 to 51. The 53rd row ends the page and starts another
@@ -733,6 +756,7 @@ Friend Class frmAlz_Change
                         If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
                             MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, _
                                         MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            _viewerControl.Dispose()
                             Exit Sub
                         End If
                     End If
@@ -817,6 +841,7 @@ Friend Class frmAlz_Change
                             If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
                                 MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, _
                                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                _viewerControl.Dispose()
                                 Exit Sub
                             End If
                         End If
