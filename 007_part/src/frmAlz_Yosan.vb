@@ -536,6 +536,11 @@ Partial Friend Class frmAlz_Yosan
 
             c = 0
 
+            JigyouIn = 0 : JigyouOut = 0 : JigyouTotal = 0
+            SisetuIn = 0 : SisetuOut = 0 : SisetuTotal = 0
+            SonotaIn = 0 : SonotaOut = 0 : SonotaTotal = 0
+            ToukiTotal = 0 : Yobi = 0 : ZenkiMatu = 0 : Gappei = 0
+
             With gridYosan
 
                 .RowCount = 0
@@ -587,8 +592,9 @@ Partial Friend Class frmAlz_Yosan
                                     ' 980001 and 980002 must come before 980000, and the same
                                     ' holds for the 9801xx and 9802xx groups. 980400 uses the
                                     ' three differences less 980300. 980402 adds 980401 and 990310
-                                    ' to 980400. These fields are not cleared between displays,
-                                    ' and a case only runs when the query has a row for that code.
+                                    ' to 980400. These fields are cleared at the start of each
+                                    ' display, and a case only runs when the query has a row for
+                                    ' that code.
                                     ' Example: income 1,200,000 and expense 1,000,000 give 200,000
                                     ' on the 980000 row.
                                     Case Is = 980001
@@ -676,8 +682,8 @@ Partial Friend Class frmAlz_Yosan
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
             '後処理
-            KinRec.Clone(-1)
-            JikRec.Clone(-1)
+            KinRec.Close()
+            JikRec.Close()
         End Try
 
         gridYosan.DefaultCellStyle.Font = _
