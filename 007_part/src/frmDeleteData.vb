@@ -106,6 +106,8 @@ Partial Friend Class frmDeleteData
         Catch Ex As Exception
             DB.RollbackTrans()
             Me.Enabled = True
+            comOk.Enabled = True
+            comClose.Enabled = True
             System.Windows.Forms.Cursor.Current = MousePoint_0
             System.Windows.Forms.MessageBox.Show(Me, Ex.Message, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
@@ -351,6 +353,8 @@ Partial Friend Class frmDeleteData
         Catch Ex As Exception
             DB.RollbackTrans()
             Me.Enabled = True
+            comOk.Enabled = True
+            comClose.Enabled = True
             System.Windows.Forms.Cursor.Current = MousePoint_0
             System.Windows.Forms.MessageBox.Show(Me, Ex.Message, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
