@@ -104,6 +104,19 @@ Public Class Part007MonthlyTests
     End Sub
 
     <Fact>
+    Public Sub JournalPrintsAOneSidedLineWithItsVoucher()
+        OpenMonth()
+        ' 伝票入力 saves an empty debit side as Null: voucher 2's second line keeps only its credit.
+        社福財務.DB.Execute("UPDATE M_仕訳伝票Sub SET 借方固定コード = Null, 借方科目コード = Null, 借方金額 = Null WHERE 借方税区分 = 99")
+        Dim d As New 社福財務.frmDiaryMenu
+        d.Show()
+        CType(d.Controls.Find("txtDay", True)(0), NumericUpDown).Value = 1
+        Dim r As String = Click(d, "comPrint")(0)
+        Assert.Contains("**摘要(0,2)" & vbTab & "資金移動", r)
+        Assert.Contains("**事業貸借借方" & vbTab & "11,000" & vbCrLf & "**事業貸借貸方" & vbTab & "16,000", r)
+    End Sub
+
+    <Fact>
     Public Sub InternalTransactionDetailAndTotals()
         OpenMonth()
         Dim r As List(Of String) = Click(New 社福財務.frmMon_Exchange, "comMeisai", "comTaisyaku")

@@ -31,6 +31,14 @@ Partial Friend Class frmDiaryMenu
 		' month, so each entered month gets its year from where the open month falls. With
 		' OperateYear 2024 and OperateMonth 2, a start month of 5 gives 2023/5/… and a start month
 		' of 2 gives 2024/2/….
+		If Not IsNumeric(txtMonth.Text) Then
+			MessageBox.Show(Me, "開始月の値が不正です。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Exit Sub
+		End If
+		If Not IsNumeric(txtMonth2.Text) Then
+			MessageBox.Show(Me, "終了月の値が不正です。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Exit Sub
+		End If
 		If ModuleZaimu.OperateMonth >= 1 And ModuleZaimu.OperateMonth <= 3 Then
 			If CInt(txtMonth.Text) >= 1 And CInt(txtMonth.Text) <= 3 Then
 				Start_Year = ModuleZaimu.OperateYear
@@ -323,12 +331,12 @@ Partial Friend Class frmDiaryMenu
                 End If
 
                 ' 返済資金科目を含んでいる場合、その仕訳は院内小口ではないと考える。
-                If RS.Fields("借方固定コード").Value = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN OrElse RS.Fields("貸方固定コード").Value = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN OrElse checkShikinKamoku(RS.Fields("借方固定コード").Value.ToString, RS.Fields("貸方固定コード").Value.ToString) Then
-                    stShisetuTotal.Karikata += RS.Fields("借方金額").Value
-                    stShisetuTotal.Kashikata += RS.Fields("貸方金額").Value
+                If IIf(IsDBNull(RS.Fields("借方固定コード").Value), 0, RS.Fields("借方固定コード").Value) = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN OrElse IIf(IsDBNull(RS.Fields("貸方固定コード").Value), 0, RS.Fields("貸方固定コード").Value) = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN OrElse checkShikinKamoku(RS.Fields("借方固定コード").Value.ToString, RS.Fields("貸方固定コード").Value.ToString) Then
+                    stShisetuTotal.Karikata += IIf(IsDBNull(RS.Fields("借方金額").Value), 0, RS.Fields("借方金額").Value)
+                    stShisetuTotal.Kashikata += IIf(IsDBNull(RS.Fields("貸方金額").Value), 0, RS.Fields("貸方金額").Value)
                 Else
-                    stJigyouTotal.Karikata += RS.Fields("借方金額").Value
-                    stJigyouTotal.Kashikata += RS.Fields("貸方金額").Value
+                    stJigyouTotal.Karikata += IIf(IsDBNull(RS.Fields("借方金額").Value), 0, RS.Fields("借方金額").Value)
+                    stJigyouTotal.Kashikata += IIf(IsDBNull(RS.Fields("貸方金額").Value), 0, RS.Fields("貸方金額").Value)
                 End If
 
                 ' 行カウント処理
@@ -336,9 +344,11 @@ Partial Friend Class frmDiaryMenu
 
             Catch ex As Exception
                 ' lngCursor is advanced only at the end of the Try, so when an entry fails partway
-                ' the next entry reuses its rows. The error goes only to the console and the loop
-                ' moves on.
+                ' the report is incomplete. The error is shown and the report is abandoned, as on
+                ' a page error.
                 Console.Write(ex.Message)
+                MessageBox.Show(Me, ex.Message, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
 
             denpyoNo = RS.Fields("伝票No").Value
@@ -538,6 +548,9 @@ Partial Friend Class frmDiaryMenu
                     End If
                 Finally
                     RS.Close()
+                    If RS_T1.State = ObjectStateEnum.adStateOpen Then RS_T1.Close()
+                    If RS_T2L.State = ObjectStateEnum.adStateOpen Then RS_T2L.Close()
+                    If RS_T2R.State = ObjectStateEnum.adStateOpen Then RS_T2R.Close()
                 End Try
             Finally
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
