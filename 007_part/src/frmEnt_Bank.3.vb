@@ -496,6 +496,11 @@ Partial Friend Class frmEnt_Bank
         ' A template or page error stops the print before any rows are written.
         If NextPage(Page) <> AdvanceSoftware.VBReport7.ErrorNo.NONE Then
             MessageBox.Show(Me, XlsReport.ErrorMessage, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            XlsReport.Report.End()
+            _viewerControl.Dispose()
+            lblNowCalcu.Visible = False
+            ProgressBar1.Visible = False
+            System.Windows.Forms.Cursor.Current = Cursors.Default
             Exit Sub
         End If
 
