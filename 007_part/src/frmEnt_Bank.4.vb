@@ -118,9 +118,8 @@ Partial Friend Class frmEnt_Bank
             Me.cmbBankName.SelectedIndex = 0
           End If
         Catch ex As Exception
-          ' A read error is only written to the console; the combo keeps whatever banks were added
-          ' before it.
-          Console.Write(ex.Message)
+          ' A read error is shown to the user; the combo keeps whatever banks were added before it.
+          MessageBox.Show(Me, "銀行マスタの読み込みに失敗しました。" & vbCrLf & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
           .Close()
         End Try
@@ -256,7 +255,12 @@ Partial Friend Class frmEnt_Bank
         Dim adoBankRelation As New Recordset
         With adoBankRelation
           .CursorLocation = CursorLocationEnum.adUseClient
-          .Open(SQL.ToString, DB_Bank, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+          Try
+            .Open(SQL.ToString, DB_Bank, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+          Catch
+            adoRelation.Close()
+            Throw
+          End Try
           .Fields("銀行ID").Properties("Optimize").Value = True
         End With
 
@@ -285,7 +289,13 @@ Partial Friend Class frmEnt_Bank
 
         Dim adoKamoku As Recordset
         adoKamoku = New Recordset()
-        adoKamoku.Open(SQL.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Try
+          adoKamoku.Open(SQL.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Catch
+          adoRelation.Close()
+          adoBankRelation.Close()
+          Throw
+        End Try
         Try
           If adoKamoku.EOF = False Then
 
