@@ -62,7 +62,7 @@ Partial Friend Class frmEnt_Bank
             Me.lblKamokuName.Text = grdBank.Rows(TargetRow).Cells(1).Value
             Me.txtUketorinin.Text = grdBank.Rows(TargetRow).Cells(2).Value
             Me.txtKana.Text = grdBank.Rows(TargetRow).Cells(3).Value
-            If IsNumeric(BankNum) = True Then
+            If BankNum <> -1 Then
                 Dim MyItem As ComboItem
                 For Each MyItem In Me.cmbBankName.Items
                     If MyItem.Data = BankNum Then
@@ -75,7 +75,7 @@ Partial Friend Class frmEnt_Bank
                 Me.cmbBankName.Text = grdBank.Rows(TargetRow).Cells(6).Value
                 Me.cmbBankName.ResumeLayout()
             End If
-            If IsNumeric(ShopCode) = True Then
+            If ShopCode <> -1 Then
                 Dim MyItem As ComboItem
                 For Each MyItem In Me.cmbShopName.Items
                     If MyItem.Data = ShopCode Then
