@@ -111,17 +111,17 @@ Partial Friend Class frmEnt_Bank
     ''' must be given back with ImmReleaseContext for the same window once the IME change is done,
     ''' or the input context stays held.
     ''' </summary>
-    Private Declare Function ImmGetContext Lib "imm32.dll" (ByVal hwnd As Long) As Long
-    Private Declare Function ImmReleaseContext Lib "imm32.dll" (ByVal hwnd As Long, ByVal himc As Long) As Long
+    Private Declare Function ImmGetContext Lib "imm32.dll" (ByVal hwnd As IntPtr) As IntPtr
+    Private Declare Function ImmReleaseContext Lib "imm32.dll" (ByVal hwnd As IntPtr, ByVal himc As IntPtr) As Integer
     ''' <summary>
     ''' A nonzero b opens the IME for the context and zero closes it, following the Win32 BOOL
     ''' convention.
     ''' </summary>
-    Private Declare Function ImmSetOpenStatus Lib "imm32.dll" (ByVal himc As Long, ByVal b As Long) As Long
+    Private Declare Function ImmSetOpenStatus Lib "imm32.dll" (ByVal himc As IntPtr, ByVal b As Integer) As Integer
     ''' <summary>
     ''' dw1 is the conversion mode and dw2 the sentence mode; both are applied together, so the
     ''' current sentence mode must be passed if only the conversion mode should change.
     ''' </summary>
-    Private Declare Function ImmSetConversionStatus Lib "imm32.dll" (ByVal himc As IntPtr, ByVal dw1 As Integer, ByVal dw2 As Integer) As Long
+    Private Declare Function ImmSetConversionStatus Lib "imm32.dll" (ByVal himc As IntPtr, ByVal dw1 As Integer, ByVal dw2 As Integer) As Integer
 
 End Class
