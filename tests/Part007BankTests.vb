@@ -141,6 +141,25 @@ Public Class Part007BankTests
     End Sub
 
     <Fact>
+    Public Sub SearchShowsThePayeeAfterAnAccountWithout()
+        OpenData()
+        ' 東京商事 (2201) loses its payee; 大阪商事 (2202) keeps 大阪工業's account; 名古屋 (2200) heads the full list.
+        社福財務.DB.Execute("DELETE FROM M_振込先 WHERE ID = 1")
+        社福財務.DB.Execute("INSERT INTO M_科目 (ID, 固定コード, 科目コード, 科目名, 集計先コード, 使用, 事業区分) VALUES (30, 90203, 2200, '名古屋', 90200, -1, 1)")
+        社福財務.DB.Execute("UPDATE M_科目 SET 科目名 = '大阪商事' WHERE 固定コード = 90202")
+        Dim bank As 社福財務.frmEnt_Bank = 社福財務.My.MyProject.Forms.frmEnt_Bank
+        bank.Show()
+        Dim f As New 社福財務.frmEnt_BankSearch
+        f.Show()
+        f.txtSearch.Text = "商事"
+        f.cmdExec.PerformClick()
+        Dim rows As String() = bank.grdBank.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "|" & CStr(r.Cells(2).Value) & "|" & CStr(r.Cells(6).Value)).ToArray()
+        f.Close()
+        bank.Close()
+        Assert.Equal({"2201||", "2202|大阪工業|三菱ＵＦＪ銀行"}, rows)
+    End Sub
+
+    <Fact>
     Public Sub BankRenamedInBankMaster()
         Dim work As String = OpenData()
         社福財務.DB_Bank = New ADODB.Connection

@@ -115,6 +115,7 @@ Friend Class frmEnt_BankSearch
 			rs1 = New Recordset
 			rs1.CursorLocation = CursorLocationEnum.adUseClient
 			rs1.Open(SQL.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockReadOnly)
+			Try
 			rs1.Fields("未払科目コード").Properties("Optimize").Value = True
 
 			SQL = New System.Text.StringBuilder
@@ -185,6 +186,7 @@ Friend Class frmEnt_BankSearch
 							.Rows(cnt).Cells(1).Value = IIf(IsDBNull(rs2.Fields("科目名").Value), "", rs2.Fields("科目名").Value)
 
 							'未払いの科目に紐づく振込先マスタが存在している場合
+							rs1.Filter = FilterGroupEnum.adFilterNone
 							If Not rs1.EOF Then
 								' The filter is replaced for each account, using the Optimize
 								' index set on 未払科目コード. With no matching payee, rs1 is at EOF and
@@ -296,6 +298,9 @@ Friend Class frmEnt_BankSearch
 				'終了
 				rs2.Close()
 
+			End Try
+
+			Finally
 				rs1.Close()
 
 			End Try

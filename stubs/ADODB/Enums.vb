@@ -48,6 +48,9 @@ Namespace ADODB
         adEditInProgress = 1
         adEditAdd = 2
     End Enum
+    Public Enum FilterGroupEnum
+        adFilterNone = 0
+    End Enum
     Public Enum AffectEnum
         adAffectCurrent = 1
     End Enum
