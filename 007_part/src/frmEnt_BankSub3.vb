@@ -51,16 +51,16 @@ Partial Friend Class frmEnt_BankSub3
 				'すでにオブジェクトが存在した場合はスルーする
 				'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 				'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-				If Rs.Fields("科目名").Value <> "" Or Not IsDbNull(Rs.Fields("科目名").Value) Then
+				If Not IsDbNull(Rs.Fields("科目名").Value) AndAlso Rs.Fields("科目名").Value <> "" Then
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 					Str = SortStr(IIf(IsDbNull(Rs.Fields("科目コード").Value), "", Rs.Fields("科目コード").Value)) & " " & Rs.Fields("科目名").Value
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 					ND = TreeView1.Nodes.Add("Key_" & Rs.Fields("固定コード").Value, Str)
+					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
+					OyaCodeList.Add(Rs.Fields("固定コード").Value)
 				End If
-				'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-				OyaCodeList.Add(Rs.Fields("固定コード").Value)
 				Rs.MoveNext()
 			Loop 
 		Finally
@@ -95,7 +95,7 @@ Partial Friend Class frmEnt_BankSub3
 				Do Until Rs.EOF
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 					'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-					If Rs.Fields("科目名").Value <> "" Or Not IsDbNull(Rs.Fields("科目名").Value) Then
+					If Not IsDbNull(Rs.Fields("科目名").Value) AndAlso Rs.Fields("科目名").Value <> "" Then
 						'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 						'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
 						'UPGRADE_WARNING: オブジェクト Rs().Value の既定のプロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
@@ -121,9 +121,9 @@ Partial Friend Class frmEnt_BankSub3
 			For i = 0 To TreeView1.Nodes.Count - 1
 				TreeView1.Nodes(i).Expand()
 			Next 
-			' This step requires the first query to return at least one row. With no rows,
-			' Nodes(0) is out of range.
-			TreeView1.SelectedNode = TreeView1.Nodes(0)
+			' The first node is selected only when the first query returned at least one row.
+			' With no rows, no node is selected.
+			If TreeView1.Nodes.Count > 0 Then TreeView1.SelectedNode = TreeView1.Nodes(0)
 			.Visible = True
 		End With
 		
