@@ -10,8 +10,8 @@ Partial Public Class frmEnt_Bank_Name
 #Region "メンバー定数宣言"
 
     ''' <summary>
-    ''' True after a lookup that found no row or got a non-numeric code. It keeps focus out of the
-    ''' new-name boxes.
+    ''' True after a lookup that found no row or got a non-numeric code. 登録 refuses the number
+    ''' while it is set.
     ''' </summary>
     Private NotFound As Boolean '==データが見つからなかった場合にフラグ
 
@@ -80,7 +80,8 @@ Partial Public Class frmEnt_Bank_Name
     '==============================================================================
     Private Sub txtBankName_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBankName.Enter
 
-        ' After a failed lookup the name cannot be edited, and focus goes back to the number box.
+        ' After a failed lookup focus is sent back to the number box; as that box is disabled, the
+        ' name stays editable and 登録 refuses the unregistered number.
         If NotFound = True Then
             Call txtBankCode.Focus()
         End If
@@ -246,6 +247,10 @@ Partial Public Class frmEnt_Bank_Name
             txtBankCode.Focus()
             Exit Sub
         End If
+        If NotFound = True Then
+            MessageBox.Show(Me, "未登録の銀行番号です。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         If txtBankName.Text.Trim = "" Then
             MessageBox.Show(Me, "新銀行名を入力してください。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             txtBankName.Focus()
@@ -253,7 +258,7 @@ Partial Public Class frmEnt_Bank_Name
         End If
 
         '旧銀行名と新銀行名が同じならNG
-        If lblAfterBankName.Text.Trim = txtBankName.Text.Trim Then
+        If lblAfterBankName.Text.Trim = txtBankName.Text.Trim AndAlso lblAfterBankKana.Text.Trim = txtBankKana.Text.Trim Then
             MessageBox.Show("旧銀行名と新銀行名が同じため登録できません。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             txtBankName.Focus()
             Exit Sub
