@@ -216,6 +216,8 @@ Partial Friend Class frmEnt_CoData
                 mTemp = "0"
                 ModuleZaimu.KazeiKubunUser = False
             End If
+        Else
+            mTemp = "0"
         End If
         mRet = PutiniFile("CoData", "PersonalYosan", FileName, mTemp)
         '・伝票自動入力　補助データ出力　利用bool設定
@@ -417,6 +419,10 @@ Partial Friend Class frmEnt_CoData
                 ' compaction.
                 If fmNext IsNot Nothing Then
                     fmNext.Close()
+                End If
+                '運用年度データベースが閉じたままなら再OPEN
+                If DB.State = ObjectStateEnum.adStateClosed Then
+                    DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdbName)
                 End If
             End Try
 
