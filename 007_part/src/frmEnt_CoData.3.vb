@@ -155,7 +155,7 @@ Partial Friend Class frmEnt_CoData
         End Try
 
         Ret = GetiniFile("CoData", "YearCount", Ini_Path, Data)
-        udYearCount.Value = CDec(Data)
+        If IsNumeric(Data) Then udYearCount.Value = CDec(Data)
 
         Ret = GetiniFile("CoData", "YosanInput", Ini_Path, Data)
         ' Only "0" selects thousands; any other value, including empty, selects yen.
@@ -322,9 +322,9 @@ Partial Friend Class frmEnt_CoData
 
         If System.IO.File.Exists(txtCSVDataPath.Text) Then
 
-            Dim TxtTblCon As ADODB.Connection
+            Dim TxtTblCon As ADODB.Connection = Nothing
             Dim AutoDenFolder As String
-            Dim TxtTblRec As ADODB.Recordset
+            Dim TxtTblRec As ADODB.Recordset = Nothing
             Dim AutoDen As ADODB.Recordset
             Dim Sql As StringBuilder
 
@@ -412,6 +412,8 @@ Partial Friend Class frmEnt_CoData
 
                 Cursor.Current = System.Windows.Forms.Cursors.Default
             Catch ex As Exception
+                If TxtTblRec IsNot Nothing AndAlso TxtTblRec.State <> ObjectStateEnum.adStateClosed Then TxtTblRec.Close()
+                If TxtTblCon IsNot Nothing AndAlso TxtTblCon.State <> ObjectStateEnum.adStateClosed Then TxtTblCon.Close()
                 DB.RollbackTrans()
                 MessageBox.Show(Me, "自動仕訳更新に失敗しました。", _
                                     "自動仕訳", MessageBoxButtons.OK, MessageBoxIcon.Error)
