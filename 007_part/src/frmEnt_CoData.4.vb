@@ -373,7 +373,7 @@ Partial Friend Class frmEnt_CoData
 				udFinalDayD.Value = 1
 			End If
 			If udFinalDayD.Value > 31 Then
-				udFinalDayD.Value = 13
+				udFinalDayD.Value = 31
 			End If
 		End If
 	End Sub
@@ -430,9 +430,9 @@ Partial Friend Class frmEnt_CoData
 					udFirstDayM.Focus()
 			End Select
 			e.Handled = True
+			Exit Sub
 		End If
-		' The same Enter keystroke also reaches this check, because KeyAscii still holds 13 at
-		' this point.
+		' The Enter keystroke does not reach this check, because the handler returns above.
 		If KeyAscii = System.Windows.Forms.Keys.Return Then
 			System.Windows.Forms.SendKeys.Send("{Tab}")
 			KeyAscii = 0
