@@ -273,8 +273,6 @@ Partial Friend Class frmEnt_GroupName
     '************************************************************************
     Private Sub frmEnt_GroupName_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        Me.Text = Me.Text & " - " & GetKeiriName()
-
         Call EnableDoubleBuffering(grdCount)
 
         If FormMode = 0 Then
@@ -287,6 +285,8 @@ Partial Friend Class frmEnt_GroupName
             Me.Text = "摘要集計名登録"
             Call DispGrid_1()
         End If
+
+        Me.Text = Me.Text & " - " & GetKeiriName()
 
         TargetForm = Me
 
@@ -381,7 +381,7 @@ Partial Friend Class frmEnt_GroupName
                         .Rows(FipParity).Cells(0).Value = RS.Fields("Code").Value
                         .Rows(FipParity).Cells(1).Value = IIf(IsDBNull(RS.Fields("グループ名").Value) = True, "", RS.Fields("グループ名").Value)
                         ' The stored 用紙サイズ value is used as the index into ArrPaperSize.
-                        .Rows(FipParity).Cells(2).Value = IIf(IsDBNull(RS.Fields("用紙サイズ").Value) = True, "", ArrPaperSize(RS.Fields("用紙サイズ").Value))
+                        .Rows(FipParity).Cells(2).Value = If(IsDBNull(RS.Fields("用紙サイズ").Value) = True, "", ArrPaperSize(RS.Fields("用紙サイズ").Value))
 
                         Do While IntCode < Adition
                             .Rows(FipParity).Cells(ItemCount).Value = A_BusinessName(IntCode)
@@ -675,6 +675,7 @@ Partial Friend Class frmEnt_GroupName
                         ' ADO Find searches forward from the current record and leaves the
                         ' recordset at EOF when nothing matches. The keyset cursor opened above
                         ' allows Find to be used.
+                        Call RS.MoveFirst()
                         Call RS.Find("Code = " & WorkCode)
                         If RS.EOF = False Then
                             A_DataStr(FipCount1) = CShort(FipDataStr)
@@ -683,9 +684,9 @@ Partial Friend Class frmEnt_GroupName
 
                         End If
 
-                        ' Moves to the next slot for every token, whether or not its code was
-                        ' found. Count only grows on a match.
-                        FipCount1 = FipCount1 + 1
+                        ' Moves to the next slot only when the token's code was found, so the
+                        ' filled slots stay in step with Count.
+                        FipCount1 = Count
                     Loop
                 End If
             End If
