@@ -248,7 +248,7 @@ Partial Friend Class frmEnt_KamokuList
                 Row = Row + 1
                 ' Rows 0 to 50 fit on one sheet, which gives 51 accounts per page. The old page is
                 ' ended before NextPage copies a fresh template sheet.
-                If Row > 50 Then
+                If Row > 50 AndAlso Idx < KamokuList.Count - 1 Then
                     Page = Page + 1
                     Row = 0
                     XlsReport.Page.End()
@@ -518,6 +518,7 @@ Partial Friend Class frmEnt_KamokuList
 
                     Dim rsAuto As New ADODB.Recordset
                     rsAuto.Open(sSQL.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockReadOnly)
+                    Try
 
 
                     If Not rsAuto.EOF Then
@@ -538,6 +539,7 @@ Partial Friend Class frmEnt_KamokuList
 
 
                         While Not rsKamoku.EOF
+                            Dim rowMark As Object = rsKamoku.Bookmark
                             Try
 
                                 ' Only accounts with a positive 集計先コード or 事業集計先コード get
@@ -607,12 +609,6 @@ Partial Friend Class frmEnt_KamokuList
                                                         aAuto(3) = rsKamoku.Fields("科目コード").Value.ToString.PadLeft(4) & " " & rsKamoku.Fields("科目名").Value.ToString
                                                     End If
                                                 End If
-                                                XlsReport.Cell("**入力借方科目名", 0, Row).Value = aAuto(0)
-                                                XlsReport.Cell("**入力貸方科目名", 0, Row).Value = aAuto(1)
-                                                XlsReport.Cell("**出力借方科目名", 0, Row).Value = aAuto(2)
-                                                XlsReport.Cell("**出力貸方科目名", 0, Row).Value = aAuto(3)
-
-                                                Row = Row + 1
                                                 ' Rows 0 to 35 fit on one sheet, which gives 36
                                                 ' mapping rows per page.
                                                 If Row > 35 Then
@@ -625,6 +621,12 @@ Partial Friend Class frmEnt_KamokuList
                                                     End If
                                                     Row = 0
                                                 End If
+                                                XlsReport.Cell("**入力借方科目名", 0, Row).Value = aAuto(0)
+                                                XlsReport.Cell("**入力貸方科目名", 0, Row).Value = aAuto(1)
+                                                XlsReport.Cell("**出力借方科目名", 0, Row).Value = aAuto(2)
+                                                XlsReport.Cell("**出力貸方科目名", 0, Row).Value = aAuto(3)
+
+                                                Row = Row + 1
 
 
                                                 rsAuto.MoveNext()
@@ -643,6 +645,8 @@ Partial Friend Class frmEnt_KamokuList
 
                             Catch ex As Exception
                                 Console.Write(ex.Message)
+                                rsKamoku.Bookmark = rowMark
+                                rsKamoku.MoveNext()
 
                             End Try
                         End While
@@ -655,6 +659,9 @@ Partial Friend Class frmEnt_KamokuList
                     Else
                         MessageBox.Show(Me, "自動仕訳科目を取得できませんでした。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
+                    Finally
+                        rsAuto.Close()
+                    End Try
 
                 Else
                     MessageBox.Show(Me, "科目が取得できませんでした。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
