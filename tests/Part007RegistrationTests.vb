@@ -51,6 +51,31 @@ Public Class Part007RegistrationTests
     End Sub
 
     <Fact>
+    Public Sub CloseWithSaveStaysOpenUntilTheCategoryIsSaved()
+        OpenData()
+        Dim f As New 社福財務.frmEnt_Keiri
+        f.Show()
+        Ctl(Of Button)(f, "comAddNew").PerformClick()
+        Ctl(Of TextBox)(f, "txtTitleName").Text = "デイ"
+        Ctl(Of TextBox)(f, "txtTitleName").Modified = True
+        ' Every box is answered Yes (OK): 登録をして終了 with no 区分名 is refused and keeps the form open.
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
+                                   mb.DialogResult = DialogResult.Yes
+                               Next
+                           End Sub
+        t.Start()
+        Ctl(Of Button)(f, "comClose").PerformClick()
+        Assert.False(f.IsDisposed)
+        Ctl(Of TextBox)(f, "txtKeiriName").Text = "デイサービス"
+        Ctl(Of TextBox)(f, "txtStartYear").Text = "2026"
+        Ctl(Of Button)(f, "comClose").PerformClick()
+        t.Stop()
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub PayeeIsSavedWithItsBankAndListedAgain()
         OpenData()
         ' A payable sub-account (under 未払金 90200) for the payee, as 未払・預金科目登録 makes it.

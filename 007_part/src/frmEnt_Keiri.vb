@@ -183,6 +183,7 @@ Partial Friend Class frmEnt_Keiri
                 End If
             Finally
                 RS1.Close()
+                DB_Sub.Close()
             End Try
 
             '３月データ作成時は引き継ぎを考慮する
@@ -282,7 +283,8 @@ Partial Friend Class frmEnt_Keiri
             ' Any answer other than Yes or No leaves the form open.
             If MsgRet = System.Windows.Forms.DialogResult.Yes Then
                 comEntery_Click(comEntery, New System.EventArgs())
-                Me.Close()
+                ' Only a successful save enables comAddNew again.
+                If comAddNew.Enabled Then Me.Close()
             ElseIf MsgRet = System.Windows.Forms.DialogResult.No Then
                 Me.Close()
             End If
@@ -467,9 +469,10 @@ Partial Friend Class frmEnt_Keiri
                         ' before M_仕訳事例 is deleted below.
                         RS_BT.Filter = "Index = " & RS1_BT("コード").Value
 
-                        If Not RS_BT.EOF Then
+                        Do While Not RS_BT.EOF
                             RS_BT.Delete(AffectEnum.adAffectCurrent)
-                        End If
+                            RS_BT.MoveNext()
+                        Loop
 
                         RS1_BT.MoveNext()
                     Loop
@@ -861,6 +864,7 @@ Partial Friend Class frmEnt_Keiri
                     ' If a row with this Code already exists, no monthly-close row is written.
                     If Not RS.EOF Then
                         MsgBox("Error", MsgBoxStyle.Critical, Text)
+                        Exit Sub
                     Else
 
                         RSGJ.AddNew()
@@ -1116,7 +1120,6 @@ Partial Friend Class frmEnt_Keiri
         Try
 
             If Not RS.EOF Then
-                UpFlg = True
                 Dim i As Short = 0
                 ' This is looked up once, so every category built in this pass uses the same
                 ' template source.
@@ -1125,21 +1128,25 @@ Partial Friend Class frmEnt_Keiri
                 Do Until RS.EOF
                     lblMsg.Text = CStr(RS("区分名").Value & " 作成中．．．")
                     Application.DoEvents()
-                    AddRecord(RS("経理区分").Value, RS("Code").Value, IsKamokuKihon)
+                    If AddRecord(RS("経理区分").Value, RS("Code").Value, IsKamokuKihon) Then
 
-                    ' Each built category is remembered with its type, so the next-year pass can
-                    ' create the same Code and run AddRecord with the same type there.
-                    Key(i) = CShort(RS("Code").Value)
-                    Value(i) = CShort(RS("経理区分").Value)
+                        ' Each built category is remembered with its type, so the next-year pass can
+                        ' create the same Code and run AddRecord with the same type there.
+                        Key(i) = CShort(RS("Code").Value)
+                        Value(i) = CShort(RS("経理区分").Value)
 
-                    ' Marking the row makes later closes skip it. AddRecord catches its own
-                    ' errors, so the flag is set once it returns.
-                    RS("テーブル追加済み").Value = True
-                    RS.Update()
+                        ' Marking the row makes later closes skip it. AddRecord returns False on an
+                        ' error, so a category that was not built stays unmarked.
+                        RS("テーブル追加済み").Value = True
+                        RS.Update()
+                        UpFlg = True
+
+                        i = CShort(i + 1)
+                    End If
                     RS.MoveNext()
-
-                    i = CShort(i + 1)
                 Loop
+                ReDim Preserve Key(i - 1)
+                ReDim Preserve Value(i - 1)
             End If
         Finally
             RS.Close()
@@ -1169,6 +1176,7 @@ Partial Friend Class frmEnt_Keiri
 
                 Dim i As Short
                 For i = 0 To UBound(Key)
+                    NextYearAdded = False
 
                     '翌年度のサービス区分が作成されていない場合は翌年度のサービス区分を作成する
                     SQL = New StringBuilder
@@ -1223,6 +1231,7 @@ Partial Friend Class frmEnt_Keiri
 
                         Else
                             MessageBox.Show(Me, "番号 = " + CStr(Key(i)) + " は次年度データに登録済みです。" + vbCrLf + "登録が必要な場合は年次更新後に追加してください。", Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            Continue For
                         End If
                     Finally
                         rsn.Close()
@@ -1342,9 +1351,8 @@ Partial Friend Class frmEnt_Keiri
         '経理状況の経理区分を更新する
         Dim UseCode As Short = 0
 
-        ' The menu's list and group 1 are refreshed only when the menu has a selection past its
-        ' first entry.
-        If frmSimpleMenu.cmbKeiriType.SelectedIndex > 0 Then
+        ' The menu's list and group 1 are refreshed only when the menu has a selection.
+        If frmSimpleMenu.cmbKeiriType.SelectedIndex >= 0 Then
             'アクティブだったコードを取得
             With frmSimpleMenu
                 UseCode = CShort(Microsoft.VisualBasic.Compatibility.VB6.GetItemData(CType(.cmbKeiriType, Control), .cmbKeiriType.SelectedIndex))
@@ -1369,7 +1377,7 @@ Partial Friend Class frmEnt_Keiri
                         Do Until RS.EOF = True
                             KeiriSyubetu = KeiriSyubetu & RS("Code").Value & ","
                             'サービス区分名が空でない場合だけ表示する
-                            If RS("区分名").Value <> "" OrElse Not IsDBNull(RS("区分名").Value) Then
+                            If Not IsDBNull(RS("区分名").Value) AndAlso RS("区分名").Value.ToString() <> "" Then
                                 .cmbKeiriType.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(CType(RS("区分名").Value, String), CInt(RS("Code").Value)))
                                 LastCode = CShort(RS("Code").Value)
                             End If
@@ -1642,9 +1650,9 @@ Partial Friend Class frmEnt_Keiri
     ''' transaction on DB. The template is M_科目基本 when KamokuBase is set, otherwise KamokuData.txt
     ''' in the folder for KeiriType.
     ''' </summary>
-    Private Sub AddRecord(ByRef KeiriType As Integer, ByRef B_Code As Integer, ByVal KamokuBase As Boolean)
+    Private Function AddRecord(ByRef KeiriType As Integer, ByRef B_Code As Integer, ByVal KamokuBase As Boolean) As Boolean
         Dim RS2 As Recordset
-        Dim wConnect As Connection
+        Dim wConnect As Connection = Nothing
         Dim wConnect_Str As StringBuilder
 
         Dim FolderName As String = ""
@@ -1702,7 +1710,10 @@ Partial Friend Class frmEnt_Keiri
             ' The file is required even when the template comes from M_科目基本.
             If Not System.IO.File.Exists(FolderName + "\KamokuData.txt") Then
                 MessageBox.Show(Me, "科目データが見つからなかったため科目が生成できませんでした。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
+                RsKK.Close()
+                RsKK_KG.Close()
+                DB.RollbackTrans()
+                Exit Function
             End If
         Catch ex As Exception
 
@@ -1845,16 +1856,19 @@ Partial Friend Class frmEnt_Keiri
             ProgressBar1.Value = 0
 
             DB.CommitTrans()
+            AddRecord = True
         Catch ex As Exception
             DB.RollbackTrans()
+            MessageBox.Show(Me, "科目が生成できませんでした。" + vbCrLf + ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If wConnect IsNot Nothing Then wConnect.Close()
             RsKK.Close()
             RsKK_KG.Close()
 
             ProgressBar1.Visible = False
         End Try
 
-    End Sub
+    End Function
 
     '全てのテキストボックスのKeyPressイベント
     Private Sub txtKeiriName_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtKeiriName.KeyPress
