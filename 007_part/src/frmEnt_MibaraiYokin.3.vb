@@ -121,6 +121,7 @@ Partial Friend Class frmEnt_MibaraiYokin
                     If MaxID = 0 Then
                         MessageBox.Show(Me, "登録できる件数が範囲を超えています．未使用の項目を削除して再度登録してください．", "未払・預金", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Call comCancel_Click(comCancel, New System.EventArgs())
+                        TempDB.Close()
                         Exit Sub
                     End If
 
@@ -141,9 +142,9 @@ Partial Friend Class frmEnt_MibaraiYokin
 
                     '貸借対照表科目テーブルに登録可能な固定コードを取得
                     MaxID0 = 0
-                    ' Nine codes, 10132 to 10140, are tried in ascending order. The first one
+                    ' Nine codes, 10122 to 10130, are tried in ascending order. The first one
                     ' absent from both the temporary database and DB is kept.
-                    For i As Integer = 10132 To 10140
+                    For i As Integer = 10122 To 10130
 
                         Msql = New System.Text.StringBuilder
                         With Msql
@@ -298,7 +299,7 @@ Partial Friend Class frmEnt_MibaraiYokin
                                 End With
 
                                 Rs = New ADODB.Recordset()
-                                Rs.Open(Msql.ToString(), TempDB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                                Rs.Open(Msql.ToString(), DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                                 Try
                                     If Rs.EOF Then
                                         MaxID2 = i
@@ -459,6 +460,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 
                 Dim Temp_Rs As New ADODB.Recordset()
                 Temp_Rs.Open(Msql.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                Temp_Rs.Close()
 
                 MaxID = 0
                 '未払金科目の場合
