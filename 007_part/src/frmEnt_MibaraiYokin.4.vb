@@ -53,7 +53,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 
             ' The code is later joined straight into SQL as a number, so text that is not numeric
             ' must be stopped here.
-            If Not IsNumeric(txtYokinCode.Text) Then
+            If Not IsNumeric(txtYokinCode.Text) OrElse Len(txtYokinCode.Text) > 4 OrElse txtYokinCode.Text Like "*[!0-9]*" Then
                 MsgBox("科目コードは４桁までの数字で入力してください．")
                 With txtYokinCode
                     ' Focus moves to the code box and its text is selected, so the user can type

@@ -31,7 +31,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 			
 			' The code is appended to the SQL text unquoted, so anything non-numeric must be
 			' stopped here.
-			If Not IsNumeric(Me.txtMibaraiCode.Text) Then
+			If Not IsNumeric(Me.txtMibaraiCode.Text) OrElse Len(Me.txtMibaraiCode.Text) > 4 OrElse Me.txtMibaraiCode.Text Like "*[!0-9]*" Then
 				MsgBox("科目コードは４桁までの数字で入力してください．")
 				With Me.txtMibaraiCode
 					.Focus()
