@@ -87,10 +87,10 @@ Partial Friend Class frmEnt_MibaraiYokin
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目金額.事業区分 = " & CStr(BusinessType))
             SQL.AppendLine("  AND M_科目金額.固定コード = " & CStr(pKamoku))
-            SQL.AppendLine("  AND M_科目金額.残高 <> 0")
-            ' Both the balance and the opening balance must be nonzero for the warning to appear.
-            ' A row with only one of them nonzero lets the delete go ahead without asking.
-            SQL.AppendLine("  AND M_科目金額.期首残高 <> 0")
+            SQL.AppendLine("  AND (M_科目金額.残高 <> 0")
+            ' Either the balance or the opening balance being nonzero makes the warning appear.
+            ' A row with both of them at zero lets the delete go ahead without asking.
+            SQL.AppendLine("  OR M_科目金額.期首残高 <> 0)")
 
             'マーク用DB
             delMark = New ADODB.Recordset
@@ -545,6 +545,7 @@ Partial Friend Class frmEnt_MibaraiYokin
                     End If
                 Finally
                     rs2.Close()
+                    DB2.Close()
                 End Try
             End If
         ElseIf StrConv(mdbName, VbStrConv.Lowercase) = StrConv(TempMdbName, VbStrConv.Lowercase) Then
