@@ -133,4 +133,32 @@ Public Class Part007MibaraiTests
         Assert.Equal(社福財務.frmIpt_MotochouKamoku.enumPrintIcon.IconPrintOk, CType(row.Cells(2).Value, 社福財務.frmIpt_MotochouKamoku.enumPrintIcon))
     End Sub
 
+    <Fact>
+    Public Sub CodeButtonSuggestsTheNextFreePayableCode()
+        OpenData()
+        ' 未払・預金科目登録's コード button: 2201 and 2202 are taken under 未払金, so 2203 is suggested.
+        Dim f As New 社福財務.frmEnt_MibaraiYokin
+        Dim suggest = GetType(社福財務.frmEnt_MibaraiYokin).GetMethod("GetKamokuCode", Hidden)
+        Assert.Equal(2203, CInt(suggest.Invoke(f, Nothing)))
+        ' With no payable account yet, nothing is suggested.
+        社福財務.DB.Execute("DELETE FROM M_科目 WHERE 集計先コード = 90200")
+        Assert.Equal(-1, CInt(suggest.Invoke(f, Nothing)))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnAnEmptyPayableListLoadsNothing()
+        OpenData()
+        社福財務.DB.Execute("DELETE FROM M_科目 WHERE 集計先コード = 90200")
+        社福財務.TempMdbName = 社福財務.mdbName & ".next"
+        ' 未払・預金科目登録 with no payable account yet: a double-click on its empty list.
+        Dim f As New 社福財務.frmEnt_MibaraiYokin
+        f.Show()
+        Dim grid As DataGridView = CType(f.Controls.Find("grdMibarai", True)(0), DataGridView)
+        Assert.Equal(0, grid.RowCount)
+        grid.GetType().GetMethod("OnDoubleClick", Hidden).Invoke(grid, {EventArgs.Empty})
+        Assert.Equal("", f.Controls.Find("txtMibaraiCode", True)(0).Text)
+        f.Dispose()
+    End Sub
+
 End Class

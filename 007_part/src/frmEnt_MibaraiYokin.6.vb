@@ -52,9 +52,6 @@ Partial Friend Class frmEnt_MibaraiYokin
             txtYokinKamoku.Enabled = True
 
         Else
-            txtMibaraiCode.Text = ""
-            txtMibaraiKamoku.Text = ""
-            cmbTaxType.SelectedIndex = -1
             txtYokinCode.Text = ""
             txtYokinKamoku.Text = ""
             cmbYokin.BackColor = System.Drawing.SystemColors.Control
@@ -251,6 +248,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         If KeyAscii = Keys.Return Then
             comEntery.Focus()
+            KeyAscii = 0
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -454,6 +452,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         ' Fields are cleared first, so if no matching account is found they stay empty.
         Call ClearText(0)
 
+        If grdMibarai.CurrentRow Is Nothing Then Exit Sub
         Me.grdMibarai.Rows(grdMibarai.CurrentRow.Index).Selected = True
 
         ' The cell holds the fixed code as text, as written by SetMibarai. Option Strict Off
@@ -520,6 +519,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 
         Call ClearText(1)
 
+        If grdYokin.CurrentRow Is Nothing OrElse SSTabSel.SelectedIndex <> 1 Then Exit Sub
         grdYokin.Rows(grdYokin.CurrentRow.Index).Selected = True
 
         KoteiCode = grdYokin.Rows(grdYokin.CurrentRow.Index).Cells(0).Value
@@ -542,7 +542,10 @@ Partial Friend Class frmEnt_MibaraiYokin
                     _lblKoteiCode_1.Text = KoteiCode
                     txtYokinCode.Text = IIf(IsDBNull(RsType.Fields("科目コード").Value), "", RsType.Fields("科目コード").Value)
                     txtYokinKamoku.Text = IIf(IsDBNull(RsType.Fields("科目名").Value), "", RsType.Fields("科目名").Value)
-                    cmbYokin.SelectedIndex = IIf(IsDBNull(RsType.Fields("消費税区分").Value), "", RsType.Fields("消費税区分").Value)
+                    Dim TaxValue As Object = RsType.Fields("消費税区分").Value
+                    If Not IsDBNull(TaxValue) AndAlso IsNumeric(TaxValue) AndAlso CInt(TaxValue) >= 0 AndAlso CInt(TaxValue) < cmbYokin.Items.Count Then
+                        cmbYokin.SelectedIndex = CInt(TaxValue)
+                    End If
                     Call YokinControl(True)
                     '編集モードにする
                     EditNew = False
