@@ -195,6 +195,18 @@ Partial Friend Class frmEnt_MibaraiYokin
                         ' A half-filled row is skipped so that the heading gets a whole row to
                         ' itself.
                         If loopinc > 1 Then Rowinc = Rowinc + 1
+                        ' The heading and its first entry need two rows on the same page.
+                        If Rowinc > 50 Then
+                            loopinc = 1
+                            Rowinc = 0
+                            Page = Page + 1
+
+                            XlsReport.Page.End()
+                            If NextPage(Page, enumMibaraiYokinType.Yokin) <> 0 Then
+                                MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                                Exit Sub
+                            End If
+                        End If
                         ' The same colour is set on all six cells so the heading reads as one band
                         ' across the page.
                         XlsReport.Cell("**科目コード1", 0, Rowinc).Attr.BackColor = CType(&H7000001F, AdvanceSoftware.VBReport7.xlColor)
@@ -304,7 +316,7 @@ Partial Friend Class frmEnt_MibaraiYokin
             RS.Open(sq.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
             Try
-                If RS.EOF = False Then
+                If RS.EOF = False AndAlso Not IsDBNull(RS.Fields("科目コード").Value) Then
                     MaxCode = CInt(RS.Fields("科目コード").Value) + 1
 
                     '科目コードの最大値が取得できた場合は、科目テーブル上での
@@ -317,6 +329,7 @@ Partial Friend Class frmEnt_MibaraiYokin
                     sq.AppendLine("  M_科目")
                     sq.AppendLine("WHERE")
                     sq.AppendLine("  事業区分 = " & BusinessType.ToString)
+                    sq.AppendLine("  AND 科目コード = " & MaxCode.ToString)
 
                     Dim RS2 As New ADODB.Recordset
                     RS2.Open(sq.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
