@@ -124,6 +124,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 							End If
 						Finally
 							rs_new.Close()
+							DB_TEMP.Close()
 						End Try
 					End If
 					'==========================================================================
@@ -338,6 +339,7 @@ Partial Friend Class frmEnt_MibaraiYokin
 						End If
 					Finally
 						rs.Close()
+						DB_TEMP.Close()
 					End Try
 					
 					MsgBox("今年度・新年度(" & NextYear & ")年度の未払科目を登録しました．", MsgBoxStyle.Information)
