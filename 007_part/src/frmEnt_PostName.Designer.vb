@@ -216,7 +216,7 @@ Option Explicit On
         Me._txtPost_0.ForeColor = System.Drawing.SystemColors.WindowText
         Me._txtPost_0.ImeMode = System.Windows.Forms.ImeMode.Hiragana
         Me._txtPost_0.Location = New System.Drawing.Point(13, 18)
-        Me._txtPost_0.MaxLength = 7
+        Me._txtPost_0.MaxLength = 6
         Me._txtPost_0.Name = "_txtPost_0"
         Me._txtPost_0.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me._txtPost_0.Size = New System.Drawing.Size(61, 19)
