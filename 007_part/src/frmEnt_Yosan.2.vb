@@ -326,10 +326,10 @@ Partial Friend Class frmEnt_Yosan
 
                                 '前会計年度引継ぎ予算額
                                 'グリッド上でのゼロモード対応
-                                ZennenPrice = DelKakko(VB.Trim(grdYosan.Item(5, KoutinToFrom).Value))
+                                ZennenPrice = DelKakko(VB.Trim(grdYosan.Item(4, KoutinToFrom).Value))
 
                                 'グリッド上でのゼロモード対応
-                                ZenkiYosan = DelKakko(VB.Trim(grdYosan.Item(4, KoutinToFrom).Value))
+                                ZenkiYosan = DelKakko(VB.Trim(grdYosan.Item(5, KoutinToFrom).Value))
                             End If
 
                             HikakuPrice = ZenkiYosan - ZennenPrice
