@@ -30,9 +30,9 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTotal(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTotal = New Decimal
             If KoteiCode <> 0 Then
-                ' ADO Find searches forward from the current record. When nothing matches, the
+                ' ADO Find searches forward from the first record. When nothing matches, the
                 ' cursor is left at EOF.
-                RS.Find("収支集計先コード=" & KoteiCode)
+                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
                 If RS.EOF = False Then
                     GetKamokuTotal = If(IsDBNull(RS.Fields("予算額の合計").Value), 0, CDec(RS.Fields("予算額の合計").Value))
                 End If
@@ -45,7 +45,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax99(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax99 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode)
+                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
                 If RS.EOF = False Then
                     GetKamokuTax99 = If(IsDBNull(RS.Fields("内部取引_99の合計").Value), 0, CDec(RS.Fields("内部取引_99の合計").Value))
                 End If
@@ -58,7 +58,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax98(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax98 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode)
+                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
                 If RS.EOF = False Then
                     GetKamokuTax98 = If(IsDBNull(RS.Fields("内部取引_98の合計").Value), 0, CDec(RS.Fields("内部取引_98の合計").Value))
                 End If
@@ -71,7 +71,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax97(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax97 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode)
+                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
                 If RS.EOF = False Then
                     GetKamokuTax97 = If(IsDBNull(RS.Fields("内部取引_97の合計").Value), 0, CDec(RS.Fields("内部取引_97の合計").Value))
                 End If
@@ -84,7 +84,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax91(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax91 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode)
+                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
                 If RS.EOF = False Then
                     GetKamokuTax91 = If(IsDBNull(RS.Fields("内部取引_91の合計").Value), 0, CDec(RS.Fields("内部取引_91の合計").Value))
                 End If
@@ -193,7 +193,7 @@ Partial Friend Class frmEnt_Yosan
             sql.AppendLine("  M_科目.収支集計先コード")
 
             rsWork = New ADODB.Recordset
-            rsWork.Open(sql.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rsWork.Open(sql.ToString, DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
 
             '計算した値を設定するためのデータセット
             sql = New System.Text.StringBuilder
@@ -215,6 +215,7 @@ Partial Friend Class frmEnt_Yosan
                 ' closes rsYosan and rsWork.
                 If rsYosan.EOF Then
                     MsgBox("予算設定がしてありません。再計算は必要ありません。", MsgBoxStyle.Exclamation, Me.Text)
+                    rsKamoku.Close()
                     Exit Sub
                 End If
 
@@ -252,6 +253,7 @@ Partial Friend Class frmEnt_Yosan
                             Do While KamokuCode <> 0
                                 ' A code with no row for this count gets a new row keyed by 固定コード,
                                 ' 事業区分 and 設定回数.
+                                rsYosan.MoveFirst()
                                 rsYosan.Find("固定コード=" & KamokuCode)
                                 If rsYosan.EOF Then
                                     rsYosan.AddNew()
@@ -324,6 +326,7 @@ Partial Friend Class frmEnt_Yosan
 
                 ' The difference is stored under 980400. A missing row is created with
                 ' ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU as its code.
+                rsYosan.MoveFirst()
                 rsYosan.Find("固定コード = " & 980400)
                 If rsYosan.EOF Then
                     rsYosan.AddNew()
@@ -340,6 +343,7 @@ Partial Friend Class frmEnt_Yosan
 
                 ' The stored 980401 row is read as the starting amount. A missing row or a null
                 ' field counts as 0.
+                rsYosan.MoveFirst()
                 rsYosan.Find("固定コード = " & 980401)
 
                 If rsYosan.EOF Then
@@ -365,6 +369,7 @@ Partial Friend Class frmEnt_Yosan
 
                 ' A missing 980402 row is created with
                 ' ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA as its code.
+                rsYosan.MoveFirst()
                 rsYosan.Find("固定コード = " & 980402)
                 If rsYosan.EOF Then
                     rsYosan.AddNew()
@@ -379,6 +384,10 @@ Partial Friend Class frmEnt_Yosan
                 rsYosan.Fields("内部取引_91").Value = day9121(0)
                 rsYosan.Update()
 
+            Catch
+                Me.Enabled = True
+                Cursor.Current = MousePoint_0
+                Throw
             Finally
                 ' This runs on normal exit, on the early Exit Sub, and on an exception.
                 rsYosan.Close()

@@ -51,6 +51,9 @@ Namespace ADODB
     Public Enum FilterGroupEnum
         adFilterNone = 0
     End Enum
+    Public Enum BookmarkEnum
+        adBookmarkFirst = 1
+    End Enum
     Public Enum AffectEnum
         adAffectCurrent = 1
     End Enum

@@ -442,11 +442,11 @@ Namespace ADODB
             End Set
         End Property
 
-        ''' <summary>Moves to the next row (from the current one, after SkipRecords) that meets "col op value"; EOF if none.</summary>
+        ''' <summary>Moves to the next row (from the current one, or the first with Start adBookmarkFirst, after SkipRecords) that meets "col op value"; EOF if none.</summary>
         Public Sub Find(Criteria As String, Optional SkipRecords As Integer = 0, Optional SearchDirection As SearchDirectionEnum = SearchDirectionEnum.adSearchForward, Optional Start As Object = Nothing)
             BeforeMove()
             Dim pred = JetSql.ParseCriteria(Criteria, Me)
-            Dim i = If(_deleted, _pos, Math.Max(_pos, 0)) + SkipRecords
+            Dim i = If(Equals(Start, BookmarkEnum.adBookmarkFirst), 0, If(_deleted, _pos, Math.Max(_pos, 0))) + SkipRecords
             _deleted = False
             If SearchDirection = SearchDirectionEnum.adSearchForward Then
                 While i < _view.Count AndAlso Not pred(_view(i).Values)
