@@ -340,7 +340,7 @@ Partial Friend Class frmEnt_Yosan
             Try
                 If Not KansanData.EOF Then							        'レコードセットが空の場合は何もしない
                     ' Only rows with a numeric, non-zero fixed code are written.
-                    For Rec = 1 To grdYosan.RowCount - 1
+                    For Rec = 0 To grdYosan.RowCount - 1
                         If IsNumeric(grdYosan(1, Rec).Value) And grdYosan(1, Rec).Value <> 0 Then
                             KansanData.AddNew()
 
@@ -390,6 +390,7 @@ Partial Friend Class frmEnt_Yosan
                 End If
             Finally
                 KansanData.Close()
+                YosanData.Close()
             End Try
 
             ' The grid is rebuilt so it shows the newly written round.
