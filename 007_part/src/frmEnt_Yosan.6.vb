@@ -213,7 +213,7 @@ Partial Friend Class frmEnt_Yosan
                     End If
                 Else
                     '//  前期
-                    If .Item(5, .CurrentCell.RowIndex).Value <> "" Then
+                    If .Item(4, .CurrentCell.RowIndex).Value <> "" Then
                         If YosanInputMode = 0 Then
                             txtYosan.Text = (CDec(.Item(4, .CurrentCell.RowIndex).Value) * 0.001).ToString("#,##0")
                         Else
