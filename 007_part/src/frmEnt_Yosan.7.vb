@@ -21,23 +21,23 @@ Partial Class frmEnt_Yosan
                     If optEditZenYosan.Checked = True Then
 
                         ' Above 261 the label would sit left of the grid's client area, so it is
-                        ' hidden. At exactly 261 it stays visible at x = -6.
+                        ' hidden. At exactly 261 it stays visible at x = 0.
                         If e.NewValue > 261 Then
                             lblInputPos.Visible = False
                         Else
                             ' The label follows the scroll offset. With NewValue 100 it sits at x
-                            ' = 155.
-                            lblInputPos.Location = New Point(255 - e.NewValue, 0)
+                            ' = 161.
+                            lblInputPos.Location = New Point(261 - e.NewValue, 0)
                         End If
 
                     Else
 
                         ' The same rule applies when the other option is selected, with the
-                        ' 365/371 offsets in place of 255/261.
+                        ' 371 offset in place of 261.
                         If e.NewValue > 371 Then
                             lblInputPos.Visible = False
                         Else
-                            lblInputPos.Location = New Point(365 - e.NewValue, 0)
+                            lblInputPos.Location = New Point(371 - e.NewValue, 0)
                         End If
 
                     End If
@@ -53,16 +53,16 @@ Partial Class frmEnt_Yosan
 
                         If e.NewValue < 261 Then
                             lblInputPos.Visible = True
-                            ' When re-shown, the label is placed at the fixed x = 261, not at the
-                            ' scroll-adjusted position used above.
-                            lblInputPos.Location = New Point(261, 0)
+                            ' When re-shown, the label is placed at the same scroll-adjusted
+                            ' position used above.
+                            lblInputPos.Location = New Point(261 - e.NewValue, 0)
                         End If
 
                     Else
 
                         If e.NewValue < 371 Then
                             lblInputPos.Visible = True
-                            lblInputPos.Location = New Point(371, 0)
+                            lblInputPos.Location = New Point(371 - e.NewValue, 0)
                         End If
 
                     End If
