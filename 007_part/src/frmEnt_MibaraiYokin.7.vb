@@ -329,10 +329,14 @@ Partial Friend Class frmEnt_MibaraiYokin
                     sq.AppendLine("  M_科目")
                     sq.AppendLine("WHERE")
                     sq.AppendLine("  事業区分 = " & BusinessType.ToString)
-                    sq.AppendLine("  AND 科目コード = " & MaxCode.ToString)
+                    sq.AppendLine("  AND 科目コード = @科目コード")
 
+                    Dim cmd As New ADODB.Command
+                    cmd.ActiveConnection = DB
+                    cmd.CommandText = sq.ToString
+                    cmd.Parameters("@科目コード").Value = MaxCode
                     Dim RS2 As New ADODB.Recordset
-                    RS2.Open(sq.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                    RS2.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
                     Try
                         If RS2.EOF = False Then
