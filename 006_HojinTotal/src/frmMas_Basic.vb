@@ -62,10 +62,6 @@ Partial Friend Class frmMas_Basic
             ' Year 2000 only carries month and day, and being a leap year it accepts 2/29. For
             ' example, month "4" and day "1" give "2000/4/1". DispData reads back only the month
             ' and day, so the year is never shown.
-            If IsDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text) Then
-                dtStartDay = CDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text)
-            End If
-
             If Not IsDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text) Then
                 VB.MsgBox("期首日の値が不正です。", MsgBoxStyle.Critical, Me.Text)
                 With txtStartMonth
@@ -75,6 +71,7 @@ Partial Friend Class frmMas_Basic
                 End With
                 Exit Sub
             End If
+            dtStartDay = CDate("2000/" & txtStartMonth.Text & "/" & txtStartDay.Text)
 
             sb = New System.Text.StringBuilder
             sb.AppendLine("SELECT")
