@@ -869,17 +869,6 @@ Public Class CrossTabulation
     End Sub
 
     ''' <summary>
-    ''' listの最後の要素を取り出すための関数
-    ''' </summary>
-    ''' <param name="value"></param>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Private Function OrderLast(ByVal value As String) As String
-        ' Returns the value it is given.
-        Return value
-    End Function
-
-    ''' <summary>
     ''' 各経理区分別の合計額を集計する処理
     ''' </summary>
     ''' <param name="printMiNoList"></param>
