@@ -1086,7 +1086,7 @@ Partial Module ModuleReCalculation
                 If T_記録Set.EOF Then
                     T_記録Set.AddNew()
                     T_記録Set.Fields("ID").Value = MAX_ID
-                    T_記録Set.Fields("固定コード").Value = 990200
+                    T_記録Set.Fields("固定コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_JUNSISAN_GOKEI
                     T_記録Set.Fields("科目コード").Value = System.DBNull.Value
                     T_記録Set.Fields("事業区分").Value = BusinessType
                 End If
