@@ -63,7 +63,7 @@ Partial Friend Class frmEnt_Yosan
             sqlCRP.AppendLine("WHERE")
             sqlCRP.AppendLine("  M_予算.事業区分 = " + BusinessType.ToString)
             sqlCRP.AppendLine(" AND M_予算.設定回数 = " & I)
-            sqlCRP.AppendLine(" AND M_予算.固定コード = " & 980402)
+            sqlCRP.AppendLine(" AND M_予算.固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA)
 
             RS = New ADODB.Recordset
             ' A dynamic cursor with optimistic locking is needed because the recordset is edited
@@ -109,7 +109,7 @@ Partial Friend Class frmEnt_Yosan
             sqlCRP.AppendLine("WHERE")
             sqlCRP.AppendLine("  M_予算.事業区分 = " + BusinessType.ToString)
             sqlCRP.AppendLine(" AND M_予算.設定回数 = " & I)
-            sqlCRP.AppendLine(" AND M_予算.固定コード = " & 980402)
+            sqlCRP.AppendLine(" AND M_予算.固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA)
 
             RS = New ADODB.Recordset
             RS.Open(sqlCRP.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -149,7 +149,7 @@ Partial Friend Class frmEnt_Yosan
             sqlCRP.AppendLine("WHERE")
             sqlCRP.AppendLine("  M_予算.事業区分 = " + BusinessType.ToString)
             sqlCRP.AppendLine(" AND M_予算.設定回数 = 0")
-            sqlCRP.AppendLine(" AND M_予算.固定コード = " & 980402)
+            sqlCRP.AppendLine(" AND M_予算.固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA)
 
             RS = New ADODB.Recordset
             RS.Open(sqlCRP.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -186,7 +186,7 @@ Partial Friend Class frmEnt_Yosan
             sqlCRP.AppendLine("WHERE")
             sqlCRP.AppendLine("  M_予算.事業区分 = " + BusinessType.ToString)
             sqlCRP.AppendLine(" AND M_予算.設定回数 = 0")
-            sqlCRP.AppendLine(" AND M_予算.固定コード = " & 980402)
+            sqlCRP.AppendLine(" AND M_予算.固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA)
 
             RS = New ADODB.Recordset
             RS.Open(sqlCRP.ToString, DB, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
