@@ -109,6 +109,21 @@ Public Class Part007EntryTests
     End Sub
 
     <Fact>
+    Public Sub CarriedForwardActivityBalanceIsSavedAndSummedUp()
+        OpenData()
+        Dim f As New 社福財務.frmEnt_Zandaka
+        f.Show()
+        Ctl(Of RadioButton)(f, "optKamokuPL").Checked = True
+        Dim grid As DataGridView = Ctl(Of DataGridView)(f, "gridZandaka")
+        grid.CurrentCell = grid(1, grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(6).Value) = "981000").Index)
+        Ctl(Of TextBox)(f, "txtTopZandaka").Text = "300000"
+        Ctl(Of Button)(f, "comAddNew").PerformClick()
+        f.Close()
+        ' The shipped data has no 130000 / 140000 rows: 990200 is the entered amount alone.
+        Assert.Equal(300000D, CDec(Scalar("SELECT 期首残高 FROM M_科目金額 WHERE 事業区分 = 1 AND 固定コード = 990200")))
+    End Sub
+
+    <Fact>
     Public Sub PayableAccountIsSavedAsCreditUnderAccountsPayable()
         OpenData()
         Dim f As New 社福財務.frmEnt_MibaraiYokin

@@ -87,12 +87,14 @@ Partial Friend Class frmEnt_Zandaka
             Recs.Open(TrgStr.ToString, DB, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockPessimistic)
             Try
 
-                ' When the row exists, each text box is written as a whole number. Empty or
+                ' Each text box is written as a whole number. Empty or
                 ' non-numeric text becomes 0, and CLng rounds half to even, so 1234.5 is stored as
                 ' 1234.
                 If Recs.EOF = True Then
                     Recs.AddNew()
-                Else
+                    Recs.Fields("固定コード").Value = koteiC
+                    Recs.Fields("事業区分").Value = BusinessType
+                End If
                     '期首残高
                     Recs.Fields(kaikei).Value = If(IsNumeric(txtTopZandaka.Text) = True, CLng(txtTopZandaka.Text), 0)
                     '前年度内部取引_99
@@ -119,7 +121,6 @@ Partial Friend Class frmEnt_Zandaka
                         ' roll-up below also stops at these codes.
                         Recs.Fields("期首残高").Value = If(IsNumeric(txtTopZandaka.Text) = True, CLng(txtTopZandaka.Text), 0)
                     End If
-                End If
                 ' Reached on both branches. The Finally closes the recordset even if Update
                 ' throws.
                 Recs.Update()
@@ -786,7 +787,7 @@ Partial Friend Class frmEnt_Zandaka
                         rec99.Fields("固定コード").Properties("Optimize").Value = True
 
                         Try
-                            If Recs.EOF = False Then
+                            If rec99.EOF = False Then
                                 ' CDec keeps any fraction here, whereas the first save used CLng,
                                 ' which rounds half to even (1234.5 becomes 1234). A slot can
                                 ' therefore differ from what was stored for the edited account.
@@ -797,7 +798,7 @@ Partial Friend Class frmEnt_Zandaka
                                 pubTax97(0) = If(IsNumeric(txtTax97.Text) = False, 0, CDec(txtTax97.Text))
 
                                 rec99.Filter = "固定コード = " & 990000   '前期繰越活動
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     rec99.Fields("期首残高").Value = pubZenzan(0)
                                     rec99.Fields("前年度残高").Value = pubZenzan(0)
                                     rec99.Fields("前年度内部取引_91").Value = pubTax91(0)
@@ -808,7 +809,7 @@ Partial Friend Class frmEnt_Zandaka
                                 End If
 
                                 rec99.Filter = "固定コード = " & 120000   '有価証券評価損益
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     ' IIf evaluates both branches before choosing. A DBNull field
                                     ' fails IsNumeric and is read as 0, so an empty amount on
                                     ' these rows adds nothing to the sums below.
@@ -820,7 +821,7 @@ Partial Friend Class frmEnt_Zandaka
                                 End If
 
                                 rec99.Filter = "固定コード = " & 130000   '積立金取崩額
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     pubZenzan(2) = CDec(IIf(IsNumeric(rec99.Fields("期首残高").Value) = True, rec99.Fields("期首残高").Value, 0))
                                     pubTax91(2) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_91").Value) = True, rec99.Fields("前年度内部取引_91").Value, 0))
                                     pubTax99(2) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_99").Value) = True, rec99.Fields("前年度内部取引_99").Value, 0))
@@ -829,7 +830,7 @@ Partial Friend Class frmEnt_Zandaka
                                 End If
 
                                 rec99.Filter = "固定コード = " & 140000 '積立金積立額
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     pubZenzan(3) = CDec(IIf(IsNumeric(rec99.Fields("期首残高").Value) = True, rec99.Fields("期首残高").Value, 0))
                                     pubTax91(3) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_91").Value) = True, rec99.Fields("前年度内部取引_91").Value, 0))
                                     pubTax99(3) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_99").Value) = True, rec99.Fields("前年度内部取引_99").Value, 0))
@@ -838,7 +839,7 @@ Partial Friend Class frmEnt_Zandaka
                                 End If
 
                                 rec99.Filter = "固定コード = " & 110000 'その他経常費
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     pubZenzan(4) = CDec(IIf(IsNumeric(rec99.Fields("期首残高").Value) = True, rec99.Fields("期首残高").Value, 0))
                                     pubTax91(4) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_91").Value) = True, rec99.Fields("前年度内部取引_91").Value, 0))
                                     pubTax99(4) = CDec(IIf(IsNumeric(rec99.Fields("前年度内部取引_99").Value) = True, rec99.Fields("前年度内部取引_99").Value, 0))
@@ -847,7 +848,7 @@ Partial Friend Class frmEnt_Zandaka
                                 End If
 
                                 rec99.Filter = "固定コード = " & 990100
-                                If Recs.EOF = False Then
+                                If rec99.EOF = False Then
                                     ' 990100 is the entered amount plus the three rows read above,
                                     ' with no sign change. For example, 1,000,000 + 20,000 +
                                     ' 30,000 + 40,000 = 1,090,000.
