@@ -219,6 +219,7 @@ Partial Friend Class frmEnt_Zandaka
         ZenZanPrice = CStr(0)
         L_Total = CStr(0)
         R_Total = CStr(0)
+        ParentRecord = False
         RS_PubGetKamokuPrice.Filter = "固定コード = " & KoteiCode.ToString
 
         If RS_PubGetKamokuPrice.EOF = False Then
@@ -521,8 +522,9 @@ Partial Friend Class frmEnt_Zandaka
                     '水平位置は右詰め、垂直位置は中央
                     Dim flag As TextFormatFlags = TextFormatFlags.Right Or TextFormatFlags.VerticalCenter
                     ' A fixed-pitch font keeps the padded digits lined up from row to row.
-                    Dim f = New Font("ＭＳ ゴシック", 9)
-                    TextRenderer.DrawText(e.Graphics, val, f, e.CellBounds, foreBrush, flag)
+                    Using f As New Font("ＭＳ ゴシック", 9)
+                        TextRenderer.DrawText(e.Graphics, val, f, e.CellBounds, foreBrush, flag)
+                    End Using
                     ' Without this the grid would run its default painting and draw the raw value
                     ' over the formatted text.
                     e.Handled = True
