@@ -66,10 +66,10 @@ Partial Friend Class frmEnt_Zandaka
 				Else
 					LookUpFlag = False
 					' Reached only when an earlier click found a match. Clearing the flag and
-					' setting i to 0 lets Next carry on from the top of the grid, so repeated
+					' setting i to -1 lets Next carry on from row 0 at the top of the grid, so repeated
 					' searches cycle through the matches. If the wrapped pass finds nothing, the
 					' not-found message follows.
-					i = 0
+					i = -1
 				End If
 			End If
 		Next 
