@@ -262,7 +262,7 @@ Partial Friend Class frmIpt_Check
         ' RS1 is reopened for each query and closed in its Finally. RS2 is the account list passed
         ' to RyudoKamoku.
         Dim RS1 As ADODB.Recordset
-        Dim RS2 As ADODB.Recordset
+        Dim RS2 As ADODB.Recordset = Nothing
 
         Dim PriceCrI As Decimal
         Dim PriceCrO As Decimal
@@ -853,12 +853,12 @@ Partial Friend Class frmIpt_Check
             ' Shown as 引当金 and subtracted from 流動負債 to give (B).
             lblCheck1.Item(5).Text = PriceCr9999999.ToString("#,##0")
             '-----------------------------------------------------------'
-            lblCheck1.Item(6).Text = CDec(lblCheck1.Item(0).Text) - CDec(lblCheck1.Item(4).Text).ToString("#,##0")
-            lblCheck1.Item(7).Text = CDec(lblCheck1.Item(1).Text) - CDec(lblCheck1.Item(5).Text).ToString("#,##0")
+            lblCheck1.Item(6).Text = (CDec(lblCheck1.Item(0).Text) - CDec(lblCheck1.Item(4).Text)).ToString("#,##0")
+            lblCheck1.Item(7).Text = (CDec(lblCheck1.Item(1).Text) - CDec(lblCheck1.Item(5).Text)).ToString("#,##0")
 
             ' Item 2 is (A) − (B) and is compared with lblCheck1(3). With the numbers above,
             ' 980,000 − 250,000 = 730,000.
-            lblCheck1.Item(2).Text = CDec(lblCheck1.Item(6).Text) - CDec(lblCheck1.Item(7).Text).ToString("#,##0")
+            lblCheck1.Item(2).Text = (CDec(lblCheck1.Item(6).Text) - CDec(lblCheck1.Item(7).Text)).ToString("#,##0")
 
             ' 収支差額のチェック表示
 
@@ -923,6 +923,10 @@ Partial Friend Class frmIpt_Check
 
         Finally
 
+
+            If RS2 IsNot Nothing AndAlso RS2.State = ADODB.ObjectStateEnum.adStateOpen Then
+                RS2.Close()
+            End If
 
             ' カーソルをワイアタイプから通常に戻す
             System.Windows.Forms.Cursor.Current = ModuleZaimuShare.MousePoint_0
