@@ -112,11 +112,11 @@ Partial Public Class frmIpt_CreateMibaraiIkkatu
                             MessageBox.Show(Me, "伝票作成は正常に作成されました。", Me.Text, _
                                             MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
+                        Me.Close()
                     End If
 
                 End If
 
-                Me.Close()
             Else
                 Me.txtYear.Focus()
                 Msg = "伝票作成日は西暦で入力してください。"
@@ -124,10 +124,14 @@ Partial Public Class frmIpt_CreateMibaraiIkkatu
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
-        Catch ex As Exception
+        Catch ex As Exception When NewDenpyoDate = DateTime.MinValue
             Me.txtYear.Focus()
             Msg = "伝票作成日が不正です、伝票作成を実行することはできません。"
             MessageBox.Show(Me, Msg, Me.Text, _
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        Catch ex As Exception
+            MessageBox.Show(Me, ex.Message, Me.Text, _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
@@ -254,14 +258,14 @@ Partial Public Class frmIpt_CreateMibaraiIkkatu
                                ByVal e As System.EventArgs) _
                                Handles txtMonth.Enter
 
-        SelectionTxt()
+        Me.txtMonth.SelectAll()
 
     End Sub
 
     Private Sub txtDay_Enter(ByVal sender As Object, _
                              ByVal e As System.EventArgs) _
                              Handles txtDay.Enter
-        SelectionTxt()
+        Me.txtDay.SelectAll()
 
     End Sub
 
