@@ -211,7 +211,7 @@ Partial Friend Class frmIpt_Denpyo
 
 
         ' Skipped while the form loads or scrolls. Otherwise each panel is repainted at once so
-        ' the borders, which are drawn from the clip bounds, match the new size.
+        ' the borders, which are drawn from the panel size, match the new size.
         If FormLoadNow = False And NowScrolling = False Then
 
             PanelLine1.SuspendLayout()
@@ -241,11 +241,11 @@ Partial Friend Class frmIpt_Denpyo
         LeftPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, LeftPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, LeftPanel.Size.Height)
             ' The right edge uses the panel width, not the clip bounds, so it stays on the panel
             ' edge during a partial repaint. For example, a width of 120 puts it at x = 119.
-            eventArgs.Graphics.DrawLine(pen1, LeftPanel.Size.Width - 1, eventArgs.Graphics.VisibleClipBounds.Top, LeftPanel.Size.Width - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, LeftPanel.Size.Width - 1, 0, LeftPanel.Size.Width - 1, LeftPanel.Size.Height)
         Finally
             ' The pen is disposed in Finally so its GDI handle is freed even if a draw throws.
             pen1.Dispose()
@@ -262,9 +262,9 @@ Partial Friend Class frmIpt_Denpyo
         LeftPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom - 1, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Bottom - 1)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, LeftPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, LeftPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, 0, LeftPanel.Size.Height - 1, LeftPanel.Size.Width, LeftPanel.Size.Height - 1)
         Finally
             pen1.Dispose()
         End Try
@@ -279,8 +279,8 @@ Partial Friend Class frmIpt_Denpyo
         LeftPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, LeftPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, LeftPanel.Size.Height)
         Finally
             pen1.Dispose()
         End Try
@@ -292,9 +292,9 @@ Partial Friend Class frmIpt_Denpyo
         LeftPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom - 1, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Bottom - 1)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, LeftPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, LeftPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, 0, LeftPanel.Size.Height - 1, LeftPanel.Size.Width, LeftPanel.Size.Height - 1)
         Finally
             pen1.Dispose()
         End Try
@@ -309,10 +309,10 @@ Partial Friend Class frmIpt_Denpyo
         LeftPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom - 1, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Bottom - 1)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, LeftPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, LeftPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, LeftPanel.Size.Width - 1, 0, LeftPanel.Size.Width - 1, LeftPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, 0, LeftPanel.Size.Height - 1, LeftPanel.Size.Width, LeftPanel.Size.Height - 1)
         Finally
             pen1.Dispose()
         End Try
@@ -325,11 +325,11 @@ Partial Friend Class frmIpt_Denpyo
         MeisaiPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            ' Right - 1 is the last pixel column that can be seen; a line at Right falls outside
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            ' Width - 1 is the last pixel column that can be seen; a line at Width falls outside
             ' the panel. For example, with a width of 200 the line is drawn at x = 199.
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             ' Every row panel draws the same segments from MeisaiLinePoints, so the coordinates
             ' are relative to each panel. Each element is unboxed as stMeisaiLine, so any other
             ' type in the list throws InvalidCastException. An empty list draws only the borders.
@@ -349,9 +349,9 @@ Partial Friend Class frmIpt_Denpyo
         MeisaiPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             For Each Line In MeisaiLinePoints
                 eventArgs.Graphics.DrawLine(pen1, Line.X1, Line.Y1, Line.X2, Line.Y2)
             Next
@@ -368,9 +368,9 @@ Partial Friend Class frmIpt_Denpyo
         MeisaiPanel = eventSender
         pen1 = New Pen(LineColor, 1)
         Try
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             For Each Line In MeisaiLinePoints
                 eventArgs.Graphics.DrawLine(pen1, Line.X1, Line.Y1, Line.X2, Line.Y2)
             Next
@@ -387,9 +387,9 @@ Partial Friend Class frmIpt_Denpyo
         pen1 = New Pen(LineColor, 1)
         Try
 
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             For Each Line In MeisaiLinePoints
                 eventArgs.Graphics.DrawLine(pen1, Line.X1, Line.Y1, Line.X2, Line.Y2)
             Next
@@ -407,9 +407,9 @@ Partial Friend Class frmIpt_Denpyo
         pen1 = New Pen(LineColor, 1)
         Try
 
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             For Each Line In MeisaiLinePoints
                 eventArgs.Graphics.DrawLine(pen1, Line.X1, Line.Y1, Line.X2, Line.Y2)
             Next
@@ -427,11 +427,11 @@ Partial Friend Class frmIpt_Denpyo
         pen1 = New Pen(LineColor, 1)
         Try
 
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Top)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom)
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Top, eventArgs.Graphics.VisibleClipBounds.Right - 1, eventArgs.Graphics.VisibleClipBounds.Bottom)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, MeisaiPanel.Size.Width, 0)
+            eventArgs.Graphics.DrawLine(pen1, 0, 0, 0, MeisaiPanel.Size.Height)
+            eventArgs.Graphics.DrawLine(pen1, MeisaiPanel.Size.Width - 1, 0, MeisaiPanel.Size.Width - 1, MeisaiPanel.Size.Height)
             ' Only this last row draws a bottom edge; rows 0 to 4 draw only top, left and right.
-            eventArgs.Graphics.DrawLine(pen1, eventArgs.Graphics.VisibleClipBounds.Left, eventArgs.Graphics.VisibleClipBounds.Bottom - 1, eventArgs.Graphics.VisibleClipBounds.Right, eventArgs.Graphics.VisibleClipBounds.Bottom - 1)
+            eventArgs.Graphics.DrawLine(pen1, 0, MeisaiPanel.Size.Height - 1, MeisaiPanel.Size.Width, MeisaiPanel.Size.Height - 1)
             For Each Line In MeisaiLinePoints
                 eventArgs.Graphics.DrawLine(pen1, Line.X1, Line.Y1, Line.X2, Line.Y2)
             Next
