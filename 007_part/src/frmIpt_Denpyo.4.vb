@@ -333,6 +333,7 @@ Partial Friend Class frmIpt_Denpyo
                     '決裁済の場合
                     Exit Sub
                 End If
+                Exit Sub
             End If
         End If
 
