@@ -507,7 +507,7 @@ Partial Friend Class frmIpt_Denpyo
             r = MsgBox("この伝票は変更されています。登録しますか？", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel, Me.Text)
             If r = DialogResult.Yes Then
                 comEntry_Click(comEntry, New System.EventArgs())
-                DispData(PreviousCode)
+                If EntryOK = True Then DispData(PreviousCode)
             ElseIf r = DialogResult.No Then
                 DispData(PreviousCode)
             ElseIf r = DialogResult.Cancel Then
