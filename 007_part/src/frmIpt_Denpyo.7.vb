@@ -30,7 +30,7 @@ Partial Friend Class frmIpt_Denpyo
                 With txtNumber
                     .Enabled = True
                     .Focus()
-                    .SelectionStart = 1
+                    .SelectionStart = 0
                     .SelectionLength = Len(.Text)
                 End With
                 EntryOK = False
@@ -61,7 +61,7 @@ Partial Friend Class frmIpt_Denpyo
                         MsgBox("伝票番号が重複しています。伝票番号を変更して下さい。", MsgBoxStyle.Critical, Me.Text)
                         With txtNumber
                             .Focus()
-                            .SelectionStart = 1
+                            .SelectionStart = 0
                             .SelectionLength = Len(.Text)
                         End With
                         EntryOK = False
@@ -80,7 +80,7 @@ Partial Friend Class frmIpt_Denpyo
             If Not IsDate(Date3) Then
                 MsgBox("伝票日付が入力されていないか、不正な値です。", MsgBoxStyle.Critical, Me.Text)
                 txtMonth.Focus()
-                txtMonth.SelectionStart = 1
+                txtMonth.SelectionStart = 0
                 txtMonth.SelectionLength = Len(txtMonth.Text)
                 EntryOK = False
                 Exit Sub
@@ -92,7 +92,7 @@ Partial Friend Class frmIpt_Denpyo
                 If DateDiff(DateInterval.Day, CDate(OperateYear & "/" & OperateMonth & "/1"), CDate(Date3)) < 0 Then
                     MsgBox("処理月より前の日付は入力できません。", MsgBoxStyle.Critical, Me.Text)
                     txtYear.Focus()
-                    txtYear.SelectionStart = 1
+                    txtYear.SelectionStart = 0
                     txtYear.SelectionLength = Len(txtYear.Text)
                     EntryOK = False
                     Exit Sub
@@ -103,7 +103,7 @@ Partial Friend Class frmIpt_Denpyo
             If DateDiff(DateInterval.Day, CDate(Date3), CDate(RegulateDate)) < 0 Then
                 MsgBox("処理年度をこえる日付は入力できません。", MsgBoxStyle.Critical, Me.Text)
                 txtYear.Focus()
-                txtYear.SelectionStart = 1
+                txtYear.SelectionStart = 0
                 txtYear.SelectionLength = Len(txtYear.Text)
                 EntryOK = False
                 Exit Sub
@@ -293,9 +293,8 @@ Partial Friend Class frmIpt_Denpyo
                                 '新しいレコードとして作成
                                 Srec.AddNew()
 
-                                ' In edit mode each line item gets its own Code from GetID. The
-                                ' new-voucher path instead gives every line item the header's
-                                ' Code.
+                                ' In edit mode each line item gets its own Code from GetID, as
+                                ' on the new-voucher path.
                                 Srec.Fields("Code").Value = GetID("M_仕訳伝票Sub", "Code")
                                 Srec.Fields("伝票No").Value = txtNumber.Text
                                 Srec.Fields("事業区分").Value = BusinessType
@@ -331,9 +330,11 @@ Partial Friend Class frmIpt_Denpyo
                 Catch excp As System.Exception
                     'エラー処理
                     DB.RollbackTrans()
-                    ' EntryOK is not set to True here, and control then continues to the reset
-                    ' below.
+                    ' EntryOK is set to False here, and the reset below is skipped so the input
+                    ' stays on the form.
                     Call MessageBox.Show(Me, excp.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    EntryOK = False
+                    Exit Sub
                 End Try
             Else
                 ' 新規登録モードだったとき
@@ -343,8 +344,7 @@ Partial Friend Class frmIpt_Denpyo
                     'IDの生成
                     FreeID = GetMaxID("M_仕訳伝票", "Code")
 
-                    ' FreeID is taken before the transaction begins, and the header and all of its
-                    ' line items use it.
+                    ' FreeID is taken before the transaction begins, and the header uses it.
                     DB.BeginTrans()
                     '「仕訳伝票」登録
                     Try
@@ -389,9 +389,9 @@ Partial Friend Class frmIpt_Denpyo
                                 If StrData(i, 0) <> "" And StrData(i, 7) <> "" Then
                                     '行があってかつ科目が入っていればサブテーブルに登録
                                     Srec2.AddNew() '新しいレコードとして作成
-                                    ' Every line item of the new voucher reuses the header's
-                                    ' FreeID as its Code.
-                                    Srec2.Fields("Code").Value = FreeID
+                                    ' Every line item of the new voucher gets its own Code
+                                    ' from GetID.
+                                    Srec2.Fields("Code").Value = GetID("M_仕訳伝票Sub", "Code")
                                     Srec2.Fields("伝票No").Value = txtNumber.Text
                                     Srec2.Fields("事業区分").Value = BusinessType
                                     Srec2.Fields("RowID").Value = i + 1
@@ -428,6 +428,8 @@ Partial Friend Class frmIpt_Denpyo
                         'エラー処理
                         DB.RollbackTrans()
                         Call MessageBox.Show(Me, excp.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        EntryOK = False
+                        Exit Sub
                     End Try
                 End If
             End If
@@ -436,8 +438,7 @@ Partial Friend Class frmIpt_Denpyo
             '更新成功
             txtNumber.Enabled = True
             ' This reset runs after either branch. That includes a new voucher whose total is
-            ' zero, where nothing is written, and a write whose exception was caught and rolled
-            ' back above.
+            ' zero, where nothing is written.
             NowEdit = False
 
             Call DispMode(1) '１行目:通常モード、２行目：閲覧モード
