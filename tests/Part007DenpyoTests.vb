@@ -100,4 +100,20 @@ Public Class Part007DenpyoTests
         Assert.Equal("60000|60000", Rows("SELECT 借方金額, 貸方金額 FROM M_仕訳伝票Sub WHERE 伝票No = 1"))
     End Sub
 
+    <Fact>
+    Public Sub RowInsertWithNoRowPickedKeepsTheLines()
+        Dim f As Form = OpenForm(0)
+        TypeLine(f, 0, "6110", "50000", "1131")
+        TypeLine(f, 1, "1111", "20000", "5110")
+        Ctl(Of Button)(f, "comEntry").PerformClick()
+        f.Dispose()
+        f = OpenForm(1, False)
+        ' 行挿入 is enabled by a voucher of two lines, before any row number is picked.
+        Ctl(Of Button)(f, "comRowIns").PerformClick()
+        Dim codes As String = 社福財務.StrData(0, 1) & "|" & 社福財務.StrData(1, 1)
+        f.Dispose()
+        社福財務.MenuButton.Parameter = 0
+        Assert.Equal("6110|1111", codes)
+    End Sub
+
 End Class

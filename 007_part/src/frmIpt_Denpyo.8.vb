@@ -63,11 +63,15 @@ Partial Friend Class frmIpt_Denpyo
                     StrData(j, 0) = TempKoteiA
                     StrData(j, 1) = TempCodeA
                     StrData(j, 2) = TempNameA
+                    StrData(j, 3) = TempTaxTypeA
+                    StrData(j, 4) = TempTariffA
                     StrData(j, 6) = TempMoneyA
 
                     StrData(j, 7) = TempKoteiB
                     StrData(j, 8) = TempCodeB
                     StrData(j, 9) = TempNameB
+                    StrData(j, 10) = TempTaxTypeB
+                    StrData(j, 11) = TempTariffB
                     StrData(j, 13) = TempMoneyB
                     StrData(j, 14) = TempOutLine
                     StrData(j, 18) = TempYosanPersonA
@@ -265,6 +269,8 @@ Partial Friend Class frmIpt_Denpyo
                 Exit For
             End If
         Next
+
+        If k = 0 Then Exit Sub
 
         framDenpyou.SuspendLayout()
         Try
