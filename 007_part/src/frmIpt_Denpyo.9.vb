@@ -110,11 +110,11 @@ Partial Friend Class frmIpt_Denpyo
                             ' account's tax type and rate, and slots 10 and 11 hold the right
                             ' account's.
                             Case 0
-                                If rs_Out.Fields("M_科目.消費税区分").Value > 0 Then
+                                If Not IsDBNull(rs_Out.Fields("M_科目.消費税区分").Value) AndAlso rs_Out.Fields("M_科目.消費税区分").Value > 0 Then
                                     StrData(Row_i_OutDen, 3) = rs_Out.Fields("M_科目.消費税区分").Value
                                     StrData(Row_i_OutDen, 4) = rs_Out.Fields("M_科目.税率").Value
                                 End If
-                                If rs_Out.Fields("M_科目_1.消費税区分").Value > 0 Then
+                                If Not IsDBNull(rs_Out.Fields("M_科目_1.消費税区分").Value) AndAlso rs_Out.Fields("M_科目_1.消費税区分").Value > 0 Then
                                     StrData(Row_i_OutDen, 10) = rs_Out.Fields("M_科目_1.消費税区分").Value
                                     StrData(Row_i_OutDen, 11) = rs_Out.Fields("M_科目_1.税率").Value
                                 End If
@@ -171,8 +171,8 @@ Partial Friend Class frmIpt_Denpyo
                             Try
                                 '表示伝票数が複数で金額を入力するときVスクロールをスクロールに
                                 With Me.VScroll1
-                                    ' Mode 0 keeps scrolling until Value equals Maximum.
-                                    If .Value < .Maximum Then
+                                    ' Mode 0 scrolls only while Value + 1 stays within Maximum - LargeChange + 1.
+                                    If (.Maximum - .LargeChange + 1) >= (.Value + 1) Then
                                         .Value = .Value + 1
                                         Row_i = Row_i - 1
                                         AutoMoneyFocus(Row_i)
@@ -250,11 +250,11 @@ Partial Friend Class frmIpt_Denpyo
                         '初期化
                         Select Case SelectedTaxCode
                             Case 0
-                                If rs_Out.Fields("M_科目.消費税区分").Value > 0 Then
+                                If Not IsDBNull(rs_Out.Fields("M_科目.消費税区分").Value) AndAlso rs_Out.Fields("M_科目.消費税区分").Value > 0 Then
                                     StrData(Row_i_OutDen, 3) = rs_Out.Fields("M_科目.消費税区分").Value
                                     StrData(Row_i_OutDen, 4) = rs_Out.Fields("M_科目.税率").Value
                                 End If
-                                If rs_Out.Fields("M_科目_1.消費税区分").Value > 0 Then
+                                If Not IsDBNull(rs_Out.Fields("M_科目_1.消費税区分").Value) AndAlso rs_Out.Fields("M_科目_1.消費税区分").Value > 0 Then
                                     StrData(Row_i_OutDen, 10) = rs_Out.Fields("M_科目_1.消費税区分").Value
                                     StrData(Row_i_OutDen, 11) = rs_Out.Fields("M_科目_1.税率").Value
                                 End If
