@@ -205,7 +205,7 @@ Partial Friend Class frmIpt_Denpyo
 		' box's last edit before the number is loaded.
 		If KeyAscii = 13 Then
 			If NowEdit = True Then
-				Buttons = MsgBox("入力をキャンセルしますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, Me.Text)
+				Buttons = MsgBox("入力をキャンセルしますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text)
 				If Buttons = System.Windows.Forms.DialogResult.No Then
 					txtNumber.Undo()
 				End If
