@@ -14,6 +14,7 @@ Partial Friend Class frmIpt_Denpyo
         ' labelNumber holds the 1-based StrData row shown in this grid row; subtracting 1 gives
         ' the array index. For example, label "3" maps to StrData row 2.
         DenRow = CInt(DenpyoMeisai(Index).labelNumber.Text)
+        If DenRow <= 0 Then DenpyoMeisai(Index).textMoneyA.Focus() : Exit Sub
         DenRow = DenRow - 1
         If IsNumeric(DenpyoMeisai(Index).textTariffA.Text) = False Then
             DenpyoMeisai(Index).textTariffA.Text = ""
@@ -81,6 +82,7 @@ Partial Friend Class frmIpt_Denpyo
         Index = CInt(TBB.Tag)
         Dim DenRow As Integer
         DenRow = CInt(DenpyoMeisai(Index).labelNumber.Text)
+        If DenRow <= 0 Then Exit Sub
         DenRow = DenRow - 1
 
 
@@ -495,7 +497,7 @@ Partial Friend Class frmIpt_Denpyo
                     If StrData(SS, 0) = CStr(999997) Or StrData(SS, 7) = CStr(999997) Then
 
 
-                        If Row_i < 6 Then
+                        If Row_i < DenpyoMeisai.Length - 1 Then
                             DenpyoMeisai(Row_i + 1).textOutLine.Text = DenpyoMeisai(Row_i).textOutLine.Text
                         End If
                         StrData(SS, 14) = Trim(DenpyoMeisai(Row_i).textOutLine.Text)
