@@ -370,7 +370,7 @@ Partial Friend Class frmIpt_Denpyo
 
                     While rs.EOF = False
 
-                        If rs.Fields("区分名").Value <> "" Or IsDBNull(rs.Fields("区分名").Value) = False Then
+                        If IsDBNull(rs.Fields("区分名").Value) = False AndAlso rs.Fields("区分名").Value <> "" Then
 
                             cmbKeiriType.Items.Add(New Compatibility.VB6.ListBoxItem(rs.Fields("区分名").Value, CInt(rs.Fields("Code").Value)))
 
@@ -379,12 +379,11 @@ Partial Friend Class frmIpt_Denpyo
                             If rs.Fields("Code").Value = BackKeiriType Then
                                 DefBusinessType = Index
                             End If
+
+                            ' Index advances only for records added to the combo.
+                            Index = Index + 1
                         End If
                         rs.MoveNext()
-
-                        ' Index advances for every record read, including ones not added to the
-                        ' combo.
-                        Index = Index + 1
                     End While
 
                     cmbKeiriType.SelectedIndex = DefBusinessType
