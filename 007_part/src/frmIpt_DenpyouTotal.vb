@@ -108,6 +108,7 @@ Friend Class frmIpt_DenpyouTotal
 
         If NextPage(Page) <> 0 Then
             MessageBox.Show(Me, XlsReport.ErrorMessage, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            CType(_viewerControl, Form).Dispose()
             Exit Sub
         End If
 
@@ -130,6 +131,7 @@ Friend Class frmIpt_DenpyouTotal
 
                     If NextPage(Page) <> 0 Then
                         MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                        CType(_viewerControl, Form).Dispose()
                         Exit Sub
                     End If
 
@@ -295,8 +297,13 @@ Friend Class frmIpt_DenpyouTotal
             End Try
 
             DB.CommitTrans()
-        Catch
+        Catch ex As Exception
             DB.RollbackTrans()
+            _topDate = ""
+            _lastDate = ""
+            NotFoundFlag = True
+            comClose.Enabled = False
+            MessageBox.Show(Me, "伝票日計表の作成に失敗しました。" & ex.Message, "伝票日計表", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -352,8 +359,8 @@ Friend Class frmIpt_DenpyouTotal
                     grdNikkeihyou.Item(3, RowNum).Value = IIf(IsDBNull(RS.Fields("発生貸方").Value), 0, String.Format("{0:#,##0}", RS.Fields("発生貸方").Value))
                     grdNikkeihyou.Item(4, RowNum).Value = IIf(IsDBNull(RS.Fields("当月残").Value), 0, String.Format("{0:#,##0}", RS.Fields("当月残").Value))
 
-                    totalL = totalL + RS.Fields("発生借方").Value
-                    totalR = totalR + RS.Fields("発生貸方").Value
+                    totalL = totalL + If(IsDBNull(RS.Fields("発生借方").Value), 0D, CDec(RS.Fields("発生借方").Value))
+                    totalR = totalR + If(IsDBNull(RS.Fields("発生貸方").Value), 0D, CDec(RS.Fields("発生貸方").Value))
 
                     RS.MoveNext()
                 End While
