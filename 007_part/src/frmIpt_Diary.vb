@@ -402,7 +402,7 @@ Partial Friend Class frmIpt_Diary
                                 dlgDate = viewDate
                             End If
                         ElseIf Date_Mode = 1 Then
-                            Dim viewDate As Date = CDate(RS.Fields("伝票日付").Value)
+                            Dim viewDate As Date = CDate(RS.Fields("決裁日付").Value)
                             If dlgDate = viewDate Then
                                 NewRow.Cells(enumGrid.Col_Date).Value = ""
                             Else
@@ -528,7 +528,7 @@ Partial Friend Class frmIpt_Diary
 
         With grdShiwake
 
-            ' Only the header text depends on Date_Mode. DispShiwake reads 伝票日付 in both modes.
+            ' Only the header text depends on Date_Mode. DispShiwake reads the matching date field.
             If Date_Mode = 0 Then
                 strCap = "伝票日付"
             ElseIf Date_Mode = 1 Then
