@@ -278,6 +278,7 @@ Partial Friend Class frmIpt_Judgment
             ClearStrData()
             EditLook(True)
         Finally
+            NowMultiJudg = False
             ListView1.EndUpdate()
         End Try
     End Sub
@@ -303,6 +304,7 @@ Partial Friend Class frmIpt_Judgment
             ClearStrData()
             EditLook(True)
         Finally
+            NowMultiJudg = False
             ListView1.EndUpdate()
         End Try
     End Sub
