@@ -151,7 +151,7 @@ Partial Friend Class frmIpt_Judgment
             '最大使用人数を越している場合（使用できない）
             Dim result = MessageBox.Show(Me, BusinessName & "は他のコンピュータで使用中のため登録をすることはできません。" & vbNewLine _
                                   & "読み取り専用で開きます。", _
-                               Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                               Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             System.Windows.Forms.Application.DoEvents()
             ' False tells the caller the form is read-only. The usage flag below is still set in
             ' both cases.
