@@ -233,6 +233,8 @@ Partial Friend Class frmIpt_JudgmentPrint
                                     ' recordset.
                                     If NextPage(Page, PrintType) <> AdvanceSoftware.VBReport7.ErrorNo.NoError Then
                                         System.Windows.Forms.MessageBox.Show(Me, XlsReport.ErrorMessage, System.Windows.Forms.Application.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                                        lblNowCalcu.Visible = False
+                                        ProgressBar1.Visible = False
                                         Exit Sub
                                     End If
                                 End If
@@ -304,6 +306,9 @@ Partial Friend Class frmIpt_JudgmentPrint
                             End Try
 
                             RS_K.MoveNext()
+                            If ProgressBar1.Value < ProgressBar1.Maximum Then
+                                ProgressBar1.Value += 1
+                            End If
                             If RS_K.EOF <> True Then
                                 ' The offset advances only when another row follows, so the page
                                 ' check above sees the offset of the next row to be written.
@@ -312,6 +317,8 @@ Partial Friend Class frmIpt_JudgmentPrint
                         Loop
                     Else
                         System.Windows.Forms.MessageBox.Show(Me, XlsReport.ErrorMessage, My.Application.Info.ProductName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                        lblNowCalcu.Visible = False
+                        ProgressBar1.Visible = False
                         Exit Sub
                     End If
 
