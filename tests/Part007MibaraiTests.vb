@@ -80,6 +80,61 @@ Public Class Part007MibaraiTests
     End Sub
 
     <Fact>
+    Public Sub APayableTypedAsTheExpenseIsRefusedAndNotKept()
+        OpenData()
+        ' 2201 (未払山田商店) typed into line 1's 科目ｺｰﾄﾞ, then Tab: the form says it is a vendor (OK closes it).
+        Dim entry As New 社福財務.frmIpt_MibaraiIkkatu
+        entry.Show()
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
+                                   mb.DialogResult = DialogResult.OK
+                               Next
+                           End Sub
+        t.Start()
+        Dim grid As DataGridView = CType(entry.Controls.Find("dgMibaraiIkkatu", True)(0), DataGridView)
+        grid.Focus()
+        grid.CurrentCell = grid(4, 0)
+        grid.EditingControl.Text = "2201"
+        grid.GetType().GetMethod("ProcessDialogKey", Hidden).Invoke(grid, {Keys.Tab})
+        t.Stop()
+        ' The refused account is neither named in the line nor kept as its expense.
+        Assert.Equal("", grid(5, 0).Value)
+        Dim lines = CType(GetType(社福財務.frmIpt_MibaraiIkkatu).GetField("updDgvList", Hidden).GetValue(entry), List(Of 社福財務.MibaraiIkkatuEntryClass))
+        Assert.Equal("", lines(0).KoteiKamokuCode)
+        entry.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ANewBatchThatLeavesAVendorNegativeIsNotSaved()
+        OpenData()
+        ' A new batch of one line, 山田商店 (2201) / 消耗器具備品費支出 (6210) -5,000, saved with 登録 (OK closes the message).
+        Dim entry As New 社福財務.frmIpt_MibaraiIkkatu
+        entry.Show()
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
+                                   mb.DialogResult = DialogResult.OK
+                               Next
+                           End Sub
+        t.Start()
+        Dim grid As DataGridView = CType(entry.Controls.Find("dgMibaraiIkkatu", True)(0), DataGridView)
+        grid.Focus()
+        For Each c As String() In {New String() {"1", "2201"}, New String() {"4", "6210"}, New String() {"6", "-5000"}}
+            grid.CurrentCell = grid(CInt(c(0)), 0)
+            grid.EditingControl.Text = c(1)
+            grid.GetType().GetMethod("ProcessDialogKey", Hidden).Invoke(grid, {Keys.Tab})
+        Next
+        grid(3, 0).Value = New 社福財務.ComboItemClass("1", "本部")
+        entry.Controls.Find("lblTotalC", True)(0).Text = "-5000"
+        CType(entry.Controls.Find("comEntry", True)(0), Button).PerformClick()
+        t.Stop()
+        entry.Dispose()
+        ' 山田商店's total would be below zero: nothing is saved.
+        Assert.Equal("", Rows("SELECT 未払No, 貸方金額 FROM M_月次一括未払入力明細"))
+    End Sub
+
+    <Fact>
     Public Sub LedgerKeepsTheRunningBalanceOfTwoEntries()
         OpenData()
         ' 4/14 消耗器具備品費支出 12,000 / 未払山田商店, 4/20 未払山田商店 5,000 / 普通預金: approved and posted by 再計算.

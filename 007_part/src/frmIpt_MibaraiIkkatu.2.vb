@@ -113,7 +113,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             End If
 
             '行社コードマイナスチェック
-            If CheckGyousyaMinus(_updMiNo) = True Then
+            If CheckGyousyaMinus(If(_isNewMeisaiResist = True, _shinkiMiNo, _updMiNo)) = True Then
                 ' This check runs after all writes but before commit, so it sees the pending rows.
                 ' A negative supplier balance undoes the entire save.
                 DB.RollbackTrans()
