@@ -152,7 +152,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
     '---------------------------------------------------------------------------------------
     Private Sub IniHontorokuMeisai()
 
-        SetReadOnlyColumns(False)
+        SetReadOnlyColumns(True)
 
         Dim retKashi As Boolean = False
 
@@ -493,7 +493,6 @@ Partial Public Class frmIpt_MibaraiIkkatu
         dgMibaraiIkkatu.Rows.Clear()
         Try
 
-            DenpyoMeisai.dgvCmbKeiri.Items.Clear()
             '' 仕訳作成済みか判別する
             strSQL = New System.Text.StringBuilder
             strSQL.AppendLine("SELECT")
@@ -648,8 +647,8 @@ Partial Public Class frmIpt_MibaraiIkkatu
             Try
                 If objRecordset.EOF = False Then
                     Do Until objRecordset.EOF
-                        If objRecordset.Fields("印刷タイトル").Value <> "" _
-                              Or Not IsDBNull(objRecordset.Fields("印刷タイトル").Value) Then
+                        If Not IsDBNull(objRecordset.Fields("印刷タイトル").Value) _
+                              AndAlso objRecordset.Fields("印刷タイトル").Value <> "" Then
                             '' 経理区分コンボボックスに追加
                             KeiriKubunList.Add(New ComboItemClass(CType(objRecordset.Fields("Code").Value, String), CType(objRecordset.Fields("印刷タイトル").Value, String)))
                             DenpyoMeisai.dgvCmbKeiri.Items.Add(New ComboItemClass(CType(objRecordset.Fields("Code").Value, String), CType(objRecordset.Fields("印刷タイトル").Value, String)))
