@@ -363,6 +363,9 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
                                     MsgBox("指定された科目は未払業者です。" & vbNewLine & "費用の科目を指定してください。", MsgBoxStyle.Critical, Me.Text)
 
+                                    DenpyoMeisai.labelKoteiCodeA.Text = ""
+                                    DenpyoMeisai.labelKanjyoNameA.Text = ""
+
                                     Exit Function
                                 End If
 
@@ -478,6 +481,9 @@ Partial Public Class frmIpt_MibaraiIkkatu
                                 Else
 
                                     MsgBox("未払業者の科目を指定してください。", MsgBoxStyle.Critical, Me.Text)
+
+                                    DenpyoMeisai.labelKoteiCodeB.Text = ""
+                                    DenpyoMeisai.labelKanjyoNameB.Text = ""
 
                                     Exit Function
                                 End If
