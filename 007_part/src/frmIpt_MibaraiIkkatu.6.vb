@@ -80,7 +80,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             ' The new row is inserted at the current index, which places it above the current row.
             Me.dgMibaraiIkkatu.Rows.Insert(inx, resistInfo.AddNewRowArry)
             Me.dgMibaraiIkkatu.Rows(inx).Cells(Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex).Selected = True
-            updDgvList.Insert(dgMibaraiIkkatu.CurrentCell.RowIndex, resistInfo)
+            updDgvList.Insert(inx, resistInfo)
 
         End If
 
@@ -527,10 +527,12 @@ Partial Public Class frmIpt_MibaraiIkkatu
     Private Sub comNewMiharai_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comNewMiharai.Click
 
         Dim _updMeisai As MibaraiMeisaiCheckClass = New MibaraiMeisaiCheckClass
+        Dim _inTrans As Boolean = False
         Try
             '月次払い初期化処理は明細の更新、或いは明細の削除がセットで発生するため
             'ここでトランザクション開始
             DB.BeginTrans()
+            _inTrans = True
 
             Dim _messageText As String
 
@@ -546,6 +548,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
                            MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes) Then
                     'ここで更新処理を行う
                     Call UpdateIniMibaraiData(_updMiNo)
+                Else
+                    'キャンセルの場合はロールバックを行う
+                    DB.RollbackTrans()
+                    Exit Sub
                 End If
             ElseIf _updMeisai.IsReWrMeisai() Then
                 _messageText = "月次一括未払伝票は伝票作成されていません。" + vbCrLf + _
@@ -559,6 +565,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
                            MessageBoxIcon.Information, _
                            MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes) Then
                     Call DeleteMibaraiData(_updMiNo)
+                Else
+                    'キャンセルの場合はロールバックを行う
+                    DB.RollbackTrans()
+                    Exit Sub
                 End If
             Else
 
@@ -582,6 +592,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             ' Commit before the grid is cleared and IniFormLoad runs, so the reload reads the
             ' state this transaction just wrote.
             DB.CommitTrans()    '本更新のコミット
+            _inTrans = False
             '画面クリア
             dgMibaraiIkkatu.Rows.Clear()
 
@@ -593,8 +604,11 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         Catch ex As Exception
             ' Any failure in the update, delete, commit or reload lands here. The transaction is
-            ' rolled back and the user is not told.
-            DB.RollbackTrans()
+            ' rolled back if still open and the error is shown to the user.
+            If _inTrans Then
+                DB.RollbackTrans()
+            End If
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -781,8 +795,8 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         '選択されているセルの背景色・前景色を標準の色にする
         If dgv.Rows(e.RowIndex).Selected Then
-            dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = dgv.DefaultCellStyle.SelectionBackColor
-            dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = dgv.DefaultCellStyle.SelectionForeColor
+            e.CellStyle.BackColor = dgv.DefaultCellStyle.SelectionBackColor
+            e.CellStyle.ForeColor = dgv.DefaultCellStyle.SelectionForeColor
         End If
 
         '金額に関する書式設定
