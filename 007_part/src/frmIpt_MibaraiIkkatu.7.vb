@@ -456,6 +456,9 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Finally
             SetRedraw(dgMibaraiIkkatu.Handle, 1)
             dgMibaraiIkkatu.Refresh()
+            If tmpDB IsNot DB AndAlso DBSelectStatus <> enumDBSelect.NextDB AndAlso tmpDB.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                tmpDB.Close()
+            End If
         End Try
         Return Success
     End Function
@@ -470,7 +473,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
             ' Printing runs only when the current cell is in the vendor-code column and holds a
             ' value.
-            If (dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1) AndAlso dgMibaraiIkkatu.CurrentCell.Value <> "" Then
+            If dgMibaraiIkkatu.CurrentCell IsNot Nothing AndAlso (dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1) AndAlso dgMibaraiIkkatu.CurrentCell.Value <> "" Then
                 Me.PrintShiharaiShokoGyoshaSelect()
             End If
         '-----20130815-------------------------------
@@ -604,6 +607,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Catch ex As Exception
             DB.RollbackTrans()
             MessageBox.Show(Me, ex.Message)
+        Finally
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                rs.Close()
+            End If
         End Try
     End Sub
 
