@@ -304,7 +304,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
     Private Function HasGrdInputData(ByVal dgv As DataGridView) As Boolean
         For Each dgvr As DataGridViewRow In dgv.Rows
-            If Not (chkGrEmptyLine(dgvr)) Then
+            If chkGrEmptyLine(dgvr) Then
                 Return True
             End If
         Next

@@ -23,9 +23,9 @@ Partial Friend Class frmIpt_MibaraiIkkatuComCopy
 
 #Region "OKボタン押下時処理"
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comOk.Click
-        ' The overwrite prompt appears only when HasInputGdvData is False. No is the default
+        ' The overwrite prompt appears only when HasInputGdvData is True. No is the default
         ' button, so Enter does not overwrite.
-        If HasInputGdvData = False Then
+        If HasInputGdvData = True Then
             Dim msg As String = "既に存在するデータがあります。上書きしますか？"
             If MessageBox.Show(Me,
                                msg,
