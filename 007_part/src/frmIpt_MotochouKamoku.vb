@@ -397,18 +397,18 @@ Partial Public Class frmIpt_MotochouKamoku
                         e.Value = Nothing
                         Exit Sub
                     Case enumPrintIcon.IconPrint
-                        ' A new copy of the bitmap is handed out on each formatting call, so the
-                        ' grid never shares the cached image.
-                        e.Value = New Bitmap(imgPRN)
+                        ' The cached image is handed out on each formatting call, so the grid
+                        ' shares it instead of receiving a new copy.
+                        e.Value = imgPRN
                         Exit Sub
                     Case enumPrintIcon.IconPrintNow
-                        e.Value = New Bitmap(imgPRN_Now)
+                        e.Value = imgPRN_Now
                         Exit Sub
                     Case enumPrintIcon.IconPrintMiss
-                        e.Value = New Bitmap(imgPRN_Miss)
+                        e.Value = imgPRN_Miss
                         Exit Sub
                     Case enumPrintIcon.IconPrintOk
-                        e.Value = New Bitmap(imgPRN_OK)
+                        e.Value = imgPRN_OK
                         Exit Sub
                 End Select
             Catch
@@ -423,6 +423,7 @@ Partial Public Class frmIpt_MotochouKamoku
 
         Dim dgv As DataGridView = CType(sender, DataGridView)
         Dim itmCol As DataGridViewRow = dgv.CurrentRow
+        If itmCol Is Nothing Then Exit Sub
 
         gridKamoku.SuspendLayout()
 
