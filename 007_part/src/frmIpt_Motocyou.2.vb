@@ -224,7 +224,7 @@ Partial Friend Class frmIpt_Motocyou
         strSQL.AppendLine("  M_元帳.借方科目,")
         strSQL.AppendLine("  M_元帳.貸方科目,")
         strSQL.AppendLine("  SUM(M_元帳.借方金額) AS 借方金額,")
-        strSQL.AppendLine("  SUM(M_元帳.借方金額) AS 貸方金額")
+        strSQL.AppendLine("  SUM(M_元帳.貸方金額) AS 貸方金額")
         strSQL.AppendLine("FROM")
         strSQL.AppendLine("  M_元帳")
         strSQL.AppendLine("WHERE")
@@ -244,9 +244,9 @@ Partial Friend Class frmIpt_Motocyou
         'コマンドオブジェクトインスタンス化
         CMD_SOKANJO_MOTOCHO.ActiveConnection = DB
         CMD_SOKANJO_MOTOCHO.CommandText = strSQL.ToString()
-        CMD_SOKANJO_MOTOCHO.CreateParameter("@固定コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
-        CMD_SOKANJO_MOTOCHO.CreateParameter("@開始日付", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput)
-        CMD_SOKANJO_MOTOCHO.CreateParameter("@終了日付", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput)
+        CMD_SOKANJO_MOTOCHO.Parameters.Append(CMD_SOKANJO_MOTOCHO.CreateParameter("@固定コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput))
+        CMD_SOKANJO_MOTOCHO.Parameters.Append(CMD_SOKANJO_MOTOCHO.CreateParameter("@開始日付", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput))
+        CMD_SOKANJO_MOTOCHO.Parameters.Append(CMD_SOKANJO_MOTOCHO.CreateParameter("@終了日付", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput))
 
         '-----------------------------------------------------------
         '子科目を調べるコマンドです
@@ -267,7 +267,7 @@ Partial Friend Class frmIpt_Motocyou
         CMD_SOKANJO_CHILD_KAMOKU = New ADODB.Command
         CMD_SOKANJO_CHILD_KAMOKU.ActiveConnection = DB
         CMD_SOKANJO_CHILD_KAMOKU.CommandText = strSQL.ToString
-        CMD_SOKANJO_CHILD_KAMOKU.CreateParameter("@集計先コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput)
+        CMD_SOKANJO_CHILD_KAMOKU.Parameters.Append(CMD_SOKANJO_CHILD_KAMOKU.CreateParameter("@集計先コード", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput))
 
     End Sub
 
