@@ -329,9 +329,9 @@ SkipLoop:
                     .ID = RecordCount                           'ＩＤ
                     .TukiCode = 0                               '月コード 期首残高の場合０
                     If ReportYear = 0 Then
-                        .TukiTitle = "[" & VB6.Format(PrintTargetDate, "gggee年m月分") & "]"  '月タイトル(期首残高)
+                        .TukiTitle = "[" & VB6.Format(FromDate, "gggee年m月分") & "]"  '月タイトル(期首残高)
                     ElseIf ReportYear = 1 Then
-                        .TukiTitle = "[" & VB6.Format(PrintTargetDate, "yyyy年m月分") & "]"  '月タイトル(期首残高)
+                        .TukiTitle = "[" & VB6.Format(FromDate, "yyyy年m月分") & "]"  '月タイトル(期首残高)
                     End If
                     .TukiMojiRetu = FirstStr                    '月間タイトルと印字文字列
                     .DenpyoDate = Nothing                       '日付
@@ -401,9 +401,9 @@ SkipLoop:
 
         'パラメタを作成する(There are 3 parameters required by the sql command)
 
-        cmd.CreateParameter("@開始日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput)
-        cmd.CreateParameter("@終了日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput)
-        cmd.CreateParameter("@固定コード", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput)
+        cmd.Parameters.Append(cmd.CreateParameter("@開始日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput))
+        cmd.Parameters.Append(cmd.CreateParameter("@終了日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput))
+        cmd.Parameters.Append(cmd.CreateParameter("@固定コード", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput))
 
         '戻り値
         CreateSQL_Motocho_Check = cmd
@@ -488,9 +488,9 @@ SkipLoop:
         cmd.CommandText = sbSQL.ToString
 
         'パラメタを作成する(There are 3 parameters required by the sql command)
-        cmd.CreateParameter("@固定コード", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput)
-        cmd.CreateParameter("@開始日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput)
-        cmd.CreateParameter("@終了日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput)
+        cmd.Parameters.Append(cmd.CreateParameter("@開始日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput))
+        cmd.Parameters.Append(cmd.CreateParameter("@終了日付", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput))
+        cmd.Parameters.Append(cmd.CreateParameter("@固定コード", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput))
 
         '戻り値
         CreateSQLHojoMotocho = cmd
