@@ -270,6 +270,7 @@ Partial Friend Class frmIpt_Motocyou
                 End If
             Catch ex As Exception
                 System.Console.Write(ex.Message)
+                Exit Do
             End Try
         Loop
 
