@@ -354,6 +354,7 @@ Partial Friend Class frmIpt_Motocyou
                                 End If
 
                                 KamokuCode = D_Kong.TukiTitle
+                                Zandaka = D_Kong.SengetuZandaka
                                 ' Index 2 is recomputed before every subtotal, so it is not reset
                                 ' here.
                                 gokeiKingaku(0) = 0 : gokeiKingaku(1) = 0
@@ -537,8 +538,11 @@ Partial Friend Class frmIpt_Motocyou
             Return False
         Catch ex As Exception
             Console.Write(ex.Message)
-            _viewerControl.Dispose()
+            If _viewerControl IsNot Nothing Then
+                _viewerControl.Dispose()
+            End If
             _viewerControl = Nothing
+            Return True
         End Try
     End Function
 
