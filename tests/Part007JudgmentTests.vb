@@ -139,4 +139,13 @@ Public Class Part007JudgmentTests
         Assert.Equal("1|610100|50000", Rows("SELECT 伝票番号, 借方科目, 借方金額 FROM M_元帳"))
     End Sub
 
+    <Fact>
+    Public Sub PostingReserveLinesWithOneSideOnlyIsNotRolledBack()
+        ' 880000 only debited, 850000 only credited: the other side of each new total reads Null.
+        NewData({880000, 10111, 10000}, {10111, 850000, 5000})
+        Assert.Empty(Answered(Sub() ApproveAndPost(1, 2)))
+        Assert.Equal("850000|0|5000;880000|10000|0", Rows("SELECT 固定コード, 借方計, 貸方計 FROM T_集計 WHERE 固定コード IN (850000, 880000) ORDER BY 固定コード"))
+        Assert.Equal("0", Rows("SELECT COUNT(*) - COUNT(DISTINCT ID) FROM T_集計"))
+    End Sub
+
 End Class

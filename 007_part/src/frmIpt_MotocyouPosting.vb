@@ -454,6 +454,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
 
                                 If True = rsTotal.EOF Then
+                                    MaxID = MaxID + 1
                                     rsTotal.AddNew()
                                     rsTotal.Fields("ID").Value = MaxID
                                     rsTotal.Fields("固定コード").Value = rs.Fields("借方固定コード").Value
@@ -561,46 +562,29 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Try
                     If rs.EOF = False Then
                         Do While rs.EOF = False
-                            mstSQL = "固定コード = " & rs.Fields("貸方固定コード").Value.ToString
-                            rsTotal = ADOFindFirst(rsTotal, mstSQL)
-                            If True = rsTotal.EOF Then
-                                rsTotal.AddNew()
-                                rsTotal.Fields("ID").Value = MaxID
-                                rsTotal.Fields("固定コード").Value = rs.Fields("貸方固定コード").Value
-                                rsTotal.Fields("科目コード").Value = rs.Fields("貸方科目コード").Value
-                                rsTotal.Fields("事業区分").Value = BusinessType
-                            End If
-                            rsTotal.Fields("貸方計").Value = NullYen(rsTotal.Fields("貸方計").Value) + rs.Fields("貸方金額の合計").Value
-                            Call SetTaxField(2, rsTotal, rs) '税区分の更新
-                            rsTotal.Update()
-
-                            '合計科目の場合
-                            Recnt = 0
-                            TotalCode = TotalKamoku.GetTotalCode(rs.Fields("貸方固定コード").Value, Recnt)
-                            Do Until TotalCode = 0
-                                MaxID = MaxID + 1
-                                mstSQL = "固定コード = " & TotalCode.ToString
+                            If IsNumeric(rs.Fields("貸方固定コード").Value) = True Then
+                                mstSQL = "固定コード = " & rs.Fields("貸方固定コード").Value.ToString
                                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                                 If True = rsTotal.EOF Then
+                                    MaxID = MaxID + 1
                                     rsTotal.AddNew()
                                     rsTotal.Fields("ID").Value = MaxID
-                                    rsTotal.Fields("固定コード").Value = TotalCode
-                                    rsTotal.Fields("科目コード").Value = KariKamoku
+                                    rsTotal.Fields("固定コード").Value = rs.Fields("貸方固定コード").Value
+                                    rsTotal.Fields("科目コード").Value = rs.Fields("貸方科目コード").Value
                                     rsTotal.Fields("事業区分").Value = BusinessType
                                 End If
                                 rsTotal.Fields("貸方計").Value = NullYen(rsTotal.Fields("貸方計").Value) + rs.Fields("貸方金額の合計").Value
                                 Call SetTaxField(2, rsTotal, rs) '税区分の更新
                                 rsTotal.Update()
-                                TotalCode = TotalKamoku.GetTotalCode(TotalCode, Recnt)
-                            Loop
 
-                            If TempFlag = True Then
-                                TotalCode = TempTotalCode
+                                '合計科目の場合
+                                Recnt = 0
+                                TotalCode = TotalKamoku.GetTotalCode(rs.Fields("貸方固定コード").Value, Recnt)
                                 Do Until TotalCode = 0
+                                    MaxID = MaxID + 1
                                     mstSQL = "固定コード = " & TotalCode.ToString
                                     rsTotal = ADOFindFirst(rsTotal, mstSQL)
                                     If True = rsTotal.EOF Then
-                                        MaxID = MaxID + 1
                                         rsTotal.AddNew()
                                         rsTotal.Fields("ID").Value = MaxID
                                         rsTotal.Fields("固定コード").Value = TotalCode
@@ -610,11 +594,31 @@ Partial Friend Class frmIpt_MotocyouPosting
                                     rsTotal.Fields("貸方計").Value = NullYen(rsTotal.Fields("貸方計").Value) + rs.Fields("貸方金額の合計").Value
                                     Call SetTaxField(2, rsTotal, rs) '税区分の更新
                                     rsTotal.Update()
-                                    Recnt = 0
                                     TotalCode = TotalKamoku.GetTotalCode(TotalCode, Recnt)
                                 Loop
-                                TempTotalCode = 0
-                                TempFlag = False
+
+                                If TempFlag = True Then
+                                    TotalCode = TempTotalCode
+                                    Do Until TotalCode = 0
+                                        mstSQL = "固定コード = " & TotalCode.ToString
+                                        rsTotal = ADOFindFirst(rsTotal, mstSQL)
+                                        If True = rsTotal.EOF Then
+                                            MaxID = MaxID + 1
+                                            rsTotal.AddNew()
+                                            rsTotal.Fields("ID").Value = MaxID
+                                            rsTotal.Fields("固定コード").Value = TotalCode
+                                            rsTotal.Fields("科目コード").Value = KariKamoku
+                                            rsTotal.Fields("事業区分").Value = BusinessType
+                                        End If
+                                        rsTotal.Fields("貸方計").Value = NullYen(rsTotal.Fields("貸方計").Value) + rs.Fields("貸方金額の合計").Value
+                                        Call SetTaxField(2, rsTotal, rs) '税区分の更新
+                                        rsTotal.Update()
+                                        Recnt = 0
+                                        TotalCode = TotalKamoku.GetTotalCode(TotalCode, Recnt)
+                                    Loop
+                                    TempTotalCode = 0
+                                    TempFlag = False
+                                End If
                             End If
                             rs.MoveNext()
                         Loop
@@ -1052,8 +1056,8 @@ Partial Friend Class frmIpt_MotocyouPosting
                 mstSQL = "固定コード = " & 850000
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
-                    Kari85 = CDec(rsTotal.Fields("借方計").Value)
-                    Kasi85 = CDec(rsTotal.Fields("貸方計").Value)
+                    Kari85 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
+                    Kasi85 = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                     Tax85.Tax99 = If(IsDBNull(rsTotal.Fields("内部取引_99").Value), 0, rsTotal.Fields("内部取引_99").Value)
                     Tax85.Tax98 = If(IsDBNull(rsTotal.Fields("内部取引_98").Value), 0, rsTotal.Fields("内部取引_98").Value)
                     Tax85.Tax97 = If(IsDBNull(rsTotal.Fields("内部取引_97").Value), 0, rsTotal.Fields("内部取引_97").Value)
@@ -1069,8 +1073,8 @@ Partial Friend Class frmIpt_MotocyouPosting
                 mstSQL = "固定コード = " & 860000
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
-                    Kari86 = CDec(rsTotal.Fields("借方計").Value)
-                    Kasi86 = CDec(rsTotal.Fields("貸方計").Value)
+                    Kari86 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
+                    Kasi86 = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                     Tax86.Tax99 = If(IsDBNull(rsTotal.Fields("内部取引_99").Value), 0, rsTotal.Fields("内部取引_99").Value)
                     Tax86.Tax98 = If(IsDBNull(rsTotal.Fields("内部取引_98").Value), 0, rsTotal.Fields("内部取引_98").Value)
                     Tax86.Tax97 = If(IsDBNull(rsTotal.Fields("内部取引_97").Value), 0, rsTotal.Fields("内部取引_97").Value)
@@ -1086,8 +1090,8 @@ Partial Friend Class frmIpt_MotocyouPosting
                 mstSQL = "固定コード = " & 870000
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
-                    Kari87 = CDec(rsTotal.Fields("借方計").Value)
-                    Kasi87 = CDec(rsTotal.Fields("貸方計").Value)
+                    Kari87 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
+                    Kasi87 = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                     Tax85.Tax99 = If(IsDBNull(rsTotal.Fields("内部取引_99").Value), 0, rsTotal.Fields("内部取引_99").Value)
                     Tax85.Tax98 = If(IsDBNull(rsTotal.Fields("内部取引_98").Value), 0, rsTotal.Fields("内部取引_98").Value)
                     Tax85.Tax97 = If(IsDBNull(rsTotal.Fields("内部取引_97").Value), 0, rsTotal.Fields("内部取引_97").Value)
@@ -1103,8 +1107,8 @@ Partial Friend Class frmIpt_MotocyouPosting
                 mstSQL = "固定コード = " & 880000
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
-                    Kari88 = CDec(rsTotal.Fields("借方計").Value)
-                    Kasi88 = CDec(rsTotal.Fields("貸方計").Value)
+                    Kari88 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
+                    Kasi88 = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                     Tax88.Tax99 = If(IsDBNull(rsTotal.Fields("内部取引_99").Value), 0, rsTotal.Fields("内部取引_99").Value)
                     Tax88.Tax98 = If(IsDBNull(rsTotal.Fields("内部取引_98").Value), 0, rsTotal.Fields("内部取引_98").Value)
                     Tax88.Tax97 = If(IsDBNull(rsTotal.Fields("内部取引_97").Value), 0, rsTotal.Fields("内部取引_97").Value)
@@ -1398,6 +1402,10 @@ Partial Friend Class frmIpt_MotocyouPosting
                 ' recordset was returned last, after either commit or rollback.
                 rsTotal.Close()
             End Try
+        Catch ex As Exception
+            DB.RollbackTrans()
+            MessageBox.Show(Me, ex.Message, "元帳転記", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MoveMotocyou = 1
         Finally
             System.Windows.Forms.Cursor.Current = MousePoint_0
             ProgressBar1.Value = 0
