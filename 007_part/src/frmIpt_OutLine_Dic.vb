@@ -32,9 +32,13 @@ Partial Friend Class frmIpt_OutLine_Dic
         End If
 
         ViewFlexGrid(strSQL)
-        ' Checking "全て" reruns KanaSearch(10), which adds the business-type filter, but only if
-        ' that button was not already checked.
-        _optKana_10.Checked = True
+        ' Checking "全て" reruns KanaSearch(10), which adds the business-type filter. If that
+        ' button is already checked, KanaSearch(10) is called directly.
+        If _optKana_10.Checked Then
+            Call KanaSearch(10)
+        Else
+            _optKana_10.Checked = True
+        End If
     End Sub
 
     Private Sub comClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comClose.Click
