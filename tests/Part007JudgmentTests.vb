@@ -148,4 +148,19 @@ Public Class Part007JudgmentTests
         Assert.Equal("0", Rows("SELECT COUNT(*) - COUNT(DISTINCT ID) FROM T_集計"))
     End Sub
 
+    <Fact>
+    Public Sub EditingAPhraseToTheNumberOfAnotherKeepsTheOther()
+        NewData()
+        社福財務.DB.Execute("INSERT INTO M_摘要 (コード, 摘要, カナ分類) VALUES (1, '家賃', 'ﾔ'), (2, '電話代', 'ﾃ')")
+        Dim f As New 社福財務.frmIpt_OutLine_Ent
+        f.Show()
+        Application.DoEvents()
+        Invoke(f, "grdTekiyou_DoubleClick", Nothing, EventArgs.Empty)
+        f.Controls.Find("txtNo", True)(0).Text = "2"
+        Dim texts As List(Of String) = Answered(Sub() Invoke(f, "comInsert_Click", Nothing, EventArgs.Empty))
+        f.Close()
+        Assert.Equal({"No.が重複しています。"}, texts)
+        Assert.Equal("1|家賃;2|電話代", Rows("SELECT コード, 摘要 FROM M_摘要 ORDER BY コード"))
+    End Sub
+
 End Class

@@ -138,9 +138,9 @@ Partial Friend Class frmIpt_OutLine_Ent
             Exit Sub
         End If
 
-        ' The duplicate check runs only for new phrases. An edit writes back to the row with the
-        ' same コード.
-        If EditMode <> True Then
+        ' The duplicate check runs for new phrases and for edits that change the コード. An edit
+        ' that keeps its コード writes back to the same row.
+        If EditMode <> True OrElse Val(txtNo.Text) <> Val(grdTekiyou.Item(0, grdTekiyou.CurrentRow.Index).Value) Then
             Dim SQL As New StringBuilder(128)
             SQL.AppendLine("SELECT")
             SQL.AppendLine("  *")
@@ -380,7 +380,7 @@ Partial Friend Class frmIpt_OutLine_Ent
                 If comCancel.Enabled = True Then comCancel_Click(comCancel, New System.EventArgs()) 'キャンセル
 
             Case Keys.Delete
-                If comDelete.Enabled = True Then comDelete_Click(comDelete, New System.EventArgs()) '削除
+                If comDelete.Enabled = True AndAlso Not TypeOf Me.ActiveControl Is System.Windows.Forms.TextBox Then comDelete_Click(comDelete, New System.EventArgs()) '削除
 
             Case Keys.F10
                 If comAddNew.Enabled = True Then comAddNew_Click(comAddNew, New System.EventArgs()) '新規追加
@@ -765,6 +765,10 @@ Partial Friend Class frmIpt_OutLine_Ent
                     ' Accounts that have sub-accounts (親レコード) cannot be linked.
                     If RS.Fields("親レコード").Value = True Then
                         MsgBox("補助科目を持つ科目は選択できません。", MsgBoxStyle.Critical)
+                        With txtKamokuCode
+                            .Text = ""
+                            .Focus()
+                        End With
                         Exit Sub
                     End If
                     lblKoteiCode.Text = RS.Fields("固定コード").Value
@@ -854,7 +858,7 @@ Partial Friend Class frmIpt_OutLine_Ent
 
     ''' <summary>
     ''' SelectionChanged has already filled the fields. EditMode True makes comInsert skip the
-    ''' duplicate check.
+    ''' duplicate check while the コード stays that of the row.
     ''' </summary>
     Private Sub grdTekiyou_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdTekiyou.DoubleClick
 
