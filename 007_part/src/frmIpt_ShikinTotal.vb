@@ -139,6 +139,9 @@ Partial Friend Class frmIpt_ShikinTotal
         '１ページ目
         If NextPage(r_cnt) <> VBReport7.ErrorNo.NoError Then
             MessageBox.Show(Me, XlsReport.ErrorMessage, My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            lblNowCalcu.Visible = False
+            ProgressBar1.Visible = False
+            System.Windows.Forms.Cursor.Current = Cursors.Default
             Exit Sub
         End If
         Dim index_r As Integer = 0
@@ -156,6 +159,9 @@ Partial Friend Class frmIpt_ShikinTotal
 
                     If NextPage(r_cnt) <> VBReport7.ErrorNo.NoError Then
                         MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        lblNowCalcu.Visible = False
+                        ProgressBar1.Visible = False
+                        System.Windows.Forms.Cursor.Current = Cursors.Default
                         Exit Sub
                     End If
 
@@ -213,7 +219,7 @@ Partial Friend Class frmIpt_ShikinTotal
 
     Private Sub comStop_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comStop.Click
         Dim answer As Object
-        answer = MsgBox("元帳転記は終了していません。元帳転記を中止しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "資金日計表印刷")
+        answer = MsgBox("元帳転記は終了していません。元帳転記を中止しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "資金日計表印刷")
 
         If answer = MsgBoxResult.Yes Then
             ' Set only on Yes; records that ledger posting was cancelled.
@@ -428,6 +434,8 @@ Partial Friend Class frmIpt_ShikinTotal
             Finally
                 R_D.Close()
                 R_T.Close()
+                R_S.Close()
+                R_K.Close()
             End Try
 
         Catch exp As Exception
@@ -564,6 +572,8 @@ Partial Friend Class frmIpt_ShikinTotal
                 If R_Q.EOF = False Then
                     ' 式現在残高 becomes the 前日残 column; NULL counts as 0.
                     Zandaka_Y = IIf(IsDBNull(R_Q.Fields("式現在残高").Value), 0, R_Q.Fields("式現在残高").Value)
+                Else
+                    Zandaka_Y = 0
                 End If
 
             Finally
