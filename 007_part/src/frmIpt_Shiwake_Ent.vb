@@ -149,7 +149,7 @@ Partial Friend Class frmIpt_Shiwake_Ent
 
         End If
 
-        ' Amounts are set to DBNull only on detail rows whose Index equals NewCode.
+        ' Amounts are set to DBNull only on detail rows whose Index equals the code in lblCode.
         If _optPriceEnt_1.Checked Then
             '金額は省略する
             SQL = New StringBuilder
@@ -158,7 +158,7 @@ Partial Friend Class frmIpt_Shiwake_Ent
             SQL.AppendLine("FROM")
             SQL.AppendLine("  M_仕訳事例Sub")
             SQL.AppendLine("WHERE")
-            SQL.AppendLine("  Index = " & NewCode)
+            SQL.AppendLine("  Index = " & CShort(lblCode.Text))
 
             Rs = New Recordset
             Rs.Open(SQL.ToString,
@@ -185,7 +185,7 @@ Partial Friend Class frmIpt_Shiwake_Ent
     Private Sub comCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comCancel.Click
 
         ' Both deletes run in one transaction, so the template row and its detail rows go together
-        ' or not at all. On failure the form stays open and the exception is not reported.
+        ' or not at all. On failure the form stays open and the exception is reported.
         DB.BeginTrans()
 
         Try
@@ -211,6 +211,7 @@ Partial Friend Class frmIpt_Shiwake_Ent
             Me.Close()
         Catch ex As Exception
             DB.RollbackTrans()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         End Try
     End Sub
 
@@ -387,6 +388,7 @@ Partial Friend Class frmIpt_Shiwake_Ent
 
     Private Sub grdShiwake_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles grdShiwake.DoubleClick
         With Me.grdShiwake
+            If .CurrentRow Is Nothing Then Exit Sub
             ' Picking a row makes lblCode differ from NewCode, which turns the next register into
             ' an overwrite of that template. The draft itself is also listed, and picking it
             ' returns to a plain register.
