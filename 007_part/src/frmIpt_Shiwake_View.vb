@@ -35,7 +35,7 @@ Friend Class frmIpt_Shiwake_View
         Dim strKey() As String = New String() {Nothing, _
                        "ｱ-ｵ", "ｶ-ｺﾞ", _
                        "ｻ-ｿﾞ", _
-                       "タ-トﾞ", _
+                       "ﾀ-ﾄﾞ", _
                        "ﾅ-ﾉ", _
                        "ﾊ-ﾎﾞ", _
                        "ﾏ-ﾓ", _
@@ -204,7 +204,7 @@ Friend Class frmIpt_Shiwake_View
         If intMsg = MsgBoxResult.No Then Exit Sub
 
         ' The template and its lines are deleted in one transaction, so neither is left without
-        ' the other. On any error the transaction is rolled back, nothing is shown, and the grid
+        ' the other. On any error the transaction is rolled back, the error is shown, and the grid
         ' is not reloaded.
         DB.BeginTrans()
         Try
@@ -235,6 +235,7 @@ Friend Class frmIpt_Shiwake_View
 
         Catch ex As Exception
             DB.RollbackTrans()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         End Try
 
     End Sub
@@ -257,7 +258,7 @@ Friend Class frmIpt_Shiwake_View
         If Not IsNumeric(grdShiwake(0, grdShiwake.CurrentRow.Index).Value) Then Exit Sub
 
         '仕訳事例Key を退避
-        Dim intKey As Short
+        Dim intKey As Integer
         intKey = grdShiwake(0, grdShiwake.CurrentRow.Index).Value
 
         Dim Sql As System.Text.StringBuilder
@@ -357,7 +358,7 @@ Friend Class frmIpt_Shiwake_View
                         Sql.AppendLine("  M_科目.事業区分,")
                         Sql.AppendLine("  M_自動仕訳.OUT固定コード_R")
                         Sql.AppendLine("FROM")
-                        Sql.AppendLine("  (M_自動仕訳 INNER JOIN M_科目 ON M_自動仕訳.OUT固定コード_L = M_科目.固定コード)")
+                        Sql.AppendLine("  (M_自動仕訳 INNER JOIN M_科目 ON M_自動仕訳.OUT固定コード_R = M_科目.固定コード)")
                         Sql.AppendLine("WHERE")
                         Sql.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString)
                         Sql.AppendLine("  AND M_自動仕訳.OUT固定コード_R = " & PubStrData(intSt, 7))
