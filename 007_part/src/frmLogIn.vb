@@ -33,7 +33,7 @@ Friend Class frmLogIn
 
         ListView1.Focus()
         KaikeiCount = ListView1.Items.Count
-        KaikeiNo = ListView1.FocusedItem.Index
+        KaikeiNo = CInt(Mid(ListView1.FocusedItem.Name, 6))
         mdbName = Ar_mdbName(KaikeiNo)
 
         MDIForm1.frmConnectMsg = New frmMsg
@@ -86,7 +86,7 @@ Friend Class frmLogIn
 
                 If StrComp(txtPassword.Text, tempPassword) = 0 Then
                     catPasVB6 = GetiniFile("User" & CStr(i), "UserType", Data_Folder & "\Zaimu.INI", aaa)
-                    UserType = 0
+                    UserType = CInt(Val(aaa))
 
                     Me.Close()
                     Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -187,7 +187,7 @@ Friend Class frmLogIn
                     GetData_Mode = 0
                     frmGetData.ShowDialog()
                 Else
-                    NyuukinPath = Path.GetDirectoryName(Ar_mdbName(ListView1.SelectedItems(0).Index))
+                    NyuukinPath = Path.GetDirectoryName(Ar_mdbName(CInt(Mid(ListView1.SelectedItems(0).Name, 6))))
 
                     If File.Exists(NyuukinPath & "\銀行マスタ.mdb") = False Then
                         If GetDataCancel Then Exit Sub
