@@ -512,6 +512,14 @@ Friend Class frmMon
 
                         DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdbName)
 
+                        If DimCounter = 0 Then
+                            OperateYear = yyyy
+                            OperateMonth = mm
+                            My.Forms.MDIForm1.lblOperateMonth.Text = " 処理月：" & OperateYear & "年 " & OperateMonth & "月分"
+                            My.Forms.MDIForm1.lblOperateMonth.Invalidate()
+                        End If
+                        Exit Sub
+
                     End Try
 
                     ' The next-year database is built in this order: copy and compact into
