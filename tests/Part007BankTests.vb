@@ -108,6 +108,18 @@ Public Class Part007BankTests
     End Sub
 
     <Fact>
+    Public Sub PaymentStatementTotalsTheTransferPayables()
+        OpenData()
+        ' 月次支払明細表: 振込未払合計 = 振込登録商店 (55,000 + 110,000) + その他の未払 (none).
+        Dim f As New 社福財務.frmMon_Bank_0
+        f.Show()
+        Dim total As DataGridViewRow = f.gridMeisai.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "＜＜振込未払合計＞＞")
+        Dim amount As String = CStr(total.Cells(2).Value)
+        f.Close()
+        Assert.Equal("165,000", amount)
+    End Sub
+
+    <Fact>
     Public Sub MonthCloseKeepsBalancesAndOpensNextMonth()
         OpenData()
         CloseMonth()

@@ -401,7 +401,7 @@ Partial Friend Class frmMon_Bank_0
     Finally
 
       gridMeisai.ResumeLayout()
-      SetRedraw(gridMeisai.Handle, 0)
+      SetRedraw(gridMeisai.Handle, True)
       gridMeisai.Refresh()
 
     End Try
@@ -595,6 +595,7 @@ Partial Friend Class frmMon_Bank_0
       gridMeisai.Rows(Row).Cells(enumGrid.KINGAKU).Value = TotalPrice_2.ToString("#,##0")
 
       Row = gridMeisai.Rows.Add()
+      TotalPrice_A = TotalPrice_1 + TotalPrice_2
       gridMeisai.Rows(Row).Cells(enumGrid.KAMOKU_NAME).Value = "＜＜振込未払合計＞＞"
       gridMeisai.Rows(Row).Cells(enumGrid.TYPE).Value = enumType.TYPE_GOUKEI
       gridMeisai.Rows(Row).Cells(enumGrid.KINGAKU).Value = TotalPrice_A.ToString("#,##0")
