@@ -108,6 +108,19 @@ Public Class Part007BankTests
     End Sub
 
     <Fact>
+    Public Sub WithTheFeeTakenOffEachPayeeIsSentItsOwnAmountLessItsFee()
+        OpenData()
+        社福財務.BankCommitType = 1
+        ' 銀行振込's hidden 振込金額 (column 11) is the amount that 銀行振込確認 writes into each payee's record.
+        Dim f As 社福財務.frmMon_Bank_1 = 社福財務.My.MyProject.Forms.frmMon_Bank_1
+        f.Show()
+        Dim sent As String = String.Join(" ", f.grdFurikomiList.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(11).Value)))
+        f.Close()
+        社福財務.BankCommitType = 0
+        Assert.Equal("54340 109846", sent)
+    End Sub
+
+    <Fact>
     Public Sub PaymentStatementTotalsTheTransferPayables()
         OpenData()
         ' 月次支払明細表: 振込未払合計 = 振込登録商店 (55,000 + 110,000) + その他の未払 (none).

@@ -46,6 +46,9 @@ Friend Class frmMon_Bank_1
 		TargetCode = 90200
 
 		'コネクションをオープン
+		If DB_Bank IsNot Nothing AndAlso DB_Bank.State <> ObjectStateEnum.adStateClosed Then
+			DB_Bank.Close()
+		End If
 		DB_Bank = New ADODB.Connection
 		DBOpen(DB_Bank, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & BankMasterPath & "\銀行マスタ.mdb")
 
@@ -430,23 +433,23 @@ Friend Class frmMon_Bank_1
 													TesuuRyou = Price30000less
 
 													If Price2 + TesuuRyou < 30000 Then
-														Price2 = Price2 + Price30000up
+														Price2 = Price2 + TesuuRyou
 													End If
 												End If
 
 											End If
 										End If
 
+									Else
+										Price2 = FurikomiKingaku
+										TesuuRyou = 0
 									End If
 								Else
-									Price2 = Price1
+									Price2 = FurikomiKingaku
 									TesuuRyou = 0
 								End If
 								MyRow.Cells(enumGrid.Tesuuryou).Value = TesuuRyou
-								' This column holds a running total, not the row's own amount: the
-								' row's Price2 plus Price2 of every row above it. For example,
-								' rows netting 9,000 and 20,000 get 9,000 and 29,000.
-								MyRow.Cells(enumGrid.FurikomiKingaku).Value = Price2 + FurikomiTotal
+								MyRow.Cells(enumGrid.FurikomiKingaku).Value = Price2
 
 
 								' FurikomiTotal sums amounts after fees, while TotalPrice sums the
@@ -461,6 +464,7 @@ Friend Class frmMon_Bank_1
 
 							Catch ex As Exception
 								Console.Write(ex.Message)
+								RS.MoveNext()
 							End Try
 
 						Loop
@@ -495,6 +499,12 @@ Friend Class frmMon_Bank_1
 
 			Finally
 
+				If RS_FURIKOMI_2 IsNot Nothing AndAlso RS_FURIKOMI_2.State <> ObjectStateEnum.adStateClosed Then
+					RS_FURIKOMI_2.Close()
+				End If
+				If RS_FURIKOMI_1 IsNot Nothing AndAlso RS_FURIKOMI_1.State <> ObjectStateEnum.adStateClosed Then
+					RS_FURIKOMI_1.Close()
+				End If
 				Cursor.Current = Cursors.Default
 				grdFurikomiList.ResumeLayout()
 				SetRedraw(grdFurikomiList.Handle, True)
@@ -799,9 +809,9 @@ Friend Class frmMon_Bank_1
 				If RS.EOF = Not True Then
 					Do Until RS.EOF
 						With Me.cmbKeiriType
-							' A category is listed if its name is non-empty or non-null. Code is
+							' A category is listed if its name is neither null nor empty. Code is
 							' stored as the item data that ViewFurikomiList reads back.
-							If RS.Fields("区分名").Value <> "" Or IsDBNull(RS.Fields("区分名").Value) = False Then
+							If IsDBNull(RS.Fields("区分名").Value) = False AndAlso RS.Fields("区分名").Value <> "" Then
 								.Items.Add(New VB6.ListBoxItem(RS.Fields("区分名").Value, CInt(RS.Fields("Code").Value)))
 							End If
 						End With
