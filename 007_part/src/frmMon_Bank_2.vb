@@ -224,7 +224,11 @@ Friend Class frmMon_Bank_2
                             ' also stored as 詳細コード.
                             rsDenpyou.AddNew()
 
-                            rsDenpyou.Fields("Code").Value = GetMaxID("M_仕訳伝票", "Code")
+                            If NextFlg = False Then
+                                rsDenpyou.Fields("Code").Value = GetMaxID("M_仕訳伝票", "Code")
+                            Else
+                                rsDenpyou.Fields("Code").Value = GetMaxID_K("M_仕訳伝票", "Code", Connect)
+                            End If
                             rsDenpyou.Fields("伝票No").Value = DenpyouNo
                             rsDenpyou.Fields("事業区分").Value = BusinessType
                             rsDenpyou.Fields("伝票日付").Value = Date_Renamed
