@@ -431,7 +431,7 @@ Friend Class frmMon_Bank_4
 			Finally
 				Me.Cursor = System.Windows.Forms.Cursors.Default
 				' Runs whenever a file name was chosen, even when the save failed.
-				SaveSetting(ExeName, "BANK_DATA", "SAVE_FOLDER", SaveFileDialog1.FileName)
+				SaveSetting(ExeName, "BANK_DATA", "SAVE_FOLDER", System.IO.Path.GetDirectoryName(SaveFileDialog1.FileName))
 			End Try
 
 		End If
@@ -494,6 +494,8 @@ Friend Class frmMon_Bank_4
         RS_G.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         RS_G.Open(sbSQL.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
+        Try
+
         ' Setting the Optimize property makes the client cursor build an index on these fields,
         ' which speeds the repeated Filter calls in Data_Set.
         RS_G.Fields("事業区分").Properties("Optimize").Value = True
@@ -517,8 +519,6 @@ Friend Class frmMon_Bank_4
 
         RS_Bank.Fields("銀行ID").Properties("Optimize").Value = True
 
-
-        Try
 
             If Not Header_Set() Then
                 lblMessage.Text = "異常終了しました！！！"
@@ -556,8 +556,8 @@ Friend Class frmMon_Bank_4
             Ret_Ground = False
         Finally
             RS_G.Close()
-            RS_Bank.Close()
-            DB_Bank.Close()
+            If RS_Bank IsNot Nothing AndAlso RS_Bank.State = ADODB.ObjectStateEnum.adStateOpen Then RS_Bank.Close()
+            If DB_Bank IsNot Nothing AndAlso DB_Bank.State = ADODB.ObjectStateEnum.adStateOpen Then DB_Bank.Close()
         End Try
 
         Return Ret_Ground
@@ -761,6 +761,7 @@ Friend Class frmMon_Bank_4
                     ReDim Preserve Data_Record(DataCount)
 
                 Catch ex As Exception
+                    Data_Set = False
                     Console.Write(ex.Message)
                 End Try
 
