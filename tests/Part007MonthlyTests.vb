@@ -193,4 +193,18 @@ Public Class Part007MonthlyTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub ReportCheckComparesTheBalanceSheetCarryForwardWithTheActivityStatement()
+        OpenMonth()
+        ' Opening balances: 純資産の部合計 11,000 (基本金 10,000 and a 次期繰越活動増減差額 of 1,000 that the P/L's 前期繰越 lacks).
+        社福財務.DB.Execute("UPDATE M_科目金額 SET 残高 = 1000 WHERE 固定コード = 990000")
+        社福財務.DB.Execute("UPDATE M_科目金額 SET 残高 = 11000 WHERE 固定コード = 990100")
+        Dim f As New 社福財務.frmMon_Check
+        f.Show()
+        Dim v As Func(Of String, String) = Function(n) f.Controls.Find(n, True)(0).Text
+        Assert.Equal({"45,000", "44,000"}, {v("labelCheck2_0"), v("labelCheck2_1")})
+        Assert.Contains("貸借対照表と事業活動収支計算書の", v("lblList"))
+        f.Close()
+    End Sub
+
 End Class

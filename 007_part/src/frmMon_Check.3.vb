@@ -203,7 +203,8 @@ Partial Friend Class frmMon_Check
                     labelPL_3.Text = PLkekka.ToString("#,##0")
                     labelCheck2_1.Text = PLkekka.ToString("#,##0")
                     labelBS_6.Text = PLkekka.ToString("#,##0")
-                    labelCheck2_0.Text = PLkekka.ToString("#,##0")
+                    .Filter = "固定コード = " & 990000
+                    If Not .EOF Then labelCheck2_0.Text = (CDec(.Fields("式当月残").Value)).ToString("#,##0")
 
                     ' This is the balance-sheet side of check 1: (code 10000 − HikiateCode_1 sum)
                     ' − (code 90000 − HikiateCode_2 sum). For example, (500,000 − 25,000) −
