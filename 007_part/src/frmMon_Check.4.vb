@@ -391,6 +391,7 @@ Partial Friend Class frmMon_Check
 				If Record_Gen.EOF <> True Then
 					Return Record_Gen
 				End If
+				Record_Gen.Close()
 
 				objSQL = New System.Text.StringBuilder
 				objSQL.AppendLine("SELECT")
