@@ -478,26 +478,7 @@ Partial Public Class frmMon_Exchange
         For i = 0 To KamokuList.Count - 1
             Try
                 o = KamokuList(i)
-                ' Items with a non-zero Votes value get a background colour on all five cells of
-                ' their line, with one colour for 99 and another for every other non-zero value.
-                If o.Votes <> 0 Then
-                    If o.Votes = 99 Then
-                        backColor = &H70000016
-                        XlsReport.Cell("**科目名", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**残高", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_99", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_98", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_97", 0, LineCount).Attr.BackColor = backColor
-                    Else
-                        backColor = &H70000029
-                        XlsReport.Cell("**科目名", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**残高", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_99", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_98", 0, LineCount).Attr.BackColor = backColor
-                        XlsReport.Cell("**内部取引_97", 0, LineCount).Attr.BackColor = backColor
-
-                    End If
-                End If
+                k = New stKingaku
                 If Not o.Kingaku Is Nothing Then
                     If o.Kingaku.Count > 0 Then
                         k = o.Kingaku(0)
@@ -515,6 +496,26 @@ Partial Public Class frmMon_Exchange
                 ' A line is printed when UserType is 9, when any of its six amounts is non-zero,
                 ' or when PrintFlag is set. Skipped items do not use up a line.
                 If UserType = 9 OrElse CheckKingakuAllZero(k) = False OrElse o.PrintFlag Then
+                    ' Items with a non-zero Votes value get a background colour on all five cells of
+                    ' their line, with one colour for 99 and another for every other non-zero value.
+                    If o.Votes <> 0 Then
+                        If o.Votes = 99 Then
+                            backColor = &H70000016
+                            XlsReport.Cell("**科目名", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**残高", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_99", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_98", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_97", 0, LineCount).Attr.BackColor = backColor
+                        Else
+                            backColor = &H70000029
+                            XlsReport.Cell("**科目名", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**残高", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_99", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_98", 0, LineCount).Attr.BackColor = backColor
+                            XlsReport.Cell("**内部取引_97", 0, LineCount).Attr.BackColor = backColor
+
+                        End If
+                    End If
                     ' Items with KoteiCode 0 or below print their name only, as headings.
                     ' Karikata_L and Kashikata_R are never printed on this sheet.
                     If o.KoteiCode > 0 Then
@@ -801,6 +802,7 @@ Partial Public Class frmMon_Exchange
                 ProgressBar1.Value = 0
 
                 capitalSyukei = New ClassKamokuBS(BusinessType, ClassKamoku.KamokuListMode.None)
+                rs_assets.Close()
                 rs_assets = GetujiQuery(yyyymm, ClassKamoku.KamokuType.KamokuBS)
                 For Each s In capitalSyukei.List
                     Try
@@ -856,16 +858,16 @@ Partial Public Class frmMon_Exchange
                                         k.Naibu_99 = (red_operating.Service.Naibu_99 - kuro_operating.Service.Naibu_99) + _
                                             (red_operating.ServiceGai.Naibu_99 - kuro_operating.ServiceGai.Naibu_99) + _
                                             (red_operating.Tokubetu.Naibu_99 - kuro_operating.Tokubetu.Naibu_99) + _
-                                            sagaku.Zenki.Naibu_99 - _
-                                            (draw.Naibu_99 + total.Naibu_99 + _
-                                            ttsk.Naibu_99 + ttsk_in.Naibu_99 - _
-                                            app.Naibu_99)
+                                            sagaku.Zenki.Naibu_99 + _
+                                            (draw.Naibu_99 - total.Naibu_99) + _
+                                            (ttsk.Naibu_99 - ttsk_in.Naibu_99) - _
+                                            app.Naibu_99
                                         k.Naibu_98 = (red_operating.Service.Naibu_98 - kuro_operating.Service.Naibu_98) + _
                                             (red_operating.ServiceGai.Naibu_98 - kuro_operating.ServiceGai.Naibu_98) + _
                                             (red_operating.Tokubetu.Naibu_98 - kuro_operating.Tokubetu.Naibu_98) + _
                                             sagaku.Zenki.Naibu_98 + _
                                             (draw.Naibu_98 - total.Naibu_98) + _
-                                            (ttsk.Naibu_98 - ttsk_in.Naibu_98) + _
+                                            (ttsk.Naibu_98 - ttsk_in.Naibu_98) - _
                                             app.Naibu_98
                                         k.Naibu_97 = (red_operating.Service.Naibu_97 - kuro_operating.Service.Naibu_97) + _
                                             (red_operating.ServiceGai.Naibu_97 - kuro_operating.ServiceGai.Naibu_97) + _
@@ -940,6 +942,8 @@ Partial Public Class frmMon_Exchange
                 ProgressBar1.Value = ProgressBar1.Maximum
             End If
         Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If rs_assets IsNot Nothing AndAlso rs_assets.State = ADODB.ObjectStateEnum.adStateOpen Then rs_assets.Close()
             System.Windows.Forms.Cursor.Current = MousePoint_0
         End Try
         lblNowCalcu.Visible = False
@@ -1148,6 +1152,7 @@ Partial Public Class frmMon_Exchange
                 Call XLSPrintSyukei(yyyymm, ClassKamoku.KamokuType.KamokuCF, syuushi.List)
             End If
         Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
             System.Windows.Forms.Cursor.Current = MousePoint_0
         End Try
         lblNowCalcu.Visible = False
@@ -1353,6 +1358,7 @@ Partial Public Class frmMon_Exchange
                 ProgressBar1.Value = ProgressBar1.Maximum
             End If
         Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
             System.Windows.Forms.Cursor.Current = MousePoint_0
         End Try
         lblNowCalcu.Visible = False
