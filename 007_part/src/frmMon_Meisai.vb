@@ -290,6 +290,7 @@ Partial Friend Class frmMon_Meisai
                 Call XlsPrint(lYearMonth, ClassKamoku.KamokuType.KamokuBS, Cls.List)
             End If
         Finally
+            If RS IsNot Nothing AndAlso RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
             Windows.Forms.Cursor.Current = MousePoint_0
         End Try
 
@@ -469,6 +470,7 @@ Partial Friend Class frmMon_Meisai
                 Call XlsPrint(lYearMonth, ClassKamoku.KamokuType.KamokuCF, Cls.List)
             End If
         Finally
+            If RS IsNot Nothing AndAlso RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
             Windows.Forms.Cursor.Current = MousePoint_0
         End Try
         Me.lblNowCalcu.Text = ""
@@ -693,7 +695,8 @@ Partial Friend Class frmMon_Meisai
                 Call XlsPrint(lYearMonth, ClassKamoku.KamokuType.KamokuPL, cls.List)
             End If
         Finally
-            Windows.Forms.Cursor.Current = MousePoint_1
+            If RS IsNot Nothing AndAlso RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
+            Windows.Forms.Cursor.Current = MousePoint_0
         End Try
         Me.lblNowCalcu.Text = ""
         Me.ProgressBar1.Visible = False
@@ -801,24 +804,8 @@ Partial Friend Class frmMon_Meisai
 
                     stKa = KamokuList.Item(I)
 
-                    'ADD 2005.07.26 貸借の場合 科目名の色づけをする
-                    If stKa.Votes <> 0 Then
-                        If stKa.Votes = 99 Then
-                            XlsReport.Cell("**科目名", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
-                            XlsReport.Cell("**前月残高", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
-                            XlsReport.Cell("**当月借方", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
-                            XlsReport.Cell("**当月貸方", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
-                            XlsReport.Cell("**残高", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
-                        Else
-                            XlsReport.Cell("**科目名", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
-                            XlsReport.Cell("**前月残高", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
-                            XlsReport.Cell("**当月借方", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
-                            XlsReport.Cell("**当月貸方", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
-                            XlsReport.Cell("**残高", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
-                        End If
-                    End If
-
                     ' Only the first amount entry is printed; an empty list prints zeros.
+                    Call InitializeKingaku(Kingaku)
                     If Not stKa.Kingaku Is Nothing Then
                         If stKa.Kingaku.Count > 0 Then
                             'ADD 2005.07.25 貸借の場合金額配列番号は常に０で良い
@@ -836,6 +823,22 @@ Partial Friend Class frmMon_Meisai
                     If ModuleZaimu.UserType = 9 _
                         Or CheckKingakuAllZero(Kingaku) _
                         Or stKa.PrintFlag = True Then
+                        'ADD 2005.07.26 貸借の場合 科目名の色づけをする
+                        If stKa.Votes <> 0 Then
+                            If stKa.Votes = 99 Then
+                                XlsReport.Cell("**科目名", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
+                                XlsReport.Cell("**前月残高", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
+                                XlsReport.Cell("**当月借方", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
+                                XlsReport.Cell("**当月貸方", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
+                                XlsReport.Cell("**残高", 0, iEndLine).Attr.BackColor = CType(1879048214, xlColor)
+                            Else
+                                XlsReport.Cell("**科目名", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
+                                XlsReport.Cell("**前月残高", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
+                                XlsReport.Cell("**当月借方", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
+                                XlsReport.Cell("**当月貸方", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
+                                XlsReport.Cell("**残高", 0, iEndLine).Attr.BackColor = CType(1879048233, xlColor)
+                            End If
+                        End If
                         ' Accounts with a code of zero or less print only their name.
                         If stKa.KoteiCode > 0 Then
                             XlsReport.Cell("**科目名", 0, iEndLine).Value = _
