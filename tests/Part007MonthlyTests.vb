@@ -207,4 +207,18 @@ Public Class Part007MonthlyTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub PayablesDetailOfAFullPagePrintsItsTotalOnTheNextPage()
+        OpenMonth()
+        ' 51 accounts under 未払金 (100 each) and その他の未払金 after them fill the page's 52 rows.
+        For i As Integer = 1 To 51
+            社福財務.DB.Execute("INSERT INTO M_科目 (ID, 固定コード, 科目コード, 表示コード, 科目名, 印刷科目名, 種別, 事業区分, 処理区分, 集計先コード, 使用) VALUES (" &
+                               (900 + i) & ", " & (90200 + i) & ", " & (2200 + i) & ", " & (90200 + i) & ", '未払" & i & "', '未払" & i & "', 1, 1, -1, 90200, -1)")
+            社福財務.DB.Execute("INSERT INTO M_科目金額 (ID, 固定コード, 事業区分, 残高) VALUES (" & (900 + i) & ", " & (90200 + i) & ", 1, 100)")
+        Next
+        Dim r As String = Click(New 社福財務.frmMon_MisyuMeisai, "comPrintMibarai")(0)
+        Assert.Equal("11,000", Cell(r, "**当月貸方", "その他の未払金"))
+        Assert.Equal("16,100", Cell(r.Substring(r.IndexOf("[明細表] 2 / 2")), "**残高", "合　　　　計"))
+    End Sub
+
 End Class

@@ -250,7 +250,7 @@ Partial Friend Class frmMon_MisyuMeisai
 						End If
 					End If
 				Else
-					If PageCount > 51 Then
+					If PageCount >= 51 Then
 						Page = Page + 1
 						PageCount = 0
 						XlsReport.Page.End()
@@ -348,7 +348,7 @@ Partial Friend Class frmMon_MisyuMeisai
         SQL.AppendLine("SELECT")
         SQL.AppendLine(" COUNT(*) AS RecordCount")
         SQL.AppendLine("FROM")
-        SQL.AppendLine("  RPT_月次貸借対照表")
+        SQL.AppendLine("  RPT_元帳")
 
         Dim Reader As New ADODB.Recordset
         Reader.Open(SQL.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
@@ -599,6 +599,7 @@ Partial Friend Class frmMon_MisyuMeisai
                     ' RS_Q stays open at class level because BildData(Integer, Integer) and
                     ' BildDataSonota filter it account by account. It is opened only on this
                     ' detail-statement path, so those two must not run before it.
+                    Call CloseRS_Q()
                     RS_Q = New ADODB.Recordset
                     RS_Q.Open(SQL.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                     ' With no rows the Exit Sub leaves without printing, and the Finally still
@@ -609,7 +610,8 @@ Partial Friend Class frmMon_MisyuMeisai
                         Exit Sub
                     End If
                 Catch ex As Exception
-                    Console.Write(ex.Message)
+                    MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 Finally
                     System.Windows.Forms.Cursor.Current = MousePoint_0
                 End Try
@@ -706,7 +708,7 @@ Partial Friend Class frmMon_MisyuMeisai
                             Call XLSPrintUtiwake(BottonIndex, Index)    '内訳表印刷
 
                         Catch ex As Exception
-                            Console.Write(ex.Message)
+                            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
 
 
@@ -1393,7 +1395,8 @@ Partial Friend Class frmMon_MisyuMeisai
 
     ''' <summary>
     ''' Appends the row of the account whose 固定コード is SyukeiCode. It does not clear RPT_月次貸借対照表, so
-    ''' it must run after BildData(Integer, Integer), and its IDs restart at 1. It reads RS_Q, which
+    ''' it must run after BildData(Integer, Integer), and its IDs continue after the highest ID already
+    ''' in the table. It reads RS_Q, which
     ''' must already be open.
     ''' </summary>
     Private Sub BildDataSonota(ByRef SyukeiCode As Integer)
@@ -1444,7 +1447,13 @@ Partial Friend Class frmMon_MisyuMeisai
             'プログレスバーの設定
             ProgressBar1.Maximum = RS.RecordCount + 1
 
-            RecCount = 1
+            Dim MaxRS As New ADODB.Recordset
+            MaxRS.Open("SELECT MAX(ID) AS MaxID FROM RPT_月次貸借対照表", DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            Try
+                RecCount = IIf(IsDBNull(MaxRS.Fields("MaxID").Value), 0, MaxRS.Fields("MaxID").Value) + 1
+            Finally
+                MaxRS.Close()
+            End Try
 
             While Not RS.EOF
                 Select Case RS.Fields("種別").Value
@@ -1639,6 +1648,11 @@ Partial Friend Class frmMon_MisyuMeisai
     End Sub
 
     Private Sub frmMon_MisyuMeisai_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Call CloseRS_Q()
+    End Sub
+
+    Private Sub CloseRS_Q()
+        If RS_Q IsNot Nothing AndAlso RS_Q.State <> ObjectStateEnum.adStateClosed Then RS_Q.Close()
     End Sub
 
     ''' <summary>
