@@ -277,6 +277,9 @@ Partial Friend Class frmMon_OutLine
 
             MessageBox.Show(Me, "摘要が見つかりませんでした。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            If Not oraDynaset Is Nothing AndAlso (oraDynaset.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                oraDynaset.Close()
+            End If
             'UPGRADE_WARNING: オブジェクト MousePointer の既定プロパティを設定できませんでした。"3F09455E-02E0-48C0-87F8-3A90E5AAF9FA のクリックをご覧ください。
             System.Windows.Forms.Cursor.Current = MousePoint_0
         End Try
