@@ -22,6 +22,7 @@ Partial Friend Class frmMon_Tax
         Dim LineCount As Integer
 
         Dim rtn As ErrorNo
+        Dim aborted As Boolean = False
         Dim wk As frmMon_Tax.stSyuunyuu
 
         Dim syouhizei1 As frmMon_Tax.stSyouhizei
@@ -51,8 +52,8 @@ Partial Friend Class frmMon_Tax
 
         'プログレスバー初期化
         Me.ProgressBar1.Maximum = PrintList.Count
-        ' The bar advances once per list item, including skipped and failed items, so Maximum
-        ' equals PrintList.Count.
+        ' The bar advances once per list item, including skipped items, so Maximum equals
+        ' PrintList.Count.
         Me.ProgressBar1.Value = 0
 
 
@@ -95,8 +96,7 @@ Partial Friend Class frmMon_Tax
                 For r = 0 To PrintList.Count - 1
                     Try
 
-                        ' A failed cast throws to the inner Catch, so the item is skipped and cnt
-                        ' is not advanced.
+                        ' A failed cast throws to the inner Catch, which stops the listing.
                         wk = CType(PrintList.Item(r), frmMon_Tax.stSyuunyuu)
                         ' When UserType is not 9, rows with PrintFlag False and TB 0 are dropped.
                         ' UserType 9 prints every row. The two branches are otherwise the same
@@ -225,11 +225,12 @@ Partial Friend Class frmMon_Tax
                                 ' ページを開始する
                                 rtn = UtiwakeNextPage_Keigen(yyyymm)
 
-                                ' Exit Sub here still runs the outer Finally, which writes the
-                                ' total row. Page.End, Report.End and the preview are skipped.
+                                ' Leaving the loop here skips the total row. The report is ended
+                                ' and the preview released after the loop.
                                 If rtn <> ErrorNo.NoError Then
                                     MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    Exit Sub
+                                    aborted = True
+                                    Exit For
                                 End If
                             End If
                             ' Leaves the inner Try so the second copy of the row code below is not
@@ -345,91 +346,102 @@ Partial Friend Class frmMon_Tax
                             ' ページを開始する
                             rtn = UtiwakeNextPage_Keigen(yyyymm)
 
-                            ' Exit Sub here still runs the outer Finally, which writes the total
-                            ' row. Page.End, Report.End and the preview are skipped.
+                            ' Leaving the loop here skips the total row. The report is ended and
+                            ' the preview released after the loop.
                             If rtn <> ErrorNo.NoError Then
                                 MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Exit Sub
+                                aborted = True
+                                Exit For
                             End If
                         End If
                     Catch ex As Exception
-                        ' The error is only written to the console. If a row fails after some
-                        ' cells were set but before the count-up, the next row reuses the same cnt
-                        ' and overwrites them.
+                        ' A failed row is reported and stops the listing, so no closing total is
+                        ' printed with partial amounts from that row.
                         Console.Write(ex.Message)
+                        MessageBox.Show(Me, ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        aborted = True
+                        Exit For
                     End Try
-                    ' This runs for skipped and failed items too, because Exit Try and the Catch
-                    ' both fall through to here.
+                    ' This runs for skipped items too, because Exit Try falls through to here.
                     Me.ProgressBar1.Value = Me.ProgressBar1.Value + 1
                 Next
             Finally
                 ' The total row goes at the current cnt, one row below the last printed row. If
                 ' the last data row filled a page, cnt is 0 on a freshly started page and the
-                ' total becomes its first row. This block also runs when the loop is left early.
-                XlsReport.Cell("**科目名", 0, cnt).Value = "　収　入　合　計"
-                XlsReport.Cell("**T／B", 0, cnt).Value = tb_
-                XlsReport.Cell("**内部取引等除去", 0, cnt).Value = sagaku_
-                XlsReport.Cell("**内部取引等除去後", 0, cnt).Value = zeikomi_
-                XlsReport.Cell("**課税", 0, cnt).Value = kazeikomi_
-                XlsReport.Cell("**第1種_8", 0, cnt).Value = syouhizei1.Zei_8
-                XlsReport.Cell("**第1種_10", 0, cnt).Value = syouhizei1.Zei_10
-                XlsReport.Cell("**第1種_K8", 0, cnt).Value = syouhizei1.Zei_K8
-                XlsReport.Cell("**第2種_8", 0, cnt).Value = syouhizei2.Zei_8
-                XlsReport.Cell("**第2種_10", 0, cnt).Value = syouhizei2.Zei_10
-                XlsReport.Cell("**第2種_K8", 0, cnt).Value = syouhizei2.Zei_K8
-                XlsReport.Cell("**第3種_8", 0, cnt).Value = syouhizei3.Zei_8
-                XlsReport.Cell("**第3種_10", 0, cnt).Value = syouhizei3.Zei_10
-                XlsReport.Cell("**第3種_K8", 0, cnt).Value = syouhizei3.Zei_K8
-                XlsReport.Cell("**第4種_8", 0, cnt).Value = syouhizei4.Zei_8
-                XlsReport.Cell("**第4種_10", 0, cnt).Value = syouhizei4.Zei_10
-                XlsReport.Cell("**第4種_K8", 0, cnt).Value = syouhizei4.Zei_K8
-                XlsReport.Cell("**第5種_8", 0, cnt).Value = syouhizei5.Zei_8
-                XlsReport.Cell("**第5種_10", 0, cnt).Value = syouhizei5.Zei_10
-                XlsReport.Cell("**第5種_K8", 0, cnt).Value = syouhizei5.Zei_K8
-                XlsReport.Cell("**第6種_8", 0, cnt).Value = syouhizei6.Zei_8
-                XlsReport.Cell("**第6種_10", 0, cnt).Value = syouhizei6.Zei_10
-                XlsReport.Cell("**第6種_K8", 0, cnt).Value = syouhizei6.Zei_K8
+                ' total becomes its first row. When the listing is stopped early, no total is written.
+                If Not aborted Then
+                    XlsReport.Cell("**科目名", 0, cnt).Value = "　収　入　合　計"
+                    XlsReport.Cell("**T／B", 0, cnt).Value = tb_
+                    XlsReport.Cell("**内部取引等除去", 0, cnt).Value = sagaku_
+                    XlsReport.Cell("**内部取引等除去後", 0, cnt).Value = zeikomi_
+                    XlsReport.Cell("**課税", 0, cnt).Value = kazeikomi_
+                    XlsReport.Cell("**第1種_8", 0, cnt).Value = syouhizei1.Zei_8
+                    XlsReport.Cell("**第1種_10", 0, cnt).Value = syouhizei1.Zei_10
+                    XlsReport.Cell("**第1種_K8", 0, cnt).Value = syouhizei1.Zei_K8
+                    XlsReport.Cell("**第2種_8", 0, cnt).Value = syouhizei2.Zei_8
+                    XlsReport.Cell("**第2種_10", 0, cnt).Value = syouhizei2.Zei_10
+                    XlsReport.Cell("**第2種_K8", 0, cnt).Value = syouhizei2.Zei_K8
+                    XlsReport.Cell("**第3種_8", 0, cnt).Value = syouhizei3.Zei_8
+                    XlsReport.Cell("**第3種_10", 0, cnt).Value = syouhizei3.Zei_10
+                    XlsReport.Cell("**第3種_K8", 0, cnt).Value = syouhizei3.Zei_K8
+                    XlsReport.Cell("**第4種_8", 0, cnt).Value = syouhizei4.Zei_8
+                    XlsReport.Cell("**第4種_10", 0, cnt).Value = syouhizei4.Zei_10
+                    XlsReport.Cell("**第4種_K8", 0, cnt).Value = syouhizei4.Zei_K8
+                    XlsReport.Cell("**第5種_8", 0, cnt).Value = syouhizei5.Zei_8
+                    XlsReport.Cell("**第5種_10", 0, cnt).Value = syouhizei5.Zei_10
+                    XlsReport.Cell("**第5種_K8", 0, cnt).Value = syouhizei5.Zei_K8
+                    XlsReport.Cell("**第6種_8", 0, cnt).Value = syouhizei6.Zei_8
+                    XlsReport.Cell("**第6種_10", 0, cnt).Value = syouhizei6.Zei_10
+                    XlsReport.Cell("**第6種_K8", 0, cnt).Value = syouhizei6.Zei_K8
 
-                Dim cl As xlColor
-                ' The total row uses a different shading from the subtotal rows.
-                cl = CType(&H70000016, xlColor)
-                XlsReport.Cell("**科目名", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**T／B", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**内部取引等除去", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**内部取引等除去後", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**課税", 0, cnt).Attr.BackColor = cl
-
-
-                XlsReport.Cell("**第1種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第1種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第1種_K8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第2種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第2種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第2種_K8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第3種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第3種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第3種_K8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第4種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第4種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第4種_K8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第5種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第5種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第5種_K8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第6種_8", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第6種_10", 0, cnt).Attr.BackColor = cl
-                XlsReport.Cell("**第6種_K8", 0, cnt).Attr.BackColor = cl
+                    Dim cl As xlColor
+                    ' The total row uses a different shading from the subtotal rows.
+                    cl = CType(&H70000016, xlColor)
+                    XlsReport.Cell("**科目名", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**T／B", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**内部取引等除去", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**内部取引等除去後", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**課税", 0, cnt).Attr.BackColor = cl
 
 
-                ' Same border rule as the data rows: a total that lands on cnt 49 gets no bottom
-                ' border.
-                If cnt < (LineCount - 1) Then
-                    buff = "A" & (cnt + 7).ToString & ":Y" & (cnt + 7).ToString
-                    XlsReport.Cell(buff).Attr.LineBottom(CType(&H7000000, BorderStyle), CType(&H70000000, xlColor))
+                    XlsReport.Cell("**第1種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第1種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第1種_K8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第2種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第2種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第2種_K8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第3種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第3種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第3種_K8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第4種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第4種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第4種_K8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第5種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第5種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第5種_K8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第6種_8", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第6種_10", 0, cnt).Attr.BackColor = cl
+                    XlsReport.Cell("**第6種_K8", 0, cnt).Attr.BackColor = cl
+
+
+                    ' Same border rule as the data rows: a total that lands on cnt 49 gets no bottom
+                    ' border.
+                    If cnt < (LineCount - 1) Then
+                        buff = "A" & (cnt + 7).ToString & ":Y" & (cnt + 7).ToString
+                        XlsReport.Cell(buff).Attr.LineBottom(CType(&H7000000, BorderStyle), CType(&H70000000, xlColor))
+                    End If
+
                 End If
-
             End Try
         End If
         ' ***** 一覧表 End *****
+
+        If aborted Then
+            If rtn = ErrorNo.NoError Then XlsReport.Page.End()
+            XlsReport.Report.End()
+            _viewerControl.Dispose()
+            Exit Sub
+        End If
 
         Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
 
