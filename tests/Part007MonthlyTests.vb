@@ -163,6 +163,23 @@ Public Class Part007MonthlyTests
     End Sub
 
     <Fact>
+    Public Sub TaxCategoryTablesOfFiftyRowsPutTheTotalOnAPageOfTheirOwnSheet()
+        OpenMonth()
+        ' 42 more income accounts with a balance: 50 printed rows, a full page.
+        For k As Integer = 1 To 42
+            社福財務.DB.Execute("INSERT INTO M_科目 (ID, 固定コード, 科目コード, 表示コード, 科目名, 印刷科目名, 種別, 事業区分, 処理区分, 集計先コード, 収支集計先コード, 事業集計先コード, 使用, レベル) SELECT ID + " & k * 100 & ", 固定コード + " & k &
+                               ", 科目コード + " & k & ", 表示コード + " & k & ", 科目名, 印刷科目名, 種別, 事業区分, 処理区分, 集計先コード, 収支集計先コード, 事業集計先コード, 使用, レベル FROM M_科目 WHERE 固定コード = 310100")
+            社福財務.DB.Execute("INSERT INTO M_科目金額 (ID, 固定コード, 事業区分, 残高) VALUES (" & 1000 + k & ", " & 310100 + k & ", 1, 1)")
+        Next
+        Dim r As String = Click(New 社福財務.frmMon_Tax, "comSyunyu")(0)
+        Assert.Contains("[本則_課税収入分類表_軽減] 2 / 2", r)
+        社福財務.SelectedTaxCode = 2
+        r = Click(New 社福財務.frmMon_Tax, "comSyunyu")(0)
+        社福財務.SelectedTaxCode = 0
+        Assert.Contains("[簡易収入分類表_軽減] 2 / 2", r)
+    End Sub
+
+    <Fact>
     Public Sub OutlineTotalsAskForTheTextFirst()
         OpenMonth()
         Assert.Equal({"摘要を入力してください。"}, Click(New 社福財務.frmMon_OutLine, "comPrint"))

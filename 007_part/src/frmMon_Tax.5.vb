@@ -8,8 +8,8 @@ Partial Friend Class frmMon_Tax
     ''' <summary>
     ''' Prints the monthly income classification report (simplified taxation, reduced rates) from
     ''' PrintList into the 分類表.XLT template and shows it in a modal preview. Every PrintList item is
-    ''' expected to be a stSyuunyuu. Any other item makes the CType fail, and that row is skipped by
-    ''' the per-row Catch. Neither ByRef argument is changed here.
+    ''' expected to be a stSyuunyuu. Any other item makes the CType fail, and the per-row Catch
+    ''' reports it and stops the print. Neither ByRef argument is changed here.
     ''' </summary>
     Private Sub Kani_XLSPrint_Keigen(ByRef PrintList As ArrayList, ByRef yyyymm As Integer)
 
@@ -25,6 +25,7 @@ Partial Friend Class frmMon_Tax
         Dim TotalRowColor As AdvanceSoftware.VBReport7.xlColor = CType(1879048214, AdvanceSoftware.VBReport7.xlColor)
 
         Dim stSYAadr As stSyuunyuu
+        Dim aborted As Boolean = False
 
         ' DoEvents lets the status label repaint before the long loop starts holding the UI
         ' thread.
@@ -32,7 +33,7 @@ Partial Friend Class frmMon_Tax
         System.Windows.Forms.Application.DoEvents()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-        ' One step per PrintList item, including rows skipped by the filter or by an exception, so
+        ' One step per PrintList item, including rows skipped by the filter, so
         ' the bar reaches Maximum when the loop ends.
         ProgressBar1.Maximum = PrintList.Count
         ProgressBar1.Value = 0
@@ -82,9 +83,8 @@ Partial Friend Class frmMon_Tax
             Exit Sub
         End If
 
-        ' Finally also runs when Exit Sub is taken inside the loop after a failed page start. In
-        ' that case the total row is still written, but the method leaves without Page.End,
-        ' Report.End or the preview.
+        ' A failed page start or a failing row stops the loop. Finally then writes no total row,
+        ' and the report is ended and the preview released after the Try.
         Try
             '収入
             For ku = 0 To PrintList.Count - 1
@@ -281,11 +281,11 @@ Partial Friend Class frmMon_Tax
                                 ' 各ページ最終行
                                 XlsReport.Page.End()
 
-                                ' A failure here shows the report error and leaves the sub, and
-                                ' the Finally block still runs first.
-                                If KaniNextPage(yyyymm) <> 0 Then
+                                ' A failure here shows the report error and stops the loop.
+                                If KaniNextPage_Keigen(yyyymm) <> 0 Then
                                     MessageBox.Show(Me, XlsReport.ErrorMessage, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    Exit Sub
+                                    aborted = True
+                                    Exit For
                                 End If
 
                             End If
@@ -461,95 +461,107 @@ Partial Friend Class frmMon_Tax
 
                             If KaniNextPage_Keigen(yyyymm) <> 0 Then
                                 MessageBox.Show(Me, XlsReport.ErrorMessage, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Exit Sub
+                                aborted = True
+                                Exit For
                             End If
 
                         End If
                     End If
 
                 Catch ex As Exception
-                    ' A failing row is only written to the console and the loop goes on. If the
-                    ' failure comes before co is advanced, co keeps its value and the next printed
-                    ' row overwrites the same sheet line, including any values already written
-                    ' there.
+                    ' A failing row is reported and stops the print, so no total is printed
+                    ' without it.
                     Console.Write(ex.Message)
+                    MessageBox.Show(Me, ex.Message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    aborted = True
+                    Exit For
                 End Try
 
-                ' Advanced even when the row was filtered out or failed.
+                ' Advanced even when the row was filtered out.
                 ProgressBar1.Value = ProgressBar1.Value + 1
             Next
 
         Finally
             '最終行印字
             '**********
-            XlsReport.Cell("**科目名", 0, co).Value = "　収　入　合　計"
-            ' The total row goes on the line after the last printed row, at the current co, and
-            ' uses the sums built only from the three subtotal codes.
-            XlsReport.Cell("**T／B", 0, co).Value = GGta
-            XlsReport.Cell("**内部取引等除去", 0, co).Value = gEto
-            XlsReport.Cell("**内部取引等除去後", 0, co).Value = ggsag
-            ' Includes the base Kazei and Kazei_10 parts, so it can exceed the sum of the eighteen
-            ' category columns.
-            XlsReport.Cell("**課税", 0, co).Value = ggkazei
-            XlsReport.Cell("**第1種_8", 0, co).Value = ggZei_8_111.Zei_8
-            XlsReport.Cell("**第1種_10", 0, co).Value = ggZei_8_111.Zei_10
-            XlsReport.Cell("**第1種_K8", 0, co).Value = ggZei_8_111.Zei_K8
-            XlsReport.Cell("**第2種_8", 0, co).Value = ggZei_8_112.Zei_8
-            XlsReport.Cell("**第2種_10", 0, co).Value = ggZei_8_112.Zei_10
-            XlsReport.Cell("**第2種_K8", 0, co).Value = ggZei_8_112.Zei_K8
-            XlsReport.Cell("**第3種_8", 0, co).Value = ggZei_8_113.Zei_8
-            XlsReport.Cell("**第3種_10", 0, co).Value = ggZei_8_113.Zei_10
-            XlsReport.Cell("**第3種_K8", 0, co).Value = ggZei_8_113.Zei_K8
-            XlsReport.Cell("**第4種_8", 0, co).Value = ggZei_8_114.Zei_8
-            XlsReport.Cell("**第4種_10", 0, co).Value = ggZei_8_114.Zei_10
-            XlsReport.Cell("**第4種_K8", 0, co).Value = ggZei_8_114.Zei_K8
-            XlsReport.Cell("**第5種_8", 0, co).Value = ggZei_8_115.Zei_8
-            XlsReport.Cell("**第5種_10", 0, co).Value = ggZei_8_115.Zei_10
-            XlsReport.Cell("**第5種_K8", 0, co).Value = ggZei_8_115.Zei_K8
-            XlsReport.Cell("**第6種_8", 0, co).Value = ggZei_8_116.Zei_8
-            XlsReport.Cell("**第6種_10", 0, co).Value = ggZei_8_116.Zei_10
-            XlsReport.Cell("**第6種_K8", 0, co).Value = ggZei_8_116.Zei_K8
+            If Not aborted Then
+                XlsReport.Cell("**科目名", 0, co).Value = "　収　入　合　計"
+                ' The total row goes on the line after the last printed row, at the current co, and
+                ' uses the sums built only from the three subtotal codes.
+                XlsReport.Cell("**T／B", 0, co).Value = GGta
+                XlsReport.Cell("**内部取引等除去", 0, co).Value = gEto
+                XlsReport.Cell("**内部取引等除去後", 0, co).Value = ggsag
+                ' Includes the base Kazei and Kazei_10 parts, so it can exceed the sum of the eighteen
+                ' category columns.
+                XlsReport.Cell("**課税", 0, co).Value = ggkazei
+                XlsReport.Cell("**第1種_8", 0, co).Value = ggZei_8_111.Zei_8
+                XlsReport.Cell("**第1種_10", 0, co).Value = ggZei_8_111.Zei_10
+                XlsReport.Cell("**第1種_K8", 0, co).Value = ggZei_8_111.Zei_K8
+                XlsReport.Cell("**第2種_8", 0, co).Value = ggZei_8_112.Zei_8
+                XlsReport.Cell("**第2種_10", 0, co).Value = ggZei_8_112.Zei_10
+                XlsReport.Cell("**第2種_K8", 0, co).Value = ggZei_8_112.Zei_K8
+                XlsReport.Cell("**第3種_8", 0, co).Value = ggZei_8_113.Zei_8
+                XlsReport.Cell("**第3種_10", 0, co).Value = ggZei_8_113.Zei_10
+                XlsReport.Cell("**第3種_K8", 0, co).Value = ggZei_8_113.Zei_K8
+                XlsReport.Cell("**第4種_8", 0, co).Value = ggZei_8_114.Zei_8
+                XlsReport.Cell("**第4種_10", 0, co).Value = ggZei_8_114.Zei_10
+                XlsReport.Cell("**第4種_K8", 0, co).Value = ggZei_8_114.Zei_K8
+                XlsReport.Cell("**第5種_8", 0, co).Value = ggZei_8_115.Zei_8
+                XlsReport.Cell("**第5種_10", 0, co).Value = ggZei_8_115.Zei_10
+                XlsReport.Cell("**第5種_K8", 0, co).Value = ggZei_8_115.Zei_K8
+                XlsReport.Cell("**第6種_8", 0, co).Value = ggZei_8_116.Zei_8
+                XlsReport.Cell("**第6種_10", 0, co).Value = ggZei_8_116.Zei_10
+                XlsReport.Cell("**第6種_K8", 0, co).Value = ggZei_8_116.Zei_K8
 
-            XlsReport.Cell("**非課税", 0, co).Value = ggHikazei
-            XlsReport.Cell("**不課税", 0, co).Value = ggKanifuka
+                XlsReport.Cell("**非課税", 0, co).Value = ggHikazei
+                XlsReport.Cell("**不課税", 0, co).Value = ggKanifuka
 
 
-            ' TotalRowColor sets the total row apart from subtotal rows, which use RowShadeColor.
-            XlsReport.Cell("**科目名", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**T／B", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**内部取引等除去", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**内部取引等除去後", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**課税", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第1種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第1種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第1種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第2種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第2種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第2種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第3種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第3種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第3種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第4種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第4種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第4種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第5種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第5種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第5種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第6種_8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第6種_10", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**第6種_K8", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**非課税", 0, co).Attr.BackColor = TotalRowColor
-            XlsReport.Cell("**不課税", 0, co).Attr.BackColor = TotalRowColor
+                ' TotalRowColor sets the total row apart from subtotal rows, which use RowShadeColor.
+                XlsReport.Cell("**科目名", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**T／B", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**内部取引等除去", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**内部取引等除去後", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**課税", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第1種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第1種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第1種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第2種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第2種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第2種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第3種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第3種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第3種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第4種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第4種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第4種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第5種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第5種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第5種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第6種_8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第6種_10", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**第6種_K8", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**非課税", 0, co).Attr.BackColor = TotalRowColor
+                XlsReport.Cell("**不課税", 0, co).Attr.BackColor = TotalRowColor
 
-            ' Same border rule as detail rows: no bottom border when the total row falls on the
-            ' 50th line.
-            If co < PrintLineCou - 1 Then
-                CellPosition = "A" & (co + 7) & ":Y" & (co + 7)
-                XlsReport.Cell(CellPosition).Attr.LineBottom(CType(117440512, AdvanceSoftware.VBReport7.BorderStyle), CType(1879048192, AdvanceSoftware.VBReport7.xlColor))
+                ' Same border rule as detail rows: no bottom border when the total row falls on the
+                ' 50th line.
+                If co < PrintLineCou - 1 Then
+                    CellPosition = "A" & (co + 7) & ":Y" & (co + 7)
+                    XlsReport.Cell(CellPosition).Attr.LineBottom(CType(117440512, AdvanceSoftware.VBReport7.BorderStyle), CType(1879048192, AdvanceSoftware.VBReport7.xlColor))
+                End If
             End If
         End Try
 
-        ' Forces the bar to full, which also covers an early end of the loop.
+        ' A stopped print closes what it opened and shows no preview.
+        If aborted Then
+            If XlsReport.ErrorNo = 0 Then XlsReport.Page.End()
+            XlsReport.Report.End()
+            _viewerControl.Dispose()
+            Exit Sub
+        End If
+
+        ' Forces the bar to full.
         ProgressBar1.Value = ProgressBar1.Maximum
 
         ' Closes the page that holds the total row. It must come before Report.End.
