@@ -29,6 +29,7 @@ Partial Friend Class frmMon_Tax
         ' Row indexes run from 0 to 49 on each page. WLineCount reaching 50 means the page is
         ' full.
         Dim WPage_MaxLine As Integer = 50
+        Dim aborted As Boolean = False
 
         '本則課税
         Dim wTB_Total As Decimal
@@ -47,8 +48,8 @@ Partial Friend Class frmMon_Tax
         ' Lets the label repaint before the long loop blocks the UI thread.
         System.Windows.Forms.Application.DoEvents()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-        ' The bar advances once per list element, including rows that are skipped or fail, so it
-        ' always reaches Count.
+        ' The bar advances once per list element, including rows that are skipped, so it reaches
+        ' Count when every row is printed.
         Me.ProgressBar1.Maximum = PrintList.Count  ' プログレスバーの最大値
 
         Me.ProgressBar1.Value = 0
@@ -99,9 +100,8 @@ Partial Friend Class frmMon_Tax
 
                 Try
 
-                    ' A failed cast or any error while writing a row is caught below and only
-                    ' written to the console. The row is dropped, and a partly written row can be
-                    ' overwritten by the next one because WLineCount was not advanced.
+                    ' A failed cast or any error while writing a row is caught below, reported
+                    ' and stops the print.
                     DensakiRec = CType(PrintList(DensakiIdx), stSyuunyuu)
                     '社会ではない場合
                     If UserType <> 9 Then
@@ -123,7 +123,8 @@ Partial Friend Class frmMon_Tax
                             '出力先にメッセージを出し終了
                             If HonsokuNextPage_Keigen(yyyymm) <> VBReport7.ErrorNo.None Then
                                 MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Exit Sub
+                                aborted = True
+                                Exit For
                             End If
 
                         End If
@@ -300,55 +301,84 @@ Partial Friend Class frmMon_Tax
                         '出力先にメッセージを出し終了
                         If HonsokuNextPage_Keigen(yyyymm) <> VBReport7.ErrorNo.None Then
                             MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            Exit Sub
+                            aborted = True
+                            Exit For
                         End If
 
                     End If
 Honsoku_XLSPrint_Keigen_For_CONTINUE:
                 Catch ex As Exception
-                    ' Errors are not shown to the user. The loop continues with the next row.
+                    ' A failing row is reported and stops the print, so no total is printed
+                    ' without it.
                     Console.Write(ex.Message)
+                    MessageBox.Show(Me, ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    aborted = True
+                    Exit For
                 End Try
                 Me.ProgressBar1.Value = Me.ProgressBar1.Value + 1  ' プログレスバーの値を１足す
             Next
 
+            '１ページの行数を超えた場合
+            If WLineCount > (WPage_MaxLine - 1) Then
+
+                '行数をリセットする
+                WLineCount = 0
+                XlsReport.Page.End()
+
+                '出力先にメッセージを出し終了
+                If HonsokuNextPage_Keigen(yyyymm) <> VBReport7.ErrorNo.None Then
+                    MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    aborted = True
+                End If
+
+            End If
+
         Finally
-            ' Finally also runs when an Exit Sub leaves the loop on a page error. The total row is
-            ' then still written before the method returns without a preview. It goes on the line
-            ' after the last printed row.
-            XlsReport.Cell("**科目名", 0, WLineCount).Value = "　収　入　合　計"
-            XlsReport.Cell("**T／B", 0, WLineCount).Value = wTB_Total
-            XlsReport.Cell("**内部取引等除去", 0, WLineCount).Value = wNaibuTorihiki_Total
-            XlsReport.Cell("**内部取引等除去後", 0, WLineCount).Value = wSagakuTB_Total
-            XlsReport.Cell("**課税_8", 0, WLineCount).Value = wKazei_Total
-            XlsReport.Cell("**課税_10", 0, WLineCount).Value = wKazei_10_Total
-            XlsReport.Cell("**課税_K8", 0, WLineCount).Value = wKazei_K8_Total
-            XlsReport.Cell("**非課税", 0, WLineCount).Value = wHikazei_Total
-            XlsReport.Cell("**不課税", 0, WLineCount).Value = wFukazei_Total_A
-            XlsReport.Cell("**課税に係る", 0, WLineCount).Value = wFukazei1_Total
-            XlsReport.Cell("**使途不特定", 0, WLineCount).Value = wFukazei2_Total
-            XlsReport.Cell("**特定収入以外", 0, WLineCount).Value = wFukazei3_Total
+            ' A stopped print (page error or failing row) writes no total row. Otherwise it goes on
+            ' the line after the last printed row.
+            If Not aborted Then
+                XlsReport.Cell("**科目名", 0, WLineCount).Value = "　収　入　合　計"
+                XlsReport.Cell("**T／B", 0, WLineCount).Value = wTB_Total
+                XlsReport.Cell("**内部取引等除去", 0, WLineCount).Value = wNaibuTorihiki_Total
+                XlsReport.Cell("**内部取引等除去後", 0, WLineCount).Value = wSagakuTB_Total
+                XlsReport.Cell("**課税_8", 0, WLineCount).Value = wKazei_Total
+                XlsReport.Cell("**課税_10", 0, WLineCount).Value = wKazei_10_Total
+                XlsReport.Cell("**課税_K8", 0, WLineCount).Value = wKazei_K8_Total
+                XlsReport.Cell("**非課税", 0, WLineCount).Value = wHikazei_Total
+                XlsReport.Cell("**不課税", 0, WLineCount).Value = wFukazei_Total_A
+                XlsReport.Cell("**課税に係る", 0, WLineCount).Value = wFukazei1_Total
+                XlsReport.Cell("**使途不特定", 0, WLineCount).Value = wFukazei2_Total
+                XlsReport.Cell("**特定収入以外", 0, WLineCount).Value = wFukazei3_Total
 
-            ' A different colour from the subtotal rows, so the grand total stands out.
-            Dim backColor_end As xlColor = CType(&H70000016, xlColor)
-            XlsReport.Cell("**科目名", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**T／B", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**内部取引等除去", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**内部取引等除去後", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**課税_8", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**課税_10", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**課税_K8", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**非課税", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**不課税", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**課税に係る", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**使途不特定", 0, WLineCount).Attr.BackColor = backColor_end
-            XlsReport.Cell("**特定収入以外", 0, WLineCount).Attr.BackColor = backColor_end
+                ' A different colour from the subtotal rows, so the grand total stands out.
+                Dim backColor_end As xlColor = CType(&H70000016, xlColor)
+                XlsReport.Cell("**科目名", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**T／B", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**内部取引等除去", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**内部取引等除去後", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**課税_8", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**課税_10", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**課税_K8", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**非課税", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**不課税", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**課税に係る", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**使途不特定", 0, WLineCount).Attr.BackColor = backColor_end
+                XlsReport.Cell("**特定収入以外", 0, WLineCount).Attr.BackColor = backColor_end
 
-            If WLineCount < (WPage_MaxLine - 1) Then
-                WLine = "B" & WLineCount + 7 & ":M" & WLineCount + 7
-                XlsReport.Cell(WLine).Attr.LineBottom(VBReport7.BorderStyle.IndexHair, xlColor.indexBlack)
+                If WLineCount < (WPage_MaxLine - 1) Then
+                    WLine = "B" & WLineCount + 7 & ":M" & WLineCount + 7
+                    XlsReport.Cell(WLine).Attr.LineBottom(VBReport7.BorderStyle.IndexHair, xlColor.indexBlack)
+                End If
             End If
         End Try
+
+        ' A stopped print closes what it opened and shows no preview.
+        If aborted Then
+            If XlsReport.ErrorNo = VBReport7.ErrorNo.None Then XlsReport.Page.End()
+            XlsReport.Report.End()
+            _viewerControl.Dispose()
+            Exit Sub
+        End If
 
         Me.ProgressBar1.Value = Me.ProgressBar1.Maximum  ' プログレスバーの値を変更
 
