@@ -18,6 +18,7 @@ Partial Friend Class frmMon_Tax
 		Dim wRng As String
 		Dim MaxRow As Integer
 		Dim PrintRowCount As Integer = 0
+		Dim aborted As Boolean = False
 
 		Dim mcf As AdvanceSoftware.VBReport7.xlColor
 
@@ -74,8 +75,7 @@ Partial Friend Class frmMon_Tax
 		Try
 			Dim stc As stShisyutu
 			For i = 0 To PrintList.Count - 1
-				' A failing item is written to the console and skipped. If it fails before
-				' PrintRowCount is incremented, the next item writes into the same sheet row.
+				' A failing item is reported and stops the print.
 				Try
 					stc = DirectCast(PrintList.Item(i), stShisyutu)
 					' Excluded items never advance PrintRowCount, so they take no space on the
@@ -176,7 +176,8 @@ Partial Friend Class frmMon_Tax
 									XlsReport.Page.End()
 									If ShisyutuNextPage_Keigen(yyyymm) <> ErrorNo.Normal Then
 										MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-										Exit Sub
+										aborted = True
+										Exit For
 									End If
 								End If
 							End If
@@ -262,61 +263,73 @@ Partial Friend Class frmMon_Tax
 								XlsReport.Page.End()
 								If ShisyutuNextPage_Keigen(yyyymm) <> ErrorNo.Normal Then
 									MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-									Exit Sub
+									aborted = True
+									Exit For
 								End If
 							End If
 						End If
 					End If
 				Catch ex As Exception
 					Console.Write(ex.Message)
+					MessageBox.Show(Me, ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+					aborted = True
+					Exit For
 				End Try
 				ProgressBar1.Value = ProgressBar1.Value + 1
 			Next i
 		Finally
-			' Runs even when Exit Sub or an exception leaves the loop, so a total row is always
-			' written at the current PrintRowCount. After Exit Sub, the page is not ended and no
-			' preview is shown.
-			With XlsReport
-				' If the last data row filled a page, PrintRowCount is 0 here and the total row
-				' starts a fresh page on its own.
-				.Cell("**科目名", 0, PrintRowCount).Value = "　支　出　合　計"
-				.Cell("**T／B", 0, PrintRowCount).Value = total_TB
-				.Cell("**内部取引等除去", 0, PrintRowCount).Value = total_NaibuTorihiki
-				.Cell("**内部取引等除去後", 0, PrintRowCount).Value = total_SagakuTB
-				.Cell("**課税以外", 0, PrintRowCount).Value = total_KazeiIgai
-				.Cell("**A課税支出_8", 0, PrintRowCount).Value = total_kazei1_8
-				.Cell("**A課税支出_10", 0, PrintRowCount).Value = total_kazei1_10
-				.Cell("**A課税支出_K8", 0, PrintRowCount).Value = total_kazei1_K8
-				.Cell("**B非課税支出_8", 0, PrintRowCount).Value = total_kazei2_8
-				.Cell("**B非課税支出_10", 0, PrintRowCount).Value = total_kazei2_10
-				.Cell("**B非課税支出_K8", 0, PrintRowCount).Value = total_kazei2_K8
-				.Cell("**C共通支出_8", 0, PrintRowCount).Value = total_kazei3_8
-				.Cell("**C共通支出_10", 0, PrintRowCount).Value = total_kazei3_10
-				.Cell("**C共通支出_K8", 0, PrintRowCount).Value = total_kazei3_K8
-				.Cell("**合計", 0, PrintRowCount).Value = total_kazeiTotal
-				' Gray marks the grand-total row, SilverD the subtotal rows.
-				mcf = xlColor.Gray
-				.Cell("**科目名", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**T／B", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**内部取引等除去", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**内部取引等除去後", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**課税以外", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**A課税支出_8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**A課税支出_10", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**A課税支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**B非課税支出_8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**B非課税支出_10", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**B非課税支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**C共通支出_8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**C共通支出_10", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**C共通支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
-				.Cell("**合計", 0, PrintRowCount).Attr.BackColor = mcf
-				If PrintRowCount < MaxRow - 1 Then
-					wRng = "A" & PrintRowCount + 7 & ":" & "O" & PrintRowCount + 7
-					.Cell(wRng).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
-				End If
-			End With
+			' A stopped print (page error or failing item) writes no total row. Otherwise it is
+			' written at the current PrintRowCount.
+			If Not aborted Then
+				With XlsReport
+					' If the last data row filled a page, PrintRowCount is 0 here and the total row
+					' starts a fresh page on its own.
+					.Cell("**科目名", 0, PrintRowCount).Value = "　支　出　合　計"
+					.Cell("**T／B", 0, PrintRowCount).Value = total_TB
+					.Cell("**内部取引等除去", 0, PrintRowCount).Value = total_NaibuTorihiki
+					.Cell("**内部取引等除去後", 0, PrintRowCount).Value = total_SagakuTB
+					.Cell("**課税以外", 0, PrintRowCount).Value = total_KazeiIgai
+					.Cell("**A課税支出_8", 0, PrintRowCount).Value = total_kazei1_8
+					.Cell("**A課税支出_10", 0, PrintRowCount).Value = total_kazei1_10
+					.Cell("**A課税支出_K8", 0, PrintRowCount).Value = total_kazei1_K8
+					.Cell("**B非課税支出_8", 0, PrintRowCount).Value = total_kazei2_8
+					.Cell("**B非課税支出_10", 0, PrintRowCount).Value = total_kazei2_10
+					.Cell("**B非課税支出_K8", 0, PrintRowCount).Value = total_kazei2_K8
+					.Cell("**C共通支出_8", 0, PrintRowCount).Value = total_kazei3_8
+					.Cell("**C共通支出_10", 0, PrintRowCount).Value = total_kazei3_10
+					.Cell("**C共通支出_K8", 0, PrintRowCount).Value = total_kazei3_K8
+					.Cell("**合計", 0, PrintRowCount).Value = total_kazeiTotal
+					' Gray marks the grand-total row, SilverD the subtotal rows.
+					mcf = xlColor.Gray
+					.Cell("**科目名", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**T／B", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**内部取引等除去", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**内部取引等除去後", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**課税以外", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**A課税支出_8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**A課税支出_10", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**A課税支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**B非課税支出_8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**B非課税支出_10", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**B非課税支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**C共通支出_8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**C共通支出_10", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**C共通支出_K8", 0, PrintRowCount).Attr.BackColor = mcf
+					.Cell("**合計", 0, PrintRowCount).Attr.BackColor = mcf
+					If PrintRowCount < MaxRow - 1 Then
+						wRng = "A" & PrintRowCount + 7 & ":" & "O" & PrintRowCount + 7
+						.Cell(wRng).Attr.LineBottom(BorderStyle.Thin, xlColor.Black)
+					End If
+				End With
+			End If
 		End Try
+		' A stopped print closes what it opened and shows no preview.
+		If aborted Then
+			If XlsReport.ErrorNo = ErrorNo.Normal Then XlsReport.Page.End()
+			XlsReport.Report.End()
+			_viewerControl.Dispose()
+			Exit Sub
+		End If
 		' Forces the bar full, whatever value the loop left it at.
 		ProgressBar1.Value = ProgressBar1.Maximum
 		' Closes the page holding the total row. Report.End must come before Page.TotalCount and
