@@ -136,7 +136,7 @@ Partial Friend Class frmSimpleMenu
 									ModuleZaimu.KessanFlag = CBool(.Fields("決算処理中").Value)
 								Else
 									ModuleZaimu.YearHandle = True
-									ModuleZaimu.KessanFlag = True
+									ModuleZaimu.KessanFlag = False
 								End If
 							Finally
 								Call .Close()
@@ -1114,14 +1114,13 @@ SkipCheck:
             ElseIf Not System.IO.File.Exists(ModuleZaimu.TempMdbName) Then
                 ''##31 次年度データ作成がまだならば
                 If frmSys_InitializNextDB.MakeTempDB() = ErrorFlag.Ok Then
-                    If DBSelectStatus <> enumDBSelect.NowDB Then
-                        DBSelectStatus = enumDBSelect.NowDB
+                    If DBSelectStatus <> enumDBSelect.NextDB Then
+                        DBSelectStatus = enumDBSelect.NextDB
                         DB.Close()
 
                         Me.Cursor = Cursors.WaitCursor
                         Try
-                            MDIForm1.ConnectionDatabase(ModuleZaimu.enumDBSelect.NowDB)
-                            Return
+                            MDIForm1.ConnectionDatabase(ModuleZaimu.enumDBSelect.NextDB)
                         Finally
                             Me.Cursor = Cursors.Default
                         End Try
