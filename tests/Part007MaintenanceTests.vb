@@ -46,6 +46,19 @@ Public Class Part007MaintenanceTests
     End Sub
 
     <Fact>
+    Public Sub RestoreWhoseDatabaseFailsItsCheckLeavesTheIniAsItWas()
+        Dim dir As String = NewFolder()
+        Dim src As String = IO.Directory.CreateDirectory(dir & "_src").FullName
+        Dim ini As String = IO.File.ReadAllText(IO.Path.Combine(dir, "Zaimu.INI"))
+        ' A backup of Zaimu.INI (its YearCount changed) and of a damaged DB_KAIKEI.MDB, in that order.
+        IO.File.WriteAllText(IO.Path.Combine(src, "Zaimu.INI"), ini.Replace("YearCount=1", "YearCount=2"))
+        IO.File.WriteAllText(IO.Path.Combine(src, "DB_KAIKEI.MDB"), "not a database")
+        Assert.True(New ZUTL.ClassZip(IO.Path.Combine(src, "bk.AZ2"), New ArrayList({IO.Path.Combine(src, "Zaimu.INI"), IO.Path.Combine(src, "DB_KAIKEI.MDB")})).ZipFile())
+        Assert.StartsWith("リストアはエラーになりました。", RunBackupForm(1, src, "bk").Last())
+        Assert.Equal(ini, IO.File.ReadAllText(IO.Path.Combine(dir, "Zaimu.INI")))
+    End Sub
+
+    <Fact>
     Public Sub RecalculationRebuildsTheTotalsOfTwoPostedVouchers()
         NewFolder()
         Part007JudgmentTests.ApproveAndPost(1, 2)

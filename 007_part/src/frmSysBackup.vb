@@ -359,7 +359,7 @@ Partial Friend Class frmSysBackup
 
                                             ' The update runs on the unpacked copy, before it
                                             ' overwrites anything. An exception here ends the
-                                            ' loop, and files already copied stay replaced.
+                                            ' loop before any file is copied.
                                             DB_Update(recDb)
                                         Finally
                                             If recDb.State <> 0 Then
@@ -384,6 +384,11 @@ Partial Friend Class frmSysBackup
                                             End If
                                         End Try
                                     End If
+                                End If
+                            Next f
+
+                            For Each f In restoreList
+                                If Path.GetFileName(f) <> "" Then
                                     ' Existing files in the restore folder are overwritten, in the
                                     ' order of restoreList.
                                     File.Copy(f, textBoxRestoreFolder.Text & "\" & Path.GetFileName(f), True)
