@@ -27,6 +27,9 @@ Partial Friend Class frmSys_DataSelect
     ' be restored if the chosen file cannot be opened.
     ChangeDB = False
     stBackup = mdbName
+    If gridList.CurrentCell Is Nothing Then
+      Exit Sub
+    End If
     index = gridList.CurrentCell.RowIndex
 
     mdbName = CStr(gridList.Item(enumGrid.COL_DATABASE, index).Value)
