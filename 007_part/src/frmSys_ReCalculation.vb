@@ -82,7 +82,7 @@ Friend Class frmSys_ReCalculation
                 ' The next-year update is offered only when KessanFlag is set and the open
                 ' connection is not already the next-year file.
                 If KessanFlag And (DB.ConnectionString.IndexOf(TempMdbName) = -1) Then
-                    MSG_BOX = MsgBox("次年度期首残高が変化しました。次年度期首残高を更新しますか？" & vbCr & "必要なければここでする必要はありません。", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical)
+                    MSG_BOX = MsgBox("次年度期首残高が変化しました。次年度期首残高を更新しますか？" & vbCr & "必要なければここでする必要はありません。", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
                     ' Lets the form repaint after the message box closes, before the long update
                     ' starts.
                     System.Windows.Forms.Application.DoEvents()
