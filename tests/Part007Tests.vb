@@ -43,6 +43,21 @@ Public Class Part007Tests
     End Sub
 
     <Fact>
+    Public Sub UserSavedAfterItsRowIsDeselectedKeepsTheList()
+        社福財務.Data_Folder = NewDataFolder()
+        Dim u As New 社福財務.frmUser
+        u.Show()
+        u.textUserID.Text = "admin" : u.textPassword.Text = "secret1" : u.textRePassword.Text = "secret1"
+        Part007JudgmentTests.Invoke(u, "comEntry_Click", u, EventArgs.Empty)
+        ' The row is picked (編集), then deselected, and 登録 is pressed.
+        u.ListView1.Items(0).Selected = True
+        u.ListView1.Items(0).Selected = False
+        Part007JudgmentTests.Invoke(u, "comEntry_Click", u, EventArgs.Empty)
+        Assert.Equal("admin", u.ListView1.Items.Cast(Of ListViewItem).Single().SubItems(1).Text)
+        u.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub StartRegistersUserLogsInShowsMenuAndExits()
         Dim work As String = NewDataFolder()
         Dim before As String = GetSetting("netZaimu", "FILES", "DATA_FOLDER", "")

@@ -188,7 +188,9 @@ Partial Public Class frmUser
         If (retCode <> 0) Then                               '** 成功
             GetiniFile = 0
             rbuff = ""
-            rbuff = retBuff.Substring(0, retCode)
+            Dim endPos As Integer = retBuff.IndexOf(Chr(0))
+            If (endPos < 0) Then endPos = Math.Min(retCode, retBuff.Length)
+            rbuff = retBuff.Substring(0, endPos)
         Else
             rbuff = ""
         End If
@@ -297,6 +299,9 @@ Partial Public Class frmUser
             Next
         Else
             'レコードの修正モード IDは修正可能にしている
+            If (ListView1.SelectedItems.Count = 0) Then
+                Return
+            End If
             If IsNumeric(ListView1.SelectedItems(0).Text) = True Then
                 idx = CInt(ListView1.SelectedItems(0).Text)
             End If
@@ -408,6 +413,10 @@ Partial Public Class frmUser
         Dim key As String
         Dim writeBuf As String
         Dim idx As Integer = -1
+
+        If (ListView1.SelectedItems.Count = 0) Then
+            Return
+        End If
 
         If (MessageBox.Show(Me, "ユーザーID " & textUserID.Text & " を削除します。よろしいですか？", Text, _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes) Then
@@ -522,6 +531,10 @@ Partial Public Class frmUser
         If (modifiedFlg = True) Then
             If (MessageBox.Show(Me, "ユーザー登録は変更されています。保存しますか？", Text, _
                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes) Then
+                If (InputCheck() = False) Then
+                    e.Cancel = True
+                    Return
+                End If
                 comEntry.PerformClick()
             End If
         End If
