@@ -62,46 +62,51 @@ Public Class ClassUnZip
 
             ' ファイルを読み込み用に開く
             zFile = New ICSharpCode.SharpZipLib.Zip.ZipFile(ZipFileName)
+            Try
 
-            ' 書庫内のファイルを順に処理する。
-            For Each zEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry In zFile
+                ' 書庫内のファイルを順に処理する。
+                For Each zEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry In zFile
 
-                If (Not (zEntry Is Nothing)) AndAlso (zEntry.IsFile) Then
-                    Dim strBaseName As String
-                    Dim strFoldername As String
-                    Dim strFileName As String
+                    If (Not (zEntry Is Nothing)) AndAlso (zEntry.IsFile) Then
+                        Dim strBaseName As String
+                        Dim strFoldername As String
+                        Dim strFileName As String
 
-                    ' Result unused; called only so entries escaping UnZipFolder throw.
-                    ResolveEntryPath(UnZipFolder, zEntry.Name)
-                    strBaseName = System.IO.Path.GetFileName(zEntry.Name)
-                    strFoldername = System.IO.Path.Combine(UnZipFolder, System.IO.Path.GetDirectoryName( _
-                                     zEntry.Name))
-                    System.IO.Directory.CreateDirectory(strFoldername)
-                    strFileName = System.IO.Path.Combine(strFoldername, strBaseName)
+                        ' Result unused; called only so entries escaping UnZipFolder throw.
+                        ResolveEntryPath(UnZipFolder, zEntry.Name)
+                        strBaseName = System.IO.Path.GetFileName(zEntry.Name)
+                        strFoldername = System.IO.Path.Combine(UnZipFolder, System.IO.Path.GetDirectoryName( _
+                                         zEntry.Name))
+                        System.IO.Directory.CreateDirectory(strFoldername)
+                        strFileName = System.IO.Path.Combine(strFoldername, strBaseName)
 
-                    ' Unzip
-                    Dim zStream As System.IO.Stream = zFile.GetInputStream(zEntry)
-                    Dim streamWriter As New System.IO.FileStream(strFileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                        ' Unzip
+                        Using zStream As System.IO.Stream = zFile.GetInputStream(zEntry)
+                            Using streamWriter As New System.IO.FileStream(strFileName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
 
-                    ' Copies in 2048-byte chunks until Read returns 0.
-                    Dim data(2047) As Byte
-                    While True
-                        Dim size As Integer = zStream.Read( _
-                            data, 0, data.Length)
-                        If (size = 0) Then
-                            Exit While
-                        Else
-                            streamWriter.Write(data, 0, size)
-                        End If
-                    End While
-                    streamWriter.Close()
-                    zStream.Close()
+                                ' Copies in 2048-byte chunks until Read returns 0.
+                                Dim data(2047) As Byte
+                                While True
+                                    Dim size As Integer = zStream.Read( _
+                                        data, 0, data.Length)
+                                    If (size = 0) Then
+                                        Exit While
+                                    Else
+                                        streamWriter.Write(data, 0, size)
+                                    End If
+                                End While
+                                streamWriter.Close()
+                            End Using
+                            zStream.Close()
+                        End Using
 
-                    FileList.Add(CType(strFileName, System.Object))
+                        FileList.Add(CType(strFileName, System.Object))
 
-                End If
-            Next zEntry
-            zFile.Close()
+                    End If
+                Next zEntry
+            Finally
+                zFile.Close()
+            End Try
 
             bRet = True
         Catch ex As Exception
