@@ -52,8 +52,9 @@ Public Class ClassZip
     Public Function ZipFile() As Boolean
         Dim bRet As Boolean = False
 
+        Dim zFile As ICSharpCode.SharpZipLib.Zip.ZipFile = Nothing
         Try
-            Dim zFile As ICSharpCode.SharpZipLib.Zip.ZipFile = _
+            zFile = _
                 ICSharpCode.SharpZipLib.Zip.ZipFile.Create(ZipFileName)
             Dim nameTrans As ICSharpCode.SharpZipLib.Zip.ZipNameTransform = _
                 New ICSharpCode.SharpZipLib.Zip.ZipNameTransform(ZipFolder)
@@ -71,6 +72,10 @@ Public Class ClassZip
             bRet = True
         Catch ex As Exception
 
+        Finally
+            If zFile IsNot Nothing Then
+                zFile.Close()
+            End If
         End Try
 
         Return bRet
