@@ -690,9 +690,9 @@ Friend Class frmAlz_Change
                 ' In used-only mode, a row prints if it has any amount or PrintFlag is set.
                 Dim printsRow As Boolean = _optKamokuView_0.Checked OrElse CheckKingakuAllZero(kingaku) OrElse kamoku.PrintFlag
 
-                ' A shaded row that does not fit starts the next page here, so its shading lands
-                ' on the new page.
-                If kamoku.Votes <> 0 AndAlso printsRow AndAlso rowCount > 51 Then
+                ' A page holds rows 0 to 51. A printed row that does not fit ends the page and starts
+                ' another from the template before its shading, so the shading lands on the new page.
+                If printsRow AndAlso rowCount > 51 Then
                     PageNo = PageNo + 1
                     rowCount = 0
                     XlsReport.Page.End()
@@ -745,22 +745,6 @@ Friend Class frmAlz_Change
                 End If
 
                 If _optKamokuView_0.Checked = True Then
-
-                    ' A page holds rows 0 to 51. The 53rd row ends the page and starts another
-                    ' from the template.
-                    If rowCount > 51 Then
-                        PageNo = PageNo + 1
-                        rowCount = 0
-
-                        XlsReport.Page.End()
-                        If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
-                            MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, _
-                                        MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            _viewerControl.Dispose()
-                            Exit Sub
-                        End If
-                    End If
-
 
                     XlsReport.Cell("**科目名", 0, rowCount).Value = ClassKamoku.SpaceKamokuName(kamoku.Syubetu, kamoku.PrintKamokuName)
                     ' Accounts with KoteiCode 0 or less print the name only.
@@ -834,18 +818,6 @@ Friend Class frmAlz_Change
                     ' CheckKingakuAllZero returns True when some amount is nonzero. In used-only
                     ' mode, a row prints if it has any amount or PrintFlag is set.
                     If (CheckKingakuAllZero(kingaku) Or kamoku.PrintFlag) Then
-                        If rowCount > 51 Then
-                            PageNo = PageNo + 1
-                            rowCount = 0
-                            XlsReport.Page.End()
-                            If NextPage(PageNo, kamokuType) <> ErrorNo.None Then
-                                MessageBox.Show(Me, XlsReport.ErrorMessage, Application.ProductName, _
-                                            MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                _viewerControl.Dispose()
-                                Exit Sub
-                            End If
-                        End If
-
                         XlsReport.Cell("**科目名", 0, rowCount).Value = ClassKamoku.SpaceKamokuName(kamoku.Syubetu, kamoku.PrintKamokuName)
                         If kamoku.KoteiCode > 0 Then
                             If PrintKingaku(0) = True Then
