@@ -672,7 +672,7 @@ CREATE TABLE RPT_予算 (
   比較額 MONEY DEFAULT 0
 );
 
--- Column order follows the SELECT of ModuleCsv.7.vb, which inserts without a column list.
+-- Column order follows the SELECT of ModuleCsv.BuildCSV_Tax.vb, which inserts without a column list.
 CREATE TABLE RPT_収入分類表 (
   事業区分 LONG,
   Year INTEGER,
