@@ -427,7 +427,7 @@ Partial Class frmEnt_Zandaka
         Me.txtSearch.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.txtSearch.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtSearch.ImeMode = System.Windows.Forms.ImeMode.Hiragana
-        Me.txtSearch.Location = New System.Drawing.Point(MAX_NUMBER, 21)
+        Me.txtSearch.Location = New System.Drawing.Point(14, 21)
         Me.txtSearch.MaxLength = 0
         Me.txtSearch.Name = "txtSearch"
         Me.txtSearch.RightToLeft = System.Windows.Forms.RightToLeft.No
