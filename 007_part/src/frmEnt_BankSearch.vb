@@ -180,10 +180,8 @@ Friend Class frmEnt_BankSearch
 					While Not rs2.EOF
 
 						With frmEnt_Bank.grdBank
-							' Literal cell indexes 0–8 here and below match the column constants
-							' above. Renumbering the constants does not move these cells.
-							.Rows(cnt).Cells(0).Value = IIf(IsDBNull(rs2.Fields("科目コード").Value), 0, rs2.Fields("科目コード").Value)
-							.Rows(cnt).Cells(1).Value = IIf(IsDBNull(rs2.Fields("科目名").Value), "", rs2.Fields("科目名").Value)
+							.Rows(cnt).Cells(KAMOKU_CODE).Value = IIf(IsDBNull(rs2.Fields("科目コード").Value), 0, rs2.Fields("科目コード").Value)
+							.Rows(cnt).Cells(KAMOKU_NAME).Value = IIf(IsDBNull(rs2.Fields("科目名").Value), "", rs2.Fields("科目名").Value)
 
 							'未払いの科目に紐づく振込先マスタが存在している場合
 							rs1.Filter = FilterGroupEnum.adFilterNone
@@ -196,8 +194,8 @@ Friend Class frmEnt_BankSearch
 								If Not rs1.EOF Then
 
 									'科目コードに紐づく振込先情報が存在している場合は表示する
-									.Rows(cnt).Cells(2).Value = IIf(IsDBNull(rs1.Fields("受取人").Value), "", rs1.Fields("受取人").Value)
-									.Rows(cnt).Cells(3).Value = IIf(IsDBNull(rs1.Fields("フリガナ").Value), "", rs1.Fields("フリガナ").Value)
+									.Rows(cnt).Cells(UKETORININ).Value = IIf(IsDBNull(rs1.Fields("受取人").Value), "", rs1.Fields("受取人").Value)
+									.Rows(cnt).Cells(UKETORININ_KANA).Value = IIf(IsDBNull(rs1.Fields("フリガナ").Value), "", rs1.Fields("フリガナ").Value)
 
 									If IsNumeric(rs1.Fields("銀行コード").Value) Then
 										SQL = New System.Text.StringBuilder
@@ -219,11 +217,11 @@ Friend Class frmEnt_BankSearch
 												' numeric.
 												rs3.Find("銀行ID = " & rs1.Fields("銀行コード").Value)
 												If Not rs3.EOF Then
-													.Rows(cnt).Cells(5).Value = IIf(IsDBNull(rs3.Fields("銀行番号").Value), "", rs3.Fields("銀行番号").Value)
-													.Rows(cnt).Cells(6).Value = IIf(IsDBNull(rs3.Fields("銀行名").Value), "", rs3.Fields("銀行名").Value)
-													.Rows(cnt).Cells(4).Value = IIf(IsDBNull(rs3.Fields("銀行ID").Value), "", rs3.Fields("銀行ID").Value)
-													.Rows(cnt).Cells(8).Value = IIf(IsDBNull(rs3.Fields("支店名").Value), "", rs3.Fields("支店名").Value)
-													.Rows(cnt).Cells(7).Value = IIf(IsDBNull(rs3.Fields("支店番号").Value), "", rs3.Fields("支店番号").Value)
+													.Rows(cnt).Cells(BANK_NUM).Value = IIf(IsDBNull(rs3.Fields("銀行番号").Value), "", rs3.Fields("銀行番号").Value)
+													.Rows(cnt).Cells(BANK_NAME).Value = IIf(IsDBNull(rs3.Fields("銀行名").Value), "", rs3.Fields("銀行名").Value)
+													.Rows(cnt).Cells(BANK_ID).Value = IIf(IsDBNull(rs3.Fields("銀行ID").Value), "", rs3.Fields("銀行ID").Value)
+													.Rows(cnt).Cells(OFFICE_NAME).Value = IIf(IsDBNull(rs3.Fields("支店名").Value), "", rs3.Fields("支店名").Value)
+													.Rows(cnt).Cells(OFFICE_NUM).Value = IIf(IsDBNull(rs3.Fields("支店番号").Value), "", rs3.Fields("支店番号").Value)
 												End If
 											End If
 										Finally
