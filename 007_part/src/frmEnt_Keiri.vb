@@ -1787,7 +1787,7 @@ Partial Friend Class frmEnt_Keiri
                     ProgressBar1.Minimum = 0
                     ' The extra 1 keeps Maximum above recordCount, and the guard below stops the
                     ' bar at Maximum.
-                    ProgressBar1.Maximum = CInt(recordCount + 1)
+                    ProgressBar1.Maximum = recordCount + 1
                     ProgressBar1.Value = 0
                     maxID = KMK_MaxID + 1
                     Do Until RS2.EOF
