@@ -161,7 +161,7 @@ Partial Friend Class frmEnt_BankSub3
     '   戻値：階層 ※科目連鎖情報の空白を「１」とした場合、ToNodeの戻値の先頭２バイトをカットした値となる
     '-----------------------------------------------------------
     Private Function NodeLevel(ByRef CheckNode As System.Windows.Forms.TreeNode) As Short
-        Dim i, L As Short
+        Dim i As Short
         Dim TmpStr As String
         Dim Cnt As Short
         Cnt = 0
@@ -173,8 +173,7 @@ Partial Friend Class frmEnt_BankSub3
                 Cnt = Cnt + 1
             End If
         Next i
-        L = Cnt + 1
-        NodeLevel = L
+        NodeLevel = Cnt + 1
     End Function
     '----------[終了]ボタンクリック２---------------
 	Private Sub comClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comClose.Click
