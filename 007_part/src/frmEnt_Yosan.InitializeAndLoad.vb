@@ -570,8 +570,8 @@ PROC_EXIT:
         ' This purge has no 事業区分 condition, so it removes zero rows for every business type and
         ' every 設定回数, not just the ones on screen. Rows with 固定コード 980401 or 980402 are never
         ' removed by this statement, even when all four amounts are zero.
-        SB.AppendLine(" 固定コード <> " & CStr(980401))
-        SB.AppendLine(" AND 固定コード <> " & CStr(980402))
+        SB.AppendLine(" 固定コード <> " & CStr(ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA))
+        SB.AppendLine(" AND 固定コード <> " & CStr(ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA))
         SB.AppendLine(" AND 予算額 = 0")
         SB.AppendLine(" AND 内部取引_99 = 0")
         SB.AppendLine(" AND 内部取引_98 = 0")

@@ -279,42 +279,42 @@ Partial Friend Class frmEnt_Yosan
                 End Try
 
                 ' Totals for the summary codes that feed the period difference.
-                YosanGK413(0) = GetKamokuTotal(rsWork, 980001)
-                day9913(0) = GetKamokuTax99(rsWork, 980001)
-                day9813(0) = GetKamokuTax98(rsWork, 980001)
-                day9713(0) = GetKamokuTax97(rsWork, 980001)
-                day9113(0) = GetKamokuTax91(rsWork, 980001)
-                YosanGK414(0) = GetKamokuTotal(rsWork, 980002)
-                day9914(0) = GetKamokuTax99(rsWork, 980002)
-                day9814(0) = GetKamokuTax98(rsWork, 980002)
-                day9714(0) = GetKamokuTax97(rsWork, 980002)
-                day9114(0) = GetKamokuTax91(rsWork, 980002)
-                YosanGK415(0) = GetKamokuTotal(rsWork, 980101)
-                day9915(0) = GetKamokuTax99(rsWork, 980101)
-                day9815(0) = GetKamokuTax98(rsWork, 980101)
-                day9715(0) = GetKamokuTax97(rsWork, 980101)
-                day9115(0) = GetKamokuTax91(rsWork, 980101)
-                YosanGK416(0) = GetKamokuTotal(rsWork, 980102)
-                day9916(0) = GetKamokuTax99(rsWork, 980102)
-                day9816(0) = GetKamokuTax98(rsWork, 980102)
-                day9716(0) = GetKamokuTax97(rsWork, 980102)
-                day9116(0) = GetKamokuTax91(rsWork, 980102)
+                YosanGK413(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU)
+                day9913(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU)
+                day9813(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU)
+                day9713(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU)
+                day9113(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU)
+                YosanGK414(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU)
+                day9914(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU)
+                day9814(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU)
+                day9714(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU)
+                day9114(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU)
+                YosanGK415(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU)
+                day9915(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU)
+                day9815(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU)
+                day9715(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU)
+                day9115(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU)
+                YosanGK416(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU)
+                day9916(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU)
+                day9816(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU)
+                day9716(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU)
+                day9116(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU)
 
-                YosanGK417(0) = GetKamokuTotal(rsWork, 980201)
-                day9917(0) = GetKamokuTax99(rsWork, 980201)
-                day9817(0) = GetKamokuTax98(rsWork, 980201)
-                day9717(0) = GetKamokuTax97(rsWork, 980201)
-                day9117(0) = GetKamokuTax91(rsWork, 980201)
-                YosanGK418(0) = GetKamokuTotal(rsWork, 980202)
-                day9918(0) = GetKamokuTax99(rsWork, 980202)
-                day9818(0) = GetKamokuTax98(rsWork, 980202)
-                day9718(0) = GetKamokuTax97(rsWork, 980202)
-                day9118(0) = GetKamokuTax91(rsWork, 980202)
-                YosanGK420(0) = GetKamokuTotal(rsWork, 980300)
-                day9920(0) = GetKamokuTax99(rsWork, 980300)
-                day9820(0) = GetKamokuTax98(rsWork, 980300)
-                day9720(0) = GetKamokuTax97(rsWork, 980300)
-                day9120(0) = GetKamokuTax91(rsWork, 980300)
+                YosanGK417(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU)
+                day9917(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU)
+                day9817(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU)
+                day9717(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU)
+                day9117(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU)
+                YosanGK418(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU)
+                day9918(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU)
+                day9818(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU)
+                day9718(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU)
+                day9118(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU)
+                YosanGK420(0) = GetKamokuTotal(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
+                day9920(0) = GetKamokuTax99(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
+                day9820(0) = GetKamokuTax98(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
+                day9720(0) = GetKamokuTax97(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
+                day9120(0) = GetKamokuTax91(rsWork, ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
 
                 '当期活動収支差額
                 YosanGK(0) = (YosanGK413(0) - YosanGK414(0)) + (YosanGK415(0) - YosanGK416(0)) + (YosanGK417(0) - YosanGK418(0)) - YosanGK420(0)
@@ -327,7 +327,7 @@ Partial Friend Class frmEnt_Yosan
                 ' The difference is stored under 980400. A missing row is created with
                 ' ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU as its code.
                 rsYosan.MoveFirst()
-                rsYosan.Find("固定コード = " & 980400)
+                rsYosan.Find("固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU)
                 If rsYosan.EOF Then
                     rsYosan.AddNew()
                     rsYosan.Fields("固定コード").Value = ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU
@@ -344,7 +344,7 @@ Partial Friend Class frmEnt_Yosan
                 ' The stored 980401 row is read as the starting amount. A missing row or a null
                 ' field counts as 0.
                 rsYosan.MoveFirst()
-                rsYosan.Find("固定コード = " & 980401)
+                rsYosan.Find("固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA)
 
                 If rsYosan.EOF Then
                     YosanGK413Kurai(0) = 0
@@ -370,7 +370,7 @@ Partial Friend Class frmEnt_Yosan
                 ' A missing 980402 row is created with
                 ' ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA as its code.
                 rsYosan.MoveFirst()
-                rsYosan.Find("固定コード = " & 980402)
+                rsYosan.Find("固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA)
                 If rsYosan.EOF Then
                     rsYosan.AddNew()
                     rsYosan.Fields("固定コード").Value = ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA

@@ -345,41 +345,41 @@ Partial Friend Class frmEnt_Yosan
                     ' The income and expenditure totals of the three activity groups are read only
                     ' after the parent loop, so they are fetched after every parent row has been
                     ' updated.
-                    ZenkiYosanJigyou = PubGetPriceInfo(980001, SetUpNo)
-                    Tax99ZenkiYosanJigyou = PubGetTax99Info(980001, SetUpNo)
-                    Tax98ZenkiYosanJigyou = PubGetTax98Info(980001, SetUpNo)
-                    Tax97ZenkiYosanJigyou = PubGetTax97Info(980001, SetUpNo)
-                    Tax91ZenkiYosanJigyou = PubGetTax91Info(980001, SetUpNo)
+                    ZenkiYosanJigyou = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU, SetUpNo)
+                    Tax99ZenkiYosanJigyou = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU, SetUpNo)
+                    Tax98ZenkiYosanJigyou = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU, SetUpNo)
+                    Tax97ZenkiYosanJigyou = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU, SetUpNo)
+                    Tax91ZenkiYosanJigyou = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU, SetUpNo)
 
-                    ZenkiYosanJigyouShishutu = PubGetPriceInfo(980002, SetUpNo)
-                    Tax99ZenkiYosanJigyouShishutu = PubGetTax99Info(980002, SetUpNo)
-                    Tax98ZenkiYosanJigyouShishutu = PubGetTax98Info(980002, SetUpNo)
-                    Tax97ZenkiYosanJigyouShishutu = PubGetTax97Info(980002, SetUpNo)
-                    Tax91ZenkiYosanJigyouShishutu = PubGetTax91Info(980002, SetUpNo)
+                    ZenkiYosanJigyouShishutu = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU, SetUpNo)
+                    Tax99ZenkiYosanJigyouShishutu = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU, SetUpNo)
+                    Tax98ZenkiYosanJigyouShishutu = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU, SetUpNo)
+                    Tax97ZenkiYosanJigyouShishutu = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU, SetUpNo)
+                    Tax91ZenkiYosanJigyouShishutu = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU, SetUpNo)
 
-                    ZenkiYosanSisetsu = PubGetPriceInfo(980101, SetUpNo)
-                    Tax99ZenkiYosanSisetsu = PubGetTax99Info(980101, SetUpNo)
-                    Tax98ZenkiYosanSisetsu = PubGetTax98Info(980101, SetUpNo)
-                    Tax97ZenkiYosanSisetsu = PubGetTax97Info(980101, SetUpNo)
-                    Tax91ZenkiYosanSisetsu = PubGetTax91Info(980101, SetUpNo)
+                    ZenkiYosanSisetsu = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU, SetUpNo)
+                    Tax99ZenkiYosanSisetsu = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU, SetUpNo)
+                    Tax98ZenkiYosanSisetsu = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU, SetUpNo)
+                    Tax97ZenkiYosanSisetsu = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU, SetUpNo)
+                    Tax91ZenkiYosanSisetsu = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU, SetUpNo)
 
-                    ZenkiYosanSisetsuShishutu = PubGetPriceInfo(980102, SetUpNo)
-                    Tax99ZenkiYosanSisetsuShishutu = PubGetTax99Info(980102, SetUpNo)
-                    Tax98ZenkiYosanSisetsuShishutu = PubGetTax98Info(980102, SetUpNo)
-                    Tax97ZenkiYosanSisetsuShishutu = PubGetTax97Info(980102, SetUpNo)
-                    Tax91ZenkiYosanSisetsuShishutu = PubGetTax91Info(980102, SetUpNo)
+                    ZenkiYosanSisetsuShishutu = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU, SetUpNo)
+                    Tax99ZenkiYosanSisetsuShishutu = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU, SetUpNo)
+                    Tax98ZenkiYosanSisetsuShishutu = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU, SetUpNo)
+                    Tax97ZenkiYosanSisetsuShishutu = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU, SetUpNo)
+                    Tax91ZenkiYosanSisetsuShishutu = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU, SetUpNo)
 
-                    ZenkiYosanSonota = PubGetPriceInfo(980201, SetUpNo)
-                    Tax99ZenkiYosanSonota = PubGetTax99Info(980201, SetUpNo)
-                    Tax98ZenkiYosanSonota = PubGetTax98Info(980201, SetUpNo)
-                    Tax97ZenkiYosanSonota = PubGetTax97Info(980201, SetUpNo)
-                    Tax91ZenkiYosanSonota = PubGetTax91Info(980201, SetUpNo)
+                    ZenkiYosanSonota = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU, SetUpNo)
+                    Tax99ZenkiYosanSonota = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU, SetUpNo)
+                    Tax98ZenkiYosanSonota = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU, SetUpNo)
+                    Tax97ZenkiYosanSonota = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU, SetUpNo)
+                    Tax91ZenkiYosanSonota = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU, SetUpNo)
 
-                    ZenkiYosanSonotaShishutu = PubGetPriceInfo(980202, SetUpNo)
-                    Tax99ZenkiYosanSonotaShishutu = PubGetTax99Info(980202, SetUpNo)
-                    Tax98ZenkiYosanSonotaShishutu = PubGetTax98Info(980202, SetUpNo)
-                    Tax97ZenkiYosanSonotaShishutu = PubGetTax97Info(980202, SetUpNo)
-                    Tax91ZenkiYosanSonotaShishutu = PubGetTax91Info(980202, SetUpNo)
+                    ZenkiYosanSonotaShishutu = PubGetPriceInfo(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU, SetUpNo)
+                    Tax99ZenkiYosanSonotaShishutu = PubGetTax99Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU, SetUpNo)
+                    Tax98ZenkiYosanSonotaShishutu = PubGetTax98Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU, SetUpNo)
+                    Tax97ZenkiYosanSonotaShishutu = PubGetTax97Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU, SetUpNo)
+                    Tax91ZenkiYosanSonotaShishutu = PubGetTax91Info(ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU, SetUpNo)
 
                     '**************事業活動収支差額マスター登録設定*******************
                     .MoveFirst()
@@ -563,7 +563,7 @@ Partial Friend Class frmEnt_Yosan
 
                     ' These values come from the grid, not from the recordset. If the row is not
                     ' found, the totals keep their declared value of 0.
-                    KoutinToFrom = GetTargetRow(980300)
+                    KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI)
 
                     If KoutinToFrom >= 0 Then
                         If optEditZenYosan.Checked = False Then
@@ -584,7 +584,7 @@ Partial Friend Class frmEnt_Yosan
                     ' A fresh instance per save keeps amounts from an earlier call from being
                     ' subtracted again.
                     st = New stYosanKingaku
-                    KoutinToFrom = GetTargetRow(980350)
+                    KoutinToFrom = GetTargetRow(ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI_FURIKAE)
 
                     If KoutinToFrom >= 0 Then
                         If optEditZenYosan.Checked = False Then
@@ -684,7 +684,7 @@ Partial Friend Class frmEnt_Yosan
                     ' these lookups never pick up another set. A missing row or a NULL column
                     ' counts as 0.
                     .MoveFirst()
-                    .Find("固定コード = " & 980401)
+                    .Find("固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA)
                     If .EOF = False Then
 
                         'IsDBNULLしないと、空の時エラー
@@ -704,7 +704,7 @@ Partial Friend Class frmEnt_Yosan
                     End If
 
                     .MoveFirst()
-                    .Find("固定コード = " & 990310)
+                    .Find("固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_GAPPEI)
                     If .EOF = False Then
 
                         TotalToukimatsuTouzansaga = If(IsDBNull(.Fields("予算額").Value), 0, CDec(.Fields("予算額").Value))
@@ -726,7 +726,7 @@ Partial Friend Class frmEnt_Yosan
                     .MoveFirst()
                     ' If no row is found here, a new one is added under KAMOKU_TOUKIMATU_ZANDAKA
                     ' for this business type and set number.
-                    .Find("固定コード =  " & 980402)
+                    .Find("固定コード =  " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA)
 
                     If .EOF Then
                         .AddNew()
