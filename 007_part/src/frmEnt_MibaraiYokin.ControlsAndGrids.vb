@@ -595,7 +595,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine("  M_科目")
         SQL.AppendLine("WHERE")
         ' Only accounts whose 集計先コード is 90200 appear in this grid.
-        SQL.AppendLine("  集計先コード = " & 90200)
+        SQL.AppendLine("  集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
         SQL.AppendLine("  AND 事業区分=" & BusinessType.ToString)
         SQL.AppendLine("ORDER BY")
         ' The sort follows the radio buttons: account code when OptionCode is checked, otherwise

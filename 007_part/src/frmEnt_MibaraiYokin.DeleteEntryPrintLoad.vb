@@ -232,7 +232,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine("WHERE")
         ' Each count must use the same filter as the matching row query below. Both counts are
         ' passed to XlsPrint together with those rows.
-        SQL.AppendLine(" 集計先コード = " & CStr(90200))
+        SQL.AppendLine(" 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI))
         SQL.AppendLine(" AND 事業区分 = " & BusinessType.ToString)
 
         'oradodb設定
@@ -256,11 +256,11 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine(" M_科目")
         SQL.AppendLine("WHERE")
         SQL.AppendLine(" (")
-        SQL.AppendLine(" 集計先コード = " & CStr(10121))
-        SQL.AppendLine(" OR 集計先コード = " & CStr(10131))
-        SQL.AppendLine(" OR 集計先コード = " & CStr(10151))
-        SQL.AppendLine(" OR 集計先コード = " & CStr(10171))
-        SQL.AppendLine(" OR 集計先コード = " & CStr(10191))
+        SQL.AppendLine(" 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN))
+        SQL.AppendLine(" OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN))
+        SQL.AppendLine(" OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN))
+        SQL.AppendLine(" OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE))
+        SQL.AppendLine(" OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN))
         SQL.AppendLine(" )")
         SQL.AppendLine(" AND 事業区分 = " & BusinessType.ToString)
 
@@ -285,7 +285,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine("FROM")
         SQL.AppendLine("  M_科目")
         SQL.AppendLine("WHERE")
-        SQL.AppendLine("  集計先コード = " & CStr(90200))
+        SQL.AppendLine("  集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI))
         SQL.AppendLine("  AND 事業区分 = " & BusinessType.ToString)
 
         ' The sort order comes from the radio button: account code when OptionCode is checked,
@@ -314,11 +314,11 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine("  M_科目")
         SQL.AppendLine("WHERE")
         SQL.AppendLine("  (")
-        SQL.AppendLine("  集計先コード = " & CStr(10121))
-        SQL.AppendLine("  OR 集計先コード = " & CStr(10131))
-        SQL.AppendLine("  OR 集計先コード = " & CStr(10151))
-        SQL.AppendLine("  OR 集計先コード = " & CStr(10171))
-        SQL.AppendLine("  OR 集計先コード = " & CStr(10191))
+        SQL.AppendLine("  集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN))
+        SQL.AppendLine("  OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN))
+        SQL.AppendLine("  OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN))
+        SQL.AppendLine("  OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE))
+        SQL.AppendLine("  OR 集計先コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN))
         SQL.AppendLine("  )")
 
         SQL.AppendLine("  AND 事業区分 = " & BusinessType.ToString)
@@ -468,7 +468,7 @@ Partial Friend Class frmEnt_MibaraiYokin
         SQL.AppendLine("FROM")
         SQL.AppendLine("  M_科目")
         SQL.AppendLine("WHERE")
-        SQL.AppendLine("  固定コード = " & CStr(90200))
+        SQL.AppendLine("  固定コード = " & CStr(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI))
         SQL.AppendLine("  AND 事業区分 = " & BusinessType.ToString)
 
         rs2 = New ADODB.Recordset

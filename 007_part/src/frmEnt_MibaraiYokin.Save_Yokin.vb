@@ -251,27 +251,27 @@ Partial Friend Class frmEnt_MibaraiYokin
                         Rec1.Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN
                         ''2006/10/03
                         '*** 増殖分類へ集計
-                        ShukeiCode = 10121
+                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN
                     Case 1
                         Rec1.Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN
                         ''2006/10/03
                         '*** 増殖分類へ集計
-                        ShukeiCode = 10131
+                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN
                     Case 2
                         Rec1.Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN
                         ''2006/10/03
                         '*** 増殖分類へ集計
-                        ShukeiCode = 10151
+                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN
                     Case 3
                         Rec1.Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE
                         ''2006/10/03
                         '*** 増殖分類へ集計
-                        ShukeiCode = 10171
+                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE
                     Case 4
                         Rec1.Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN
                         ''2006/10/03
                         '*** 増殖分類へ集計
-                        ShukeiCode = 10191
+                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN
                 End Select
 
                 With Rec1
@@ -409,27 +409,27 @@ Partial Friend Class frmEnt_MibaraiYokin
                                         .Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN
                                         ''2006/10/03
                                         '*** 増殖分類へ集計
-                                        ShukeiCode = 10121
+                                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN
                                     Case 1
                                         .Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN
                                         ''2006/10/03
                                         '*** 増殖分類へ集計
-                                        ShukeiCode = 10131
+                                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN
                                     Case 2
                                         .Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN
                                         ''2006/10/03
                                         '*** 増殖分類へ集計
-                                        ShukeiCode = 10151
+                                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN
                                     Case 3
                                         .Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE
                                         ''2006/10/03
                                         '*** 増殖分類へ集計
-                                        ShukeiCode = 10171
+                                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE
                                     Case 4
                                         .Fields("集計先コード").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN
                                         ''2006/10/03
                                         '*** 増殖分類へ集計
-                                        ShukeiCode = 10191
+                                        ShukeiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN
                                 End Select
 
                                 .Fields("分類コード").Value = 0

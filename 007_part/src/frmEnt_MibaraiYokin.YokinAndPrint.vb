@@ -28,11 +28,11 @@ Partial Friend Class frmEnt_MibaraiYokin
         sq.AppendLine("  (")
         ' These 集計先コード values must match the cases in GetYokinClassName; a code missing there
         ' prints a blank group heading.
-        sq.AppendLine("  M_科目.集計先コード = " & 10121)
-        sq.AppendLine("  OR M_科目.集計先コード = " & 10131)
-        sq.AppendLine("  OR M_科目.集計先コード = " & 10151)
-        sq.AppendLine("  OR M_科目.集計先コード = " & 10171)
-        sq.AppendLine("  OR M_科目.集計先コード = " & 10191)
+        sq.AppendLine("  M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN)
+        sq.AppendLine("  OR M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN)
+        sq.AppendLine("  OR M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN)
+        sq.AppendLine("  OR M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE)
+        sq.AppendLine("  OR M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN)
         sq.AppendLine("  )")
         sq.AppendLine("  AND M_科目.事業区分 = " & BusinessType.ToString)
         sq.AppendLine("ORDER BY")
@@ -274,15 +274,15 @@ Partial Friend Class frmEnt_MibaraiYokin
 
         ' Any other code falls through and returns an empty string.
         Select Case Syukei
-            Case 10121
+            Case ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TOUZA_YOKIN
                 Klass = "当座預金"
-            Case 10131
+            Case ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_FUTU_YOKIN
                 Klass = "普通預金"
-            Case 10151
+            Case ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_YOKIN
                 Klass = "定期預金"
-            Case 10171
+            Case ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TEIKI_TUMITATE
                 Klass = "定期積立"
-            Case 10191
+            Case ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_TUTI_YOKIN
                 Klass = "通知預金"
         End Select
 
@@ -308,7 +308,7 @@ Partial Friend Class frmEnt_MibaraiYokin
             sq.AppendLine("FROM")
             sq.AppendLine("  M_科目")
             sq.AppendLine("WHERE")
-            sq.AppendLine("  集計先コード = " & 90200)
+            sq.AppendLine("  集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
             sq.AppendLine("  AND 事業区分 = " & BusinessType.ToString)
 
             '科目テーブルを検索
