@@ -130,9 +130,9 @@ Partial Friend Class frmEnt_Bank
 
     End If
 
-    ' ViewShiharaiSaki repeats 90200 and 90899 as literals in its account query, so changing these
+    ' ViewShiharaiSaki names 90200 and 90899 itself in its account query, so changing these
     ' fields alone does not change which accounts are listed.
-    Me.MibaraiCode = 90200 '未払金勘定コード
+    Me.MibaraiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI '未払金勘定コード
     Me.SonotaCode = 90899 '未払金その他勘定コード
 
     Me.lblKeiri.Text = " ｻｰﾋﾞｽ区分：【 " & GetKeiriName() & " 】"
@@ -273,7 +273,7 @@ Partial Friend Class frmEnt_Bank
         SQL.AppendLine("FROM")
         SQL.AppendLine("  M_科目")
         SQL.AppendLine("WHERE")
-        SQL.AppendLine("  集計先コード = " & 90200)
+        SQL.AppendLine("  集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
         SQL.AppendLine("  AND M_科目.固定コード <> " & 90899)
         SQL.AppendLine("  AND M_科目.使用 = True")
         SQL.AppendLine("  AND 事業区分 = " & BusinessType.ToString())

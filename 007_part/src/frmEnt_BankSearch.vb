@@ -124,7 +124,7 @@ Friend Class frmEnt_BankSearch
 			SQL.AppendLine("FROM")
 			SQL.AppendLine("  M_科目")
 			SQL.AppendLine("WHERE")
-			SQL.AppendLine("  集計先コード = " & 90200)
+			SQL.AppendLine("  集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
 			SQL.AppendLine("  AND M_科目.固定コード <> " & 90900)
 			' Quotes are doubled so the search text stays inside the literal. % on both ends makes
 			' this a "contains" match.
@@ -160,7 +160,7 @@ Friend Class frmEnt_BankSearch
 			SQL.AppendLine("FROM")
 			SQL.AppendLine("  M_科目")
 			SQL.AppendLine("WHERE")
-			SQL.AppendLine("  集計先コード = " & 90200)
+			SQL.AppendLine("  集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
 			SQL.AppendLine("  AND M_科目.固定コード <> " & 90900)
 			SQL.AppendLine("  AND M_科目.科目名 Like '%" & Replace(Me.txtSearch.Text, "'", "''") & "%'")
 			SQL.AppendLine("  AND M_科目.使用 = True")
