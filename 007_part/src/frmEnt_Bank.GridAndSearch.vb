@@ -181,13 +181,13 @@ Partial Friend Class frmEnt_Bank
         Dim KeyCode As Integer = eventArgs.KeyCode
         ' KeyData divided by &H10000 leaves the modifier flags, such as Shift as 1, Control as 2
         ' and Alt as 4. Only the key code is passed on.
-        Dim KeyCodekeyData As Integer = eventArgs.KeyData \ &H10000
+        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         Call KeyDown_Handl((KeyCode))
     End Sub
 
     Private Sub cmbPart_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles cmbPart.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim KeyCodekeyData As Integer = eventArgs.KeyData \ &H10000
+        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         Call KeyDown_Handl((KeyCode))
     End Sub
 
@@ -260,13 +260,13 @@ Partial Friend Class frmEnt_Bank
 
     Private Sub cmbShopName_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles cmbShopName.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim KeyCodekeyData As Integer = eventArgs.KeyData \ &H10000
+        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         Call KeyDown_Handl(KeyCode)
     End Sub
 
     Private Sub cmbType_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles cmbType.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
-        Dim KeyCodekeyData As Integer = eventArgs.KeyData \ &H10000
+        Dim Shift As Integer = eventArgs.KeyData \ &H10000
         Call KeyDown_Handl(KeyCode)
     End Sub
 
