@@ -1,4 +1,4 @@
-' 007 年次更新 and 分析 (issue 14): on a data folder made from 007_part/data, an April voucher posted by 007's 再計算
+' 007 年次更新 and 分析: on a data folder made from 007_part/data, an April voucher posted by 007's 再計算
 ' and closed by its 月次更新 step (SetZandaka), a May voucher posted, a budget in 予算額1; then the next-year file,
 ' 発生額推移 (TRANSFORM ... PIVOT, read from frmPreview) and 予算管理 (its grid).
 Public Class Part007AnnualTests
