@@ -185,7 +185,7 @@ Namespace ADODB
                 Else
                     For Each c In ColumnsOf(t(0))
                         If col IsNot Nothing AndAlso Not String.Equals(CStr(col), c.Name, StringComparison.OrdinalIgnoreCase) Then Continue For
-                        rows.Add(New Object() {t(0), c.Name, CInt(JetSql.AdoTypeOf(c.DeclType))})
+                        rows.Add(New Object() {t(0), c.Name, JetSql.AdoTypeOf(c.DeclType)})
                     Next
                 End If
             Next
