@@ -5,7 +5,7 @@ Namespace AdvanceSoftware.VBReport7
     Public Class ReportDocument
         Friend ReadOnly Pages As New List(Of ReportPage)
 
-        ''' <summary>Every page as text: a "[sheet] page n" line, then one "name&lt;TAB&gt;value" line per cell.</summary>
+        ''' <summary>One page as text: one "name&lt;TAB&gt;value" line per cell that has a value.</summary>
         Friend Function PageText(index As Integer) As String
             Dim sb As New System.Text.StringBuilder
             For Each c As Xls.CellRef In Pages(index).Cells
