@@ -21,7 +21,7 @@ Partial Friend Class frmKaijiKyoten
         EditGrid.RowCount = GRID_MAX_LINES
         EditGrid.ColumnCount = 6
         Me.EditGridWidth(100)
-        Mode_State = 0
+        Mode_State = MODE_ADD_NEW
         EditGrid_SelChange(EditGrid, New System.EventArgs())
 
         FrameTop.Enabled = True

@@ -455,7 +455,7 @@ Partial Friend Class frmKaijiKyoten
     '------------------------------------------------------------------------------------
     Private Sub ComboBoxKaijiBunrui_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBoxKaijiBunrui.KeyPress
         ' In mode 2, Enter is left to the combo and focus does not move to the grid.
-        If e.KeyChar = ChrW(Keys.Enter) AndAlso Mode_State <> 2 Then
+        If e.KeyChar = ChrW(Keys.Enter) AndAlso Mode_State <> MODE_VIEW Then
 
             Me.EditGrid.Item(2, 0).Selected = True
             SelectNextControl(Me.ActiveControl, True, True, True, True)

@@ -281,7 +281,7 @@ Partial Friend Class frmKaijiKyoten
         If KeyAscii = System.Windows.Forms.Keys.Return Then
 
             ' In mode 2 Enter is not intercepted and passes on to the combo box.
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
                 EditGrid(2, 0).Selected = True
 
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
@@ -305,7 +305,7 @@ Partial Friend Class frmKaijiKyoten
 		Dim ComboBox As System.Windows.Forms.ComboBox = Sender
         Dim KeyAscii As Integer = Asc(e.KeyChar)
         If KeyAscii = System.Windows.Forms.Keys.Return Then
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
                 EditGrid(2, 0).Selected = True
 
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
@@ -601,7 +601,7 @@ Err_:
 	
 	Private Sub txtTitleSetForcus(ByRef Index As Integer, ByRef KeyAscii As Integer)
 		If KeyAscii = 13 Then
-			If Mode_State <> 2 Then
+			If Mode_State <> MODE_VIEW Then
 				' ProgramRanning is True only while focus is being moved from here.
 				ProgramRanning = True
 				If Index = 0 Then
@@ -667,7 +667,7 @@ Err_:
                 EditGrid(ColIndex, 0).Selected = True
 
                 ' In mode 2 nothing is saved, and only the row-0 cell of the column is reselected.
-                If Mode_State <> 2 Then
+                If Mode_State <> MODE_VIEW Then
                     ' The current cell must be the name column of a triple, so ColIndex - 2 is its
                     ' code column. A non-numeric code there marks a new location, which takes its
                     ' id from MGroupMAXID.

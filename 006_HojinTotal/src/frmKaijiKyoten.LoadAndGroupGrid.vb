@@ -66,7 +66,7 @@ Partial Friend Class frmKaijiKyoten
             EditGridWidth(100)
             ' Mode_State 2 is the read-only state. The move, add, blank-insert and item-delete
             ' handlers do nothing to the grid while it holds.
-            Mode_State = 2
+            Mode_State = MODE_VIEW
             EditCodeType = 0
             Me.EditGrid.Item(2, 0).Selected = True
             CountEditFlag = True
@@ -195,7 +195,7 @@ Partial Friend Class frmKaijiKyoten
             Me.LabelJigyopuServiceName.Text = ""
             ' The form opens read-only. The edit button is what switches to Mode_State 1 and
             ' enables the frame and tree.
-            Mode_State = 2
+            Mode_State = MODE_VIEW
             Me.FrameTop.Enabled = False
             Me.TreeView1.Enabled = False
 
@@ -543,7 +543,7 @@ Partial Friend Class frmKaijiKyoten
     Private Sub btnMoveLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveLeft.Click
 
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
 
             ' Drawing is suspended during the move and full-grid update. The Finally block turns
             ' it back on even if either call throws.
@@ -571,7 +571,7 @@ Partial Friend Class frmKaijiKyoten
     Private Sub btnMoveRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveRiht.Click
 
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
 
             SetRedraw(EditGrid.Handle, 0)
             Try
@@ -604,7 +604,7 @@ Partial Friend Class frmKaijiKyoten
         End If
 
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
 
             SetRedraw(EditGrid.Handle, 0)
             SetRedraw(Me.TreeView1.Handle, 0)
@@ -700,7 +700,7 @@ Partial Friend Class frmKaijiKyoten
         End If
 
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
 
             SetRedraw(EditGrid.Handle, 0)
             Try
@@ -732,7 +732,7 @@ Partial Friend Class frmKaijiKyoten
         Try
 
             EditGrid.MultiSelect = False
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
 
                 '編集グリッドにブランクを追加する
                 BlankAddIn()
@@ -758,7 +758,7 @@ Partial Friend Class frmKaijiKyoten
         End If
 
         EditGrid.MultiSelect = False
-        If Mode_State = 2 Then
+        If Mode_State = MODE_VIEW Then
             Exit Sub
         End If
 
@@ -806,7 +806,7 @@ Partial Friend Class frmKaijiKyoten
         EditGrid.CurrentCell = EditGrid.Item(2, 0)
 
         ' Mode 1 is the editing state that the move and add buttons require.
-        Mode_State = 1
+        Mode_State = MODE_EDITION
 
         Me.FrameTop.Enabled = True
         Me.TreeView1.Enabled = True

@@ -18,7 +18,7 @@ Partial Friend Class frmMas_Group2
            If FrameTop.Enabled = True Then
                EditGrid.MultiSelect = False
                '選択グループの新規追加、選択グループの内容編集時
-               If Mode_State <> 2 Then
+               If Mode_State <> MODE_VIEW Then
 
                    ' Redraw stays off for both controls while rows are added; Finally turns it
                    ' back on even if an add raises.
@@ -119,7 +119,7 @@ Partial Friend Class frmMas_Group2
            If FrameTop.Enabled = True Then
                EditGrid.MultiSelect = False
                '選択グループの新規追加、選択グループの内容編集時
-               If Mode_State <> 2 Then
+               If Mode_State <> MODE_VIEW Then
 
                    SetRedraw(EditGrid.Handle, 0)
 
@@ -143,7 +143,7 @@ Partial Friend Class frmMas_Group2
                SetRedraw(EditGrid.Handle, 0)
                Try
                    EditGrid.MultiSelect = False
-                   If Mode_State <> 2 Then
+                   If Mode_State <> MODE_VIEW Then
                        BlankAddIn()
                        Call EditGridEntry()
                    End If
@@ -170,7 +170,7 @@ Partial Friend Class frmMas_Group2
 
            If FrameTop.Enabled = True Then
                EditGrid.MultiSelect = False
-               If Mode_State <> 2 Then
+               If Mode_State <> MODE_VIEW Then
                    ' The grid is rebuilt only when DeleteKeiri reports a deletion.
                    If DeleteKeiri() = True Then
 
@@ -206,7 +206,7 @@ Partial Friend Class frmMas_Group2
            EditGrid.CurrentCell = EditGrid(2, 0)
 
            '編集モードは選択グループの編集
-           Mode_State = 1
+           Mode_State = MODE_EDITION
            FrameTop.Enabled = True
            TreeView1.Enabled = True
 
@@ -259,7 +259,7 @@ Partial Friend Class frmMas_Group2
 
            Call EditGridWidth(100)
 
-           Mode_State = 0
+           Mode_State = MODE_ADD_NEW
 
            EditGrid_SelChange(EditGrid, New System.EventArgs())
 

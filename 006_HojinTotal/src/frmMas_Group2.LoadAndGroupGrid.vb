@@ -20,7 +20,7 @@ Partial Friend Class frmMas_Group2
                 EditGrid(iCol, 0).Selected = True
                 ' Nothing is saved while Mode_State is 2, the value set at load and after a
                 ' delete.
-                If Mode_State <> 2 Then
+                If Mode_State <> MODE_VIEW Then
                     ' This expects the current cell to be in a title column, because column 0 or 1
                     ' would give a negative index. A Code header that is not numeric gets a code
                     ' from MGroupMAXID before the lookup.
@@ -87,7 +87,7 @@ Partial Friend Class frmMas_Group2
         Dim iCol As Integer
         Dim rsSave As ADODB.Recordset
         With EditGrid
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
                 iCol = .CurrentCell.ColumnIndex
                 ' This only acts on a title column (2, 5, 8 and so on), and only once row 1 of
                 ' that column has a value. The Code and the flag sit in the two columns to its
@@ -178,7 +178,7 @@ Partial Friend Class frmMas_Group2
 
             ' This returns the form to its load-time state, with no type chosen and mode 2, so
             ' edits are not written.
-            Mode_State = 2
+            Mode_State = MODE_VIEW
             EditCodeType = 0
             EditGrid(2, 0).Selected = True
             CountEditFlag = True
@@ -300,7 +300,7 @@ Partial Friend Class frmMas_Group2
             optPaperSize_A3.Checked = False
             ' Load starts idle: the top frame and the tree stay disabled, and title, flag and move
             ' actions write nothing.
-            Mode_State = 2
+            Mode_State = MODE_VIEW
             FrameTop.Enabled = False
             TreeView1.Enabled = False
             '行ヘッダーをカスタム行に変更
@@ -615,7 +615,7 @@ Partial Friend Class frmMas_Group2
 
     Private Sub btnMoveLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveLeft.Click
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             ' 再描画を止める
             SetRedraw(EditGrid.Handle, 0)
             Try
@@ -632,7 +632,7 @@ Partial Friend Class frmMas_Group2
 
     Private Sub btnMoveRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveRiht.Click
         EditGrid.MultiSelect = False
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             ' 再描画を止める
             SetRedraw(EditGrid.Handle, 0)
             Try

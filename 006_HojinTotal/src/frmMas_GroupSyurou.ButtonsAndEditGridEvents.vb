@@ -205,7 +205,7 @@ Partial Friend Class frmMas_GroupSyurou
         ' Nothing moves while Mode_State is 2, but the selection handler still runs at the end.
         EditGrid.MultiSelect = False
 
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             ' 再描画を無効
             Call SetRedraw(EditGrid.Handle, False)
 
@@ -240,7 +240,7 @@ Partial Friend Class frmMas_GroupSyurou
     Private Sub btnMoveRight_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMoveRiht.Click
         EditGrid.MultiSelect = False
 
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             ' 再描画を無効
             Call SetRedraw(EditGrid.Handle, False)
 
@@ -282,7 +282,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         EditGrid.MultiSelect = False
 
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             ' 再描画を無効
             Call SetRedraw(EditGrid.Handle, False)
             Call SetRedraw(TreeView1.Handle, False)
@@ -393,7 +393,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         EditGrid.MultiSelect = False
 
-        If Mode_State <> 2 Then
+        If Mode_State <> MODE_VIEW Then
             '３列、１大項目　なのでselect Caseは不要
             If EditGrid.CurrentCell Is Nothing = False Then
                 ' Integer division maps columns to three-column blocks: columns 0 to 2 give 0, and
@@ -449,7 +449,7 @@ Partial Friend Class frmMas_GroupSyurou
 
             EditGrid.MultiSelect = False
 
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
                 Call BlankAddIn()
 
                 '空白項目追加処理時、入力済みデータをグリッドに転送する
@@ -496,7 +496,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         EditGrid.MultiSelect = False
 
-        If Mode_State = 2 Then Exit Sub
+        If Mode_State = MODE_VIEW Then Exit Sub
 
         ' When DeleteKeiri returns False, nothing is transferred and the selection handler is not
         ' called.
@@ -548,7 +548,7 @@ Partial Friend Class frmMas_GroupSyurou
         CountEditFlag = True
 
         ' 1 marks editing; btnVotesIns uses 0 for a new group.
-        Mode_State = 1
+        Mode_State = MODE_EDITION
 
         FrameTop.Enabled = True
         TreeView1.Enabled = True
@@ -614,7 +614,7 @@ Partial Friend Class frmMas_GroupSyurou
         EditGrid.ColumnCount = 6
         Call EditGridWidth(100)
 
-        Mode_State = 0
+        Mode_State = MODE_ADD_NEW
 
         EditGrid_SelChange(EditGrid, New System.EventArgs())
 

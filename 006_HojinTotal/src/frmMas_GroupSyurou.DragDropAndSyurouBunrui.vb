@@ -673,7 +673,7 @@ Partial Friend Class frmMas_GroupSyurou
         KeyAsc = Asc(e.KeyChar)
         ' 13 is Enter. In Mode_State 2 the key is passed through unchanged.
         If KeyAsc = 13 Then
-            If Mode_State = 2 Then
+            If Mode_State = MODE_VIEW Then
             Else
                 EditGrid(2, 0).Selected = True
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)

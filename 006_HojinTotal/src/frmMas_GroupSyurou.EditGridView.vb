@@ -570,7 +570,7 @@ Partial Friend Class frmMas_GroupSyurou
         'Enterキーが押されたときは名称ブックに行く
         If KeyAscii = System.Windows.Forms.Keys.Enter Then        'Enterキーが押されたときは名称ブックに行く
             '編集モード以外はタブ印刷タイプに移動する
-            If Not Mode_State = 2 Then
+            If Not Mode_State = MODE_VIEW Then
                 ' Enter selects the third cell of row 0, which is the first visible name cell, and
                 ' moves to the next control, unless Mode_State is 2.
                 EditGrid.Item(2, 0).Selected = True
@@ -606,7 +606,7 @@ Partial Friend Class frmMas_GroupSyurou
 
         If KeyAscii = System.Windows.Forms.Keys.Enter Then        'Enterキーが押されたときは名称ブックに行く
             '編集モード以外はタブ印刷タイプに移動する
-            If Not Mode_State = 2 Then
+            If Not Mode_State = MODE_VIEW Then
                 EditGrid.Item(2, 0).Selected = True
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
                 e.Handled = True

@@ -55,7 +55,7 @@ Partial Friend Class frmMas_GroupSyurou
         If KeyAscii = 13 Then
             ' In Mode_State 2, Enter moves no focus. ProgramRanning is True only while code makes
             ' the focus change.
-            If Mode_State <> 2 Then
+            If Mode_State <> MODE_VIEW Then
                 ProgramRanning = True
                 If Index = 0 Then
                     txtColTitle2.Focus()
@@ -113,7 +113,7 @@ Partial Friend Class frmMas_GroupSyurou
         Try
             With EditGrid
                 EditGrid.Item(Col_i, 0).Selected = True
-                If Mode_State <> 2 Then
+                If Mode_State <> MODE_VIEW Then
                     ' Each group is a triple of columns. The header two left of the title holds
                     ' the group Code, the next holds the paper-size check state, and the third
                     ' shows the title. A header that is not a number means the group has no Code
@@ -201,7 +201,7 @@ Partial Friend Class frmMas_GroupSyurou
     Private Sub CheckBreakedown_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         With EditGrid
             ' In Mode_State 2 nothing is written to the database.
-            If Mode_State = 2 Then Exit Sub
+            If Mode_State = MODE_VIEW Then Exit Sub
             Dim col As Integer
             col = .CurrentCell.ColumnIndex
             ' Acts only on title columns, where (col + 1) Mod 3 = 0, that is columns 2, 5, 8 and
@@ -286,7 +286,7 @@ Partial Friend Class frmMas_GroupSyurou
                 EditGrid.ColumnCount = 6
                 Call EditGridWidth(100)
                 ' Returns to the load state: no group open, edits blocked, 種別 0.
-                Mode_State = 2
+                Mode_State = MODE_VIEW
                 EditCodeType = 0
                 EditGrid.Item(2, 0).Selected = True
                 CountEditFlag = True
@@ -440,7 +440,7 @@ Partial Friend Class frmMas_GroupSyurou
             txtColTitle2.Text = ""
             optPaperSize_A4V.Checked = True
             optPaperSize_A3.Checked = False
-            Mode_State = 2
+            Mode_State = MODE_VIEW
             FrameTop.Enabled = False
             TreeView1.Enabled = False
 
