@@ -259,18 +259,18 @@ Partial Friend Class frmMas_Group2
         Dim strSQL As StringBuilder
         '部門データ削除処理
         strSQL = New StringBuilder
-        CType(strSQL, StringBuilder).AppendLine("SELECT")
-        CType(strSQL, StringBuilder).AppendLine("  Code,")
-        CType(strSQL, StringBuilder).AppendLine("  グループデータ")
-        CType(strSQL, StringBuilder).AppendLine("FROM")
-        CType(strSQL, StringBuilder).AppendLine("  M_グループ")
-        CType(strSQL, StringBuilder).AppendLine("WHERE")
-        CType(strSQL, StringBuilder).AppendLine("  Code = " & Val(Code))
-        CType(strSQL, StringBuilder).AppendLine("  AND 種別 = " & EditCodeType.ToString)
+        strSQL.AppendLine("SELECT")
+        strSQL.AppendLine("  Code,")
+        strSQL.AppendLine("  グループデータ")
+        strSQL.AppendLine("FROM")
+        strSQL.AppendLine("  M_グループ")
+        strSQL.AppendLine("WHERE")
+        strSQL.AppendLine("  Code = " & Val(Code))
+        strSQL.AppendLine("  AND 種別 = " & EditCodeType.ToString)
 
 
         Dim upRecordset As Recordset = New Recordset
-        upRecordset.Open(CType(strSQL, StringBuilder).ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        upRecordset.Open(strSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
         Try
             If upRecordset.EOF = False Then
@@ -310,13 +310,13 @@ Partial Friend Class frmMas_Group2
     '部門の最後の種別を取得する
     Private Function getMAXType() As Integer
         Dim strSQL = New StringBuilder
-        CType(strSQL, StringBuilder).AppendLine("SELECT")
-        CType(strSQL, StringBuilder).AppendLine("  MAX(種別) AS 種別の最大")
-        CType(strSQL, StringBuilder).AppendLine("FROM")
-        CType(strSQL, StringBuilder).AppendLine("  M_グループ")
+        strSQL.AppendLine("SELECT")
+        strSQL.AppendLine("  MAX(種別) AS 種別の最大")
+        strSQL.AppendLine("FROM")
+        strSQL.AppendLine("  M_グループ")
 
         Dim refCodeMaxType As Recordset = New Recordset
-        refCodeMaxType.Open(CType(strSQL, StringBuilder).ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        refCodeMaxType.Open(strSQL.ToString, DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Try
 
             getMAXType = If(IsDBNull(refCodeMaxType.Fields("種別の最大").Value), 0, refCodeMaxType.Fields("種別の最大").Value) + 1
@@ -406,23 +406,23 @@ Partial Friend Class frmMas_Group2
         End If
 
         strSQL = New System.Text.StringBuilder
-        CType(strSQL, System.Text.StringBuilder).AppendLine("SELECT")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  Code,")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  グループ名,")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  種別,")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  表示順番")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("FROM")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  M_グループ")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  WHERE")
+        strSQL.AppendLine("SELECT")
+        strSQL.AppendLine("  Code,")
+        strSQL.AppendLine("  グループ名,")
+        strSQL.AppendLine("  種別,")
+        strSQL.AppendLine("  表示順番")
+        strSQL.AppendLine("FROM")
+        strSQL.AppendLine("  M_グループ")
+        strSQL.AppendLine("  WHERE")
         ' The group name is kept in a record whose Code is the negated 種別 and whose 表示順番 is 0; for
         ' 種別 5 that is Code -5.
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  Code = " & (EditCodeType * -1))
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  AND 種別 = " & EditCodeType)
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  AND 表示順番 = 0")
+        strSQL.AppendLine("  Code = " & (EditCodeType * -1))
+        strSQL.AppendLine("  AND 種別 = " & EditCodeType)
+        strSQL.AppendLine("  AND 表示順番 = 0")
 
         'UPdatebleなレコードセット作成
         upRecordset = New Recordset
-        upRecordset.Open(CType(strSQL, System.Text.StringBuilder).ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        upRecordset.Open(strSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
         Try
 
@@ -467,17 +467,17 @@ Partial Friend Class frmMas_Group2
             If AddflagName = True Then
 
                 strSQL = New System.Text.StringBuilder
-                CType(strSQL, System.Text.StringBuilder).AppendLine("SELECT")
-                CType(strSQL, System.Text.StringBuilder).AppendLine(" COUNT(*) AS READCOUNT")
-                CType(strSQL, System.Text.StringBuilder).AppendLine("FROM")
-                CType(strSQL, System.Text.StringBuilder).AppendLine("  M_グループ")
-                CType(strSQL, System.Text.StringBuilder).AppendLine("WHERE")
-                CType(strSQL, System.Text.StringBuilder).AppendLine("  Code < 0")
-                CType(strSQL, System.Text.StringBuilder).AppendLine("  AND 表示順番 = 0")
+                strSQL.AppendLine("SELECT")
+                strSQL.AppendLine(" COUNT(*) AS READCOUNT")
+                strSQL.AppendLine("FROM")
+                strSQL.AppendLine("  M_グループ")
+                strSQL.AppendLine("WHERE")
+                strSQL.AppendLine("  Code < 0")
+                strSQL.AppendLine("  AND 表示順番 = 0")
 
                 'UPdatebleなレコードセット作成
                 upRecordset = New Recordset
-                upRecordset.Open(CType(strSQL, System.Text.StringBuilder).ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
+                upRecordset.Open(strSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
                 Try
 
                     If upRecordset.EOF() = False Then
@@ -517,18 +517,18 @@ Partial Friend Class frmMas_Group2
         End If
 
         strSQL = New System.Text.StringBuilder
-        CType(strSQL, System.Text.StringBuilder).AppendLine("SELECT")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  印刷タイトル")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("FROM")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  M_グループ")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  WHERE")
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  Code = " & (EditCodeType * -1))
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  AND 種別 = " & EditCodeType)
-        CType(strSQL, System.Text.StringBuilder).AppendLine("  AND 表示順番 = 0")
+        strSQL.AppendLine("SELECT")
+        strSQL.AppendLine("  印刷タイトル")
+        strSQL.AppendLine("FROM")
+        strSQL.AppendLine("  M_グループ")
+        strSQL.AppendLine("  WHERE")
+        strSQL.AppendLine("  Code = " & (EditCodeType * -1))
+        strSQL.AppendLine("  AND 種別 = " & EditCodeType)
+        strSQL.AppendLine("  AND 表示順番 = 0")
 
         'UPdatebleなレコードセット作成
         upRecordset = New Recordset
-        upRecordset.Open(CType(strSQL, System.Text.StringBuilder).ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        upRecordset.Open(strSQL.ToString, DB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
         Try
 

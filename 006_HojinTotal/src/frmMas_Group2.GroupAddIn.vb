@@ -93,7 +93,7 @@ Partial Friend Class frmMas_Group2
                                         ' gives "012003". Both zero gives "000000", the total.
                                         ' Only the first match is examined, and only a total match
                                         ' stops the add.
-                                        If Not flgComp And EditGrid(col_i * 3 + 0, rows_i).Value = CStr(Format(sSisetuId, "000")) & Format(strKeiriId, "000") Then
+                                        If Not flgComp And EditGrid(col_i * 3 + 0, rows_i).Value = Format(sSisetuId, "000") & Format(strKeiriId, "000") Then
                                             If EditGrid(col_i * 3 + 0, rows_i).Value = "000000" Then
                                                 MsgBox("合計は重複して登録することは出来ません。", MsgBoxStyle.Critical, Text)
                                                 flgAdd = False
@@ -143,7 +143,7 @@ Partial Friend Class frmMas_Group2
                                                 EditGrid.Columns((col_target + 1) * 3 + 2).SortMode = DataGridViewColumnSortMode.NotSortable
                                             End If
 
-                                            KeiriGridSet(rsSisetuData, TagPos, col_target, CStr(Format(sSisetuId, "000")) & Format(strKeiriId, "000"), 0)
+                                            KeiriGridSet(rsSisetuData, TagPos, col_target, Format(sSisetuId, "000") & Format(strKeiriId, "000"), 0)
 
                                             If TagPos = 0 Then
 
@@ -254,9 +254,9 @@ Partial Friend Class frmMas_Group2
             strGroupData = IIf(IsDBNull(rsMGroup.Fields("グループデータ").Value) = False, rsMGroup.Fields("グループデータ").Value, "")
 
             If strGroupData = "" Then
-                rsMGroup.Fields("グループデータ").Value = CStr(Format(SisetuID, "000")) & Format(keiriID, "000")
+                rsMGroup.Fields("グループデータ").Value = Format(SisetuID, "000") & Format(keiriID, "000")
             Else
-                rsMGroup.Fields("グループデータ").Value = rsMGroup.Fields("グループデータ").Value & "," & CStr(Format(SisetuID, "000")) & Format(keiriID, "000")
+                rsMGroup.Fields("グループデータ").Value = rsMGroup.Fields("グループデータ").Value & "," & Format(SisetuID, "000") & Format(keiriID, "000")
             End If
 
             AddMGroup = rsMGroup.Fields("Code").Value

@@ -55,7 +55,7 @@ Partial Public Class frmRptReady
         If TitleMonth.Value < 1 Then
             TitleMonth.Value = "1"
         End If
-        strDate = CStr(lblTitleEndYear.Text) & "/" & CStr(TitleMonth.Value) & "/01"
+        strDate = lblTitleEndYear.Text & "/" & CStr(TitleMonth.Value) & "/01"
         If Date.TryParse(strDate, dayDate) Then
             ' The first of the month plus one month minus one day is the last day, e.g. 2024/2/01
             ' gives 2024/02/29, so "29". Characters 9–10 are the day only when the date converts
