@@ -17,7 +17,7 @@ Partial Module ModuleZandaka
         Dim cmd_select As ADODB.Command
         Dim R As ADODB.Recordset
         Dim sagaku As ADODB.Recordset
-        Dim sagaku_password As ADODB.Recordset
+        Dim sagaku_pair As ADODB.Recordset
         'J0298
         Dim rec As ADODB.Recordset
         Dim cnt As Long
@@ -122,45 +122,45 @@ Partial Module ModuleZandaka
                                         cmd_select_sagaku.Parameters("@事業区分").Value = KeiriKubun.Code.ToString()
                                         cmd_select_sagaku.Parameters("@収入コード").Value = Syunyu_Code
                                         cmd_select_sagaku.Parameters("@支出コード").Value = Shisyutu_Code
-                                        sagaku_password = cmd_select_sagaku.Execute
+                                        sagaku_pair = cmd_select_sagaku.Execute
 
                                         Try
                                             ' If the pair query returns no row, nothing is written
                                             ' for this level, but the walk still climbs to its
                                             ' parent.
-                                            If Not sagaku_password.EOF Then
+                                            If Not sagaku_pair.EOF Then
 
                                                     cmd_update.Parameters("@固定コード").Value = Kotei_Code
-                                                    cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
-                                                    cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
-                                                    cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_98").Value)))
-                                                    cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
-                                                    cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) - If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
+                                                    cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度残高").Value)) - If(IsDBNull(sagaku_pair.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度残高").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_99").Value)) - If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_99").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_98").Value)) - If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_98").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_97").Value)) - If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_97").Value)))
+                                                    cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_91").Value)) - If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_91").Value)))
                                                     cmd_update.Execute()
 
                                             End If
                                         Finally
-                                            sagaku_password.Close()
+                                            sagaku_pair.Close()
                                         End Try
 
                                     ElseIf Kotei_Code = 981000 Then
                                         cmd_select_sagaku.Parameters("@事業区分").Value = KeiriKubun.Code.ToString()
                                         cmd_select_sagaku.Parameters("@収入コード").Value = 980900
                                         cmd_select_sagaku.Parameters("@支出コード").Value = 980901
-                                        sagaku_password = cmd_select_sagaku.Execute
+                                        sagaku_pair = cmd_select_sagaku.Execute
 
                                         Try
-                                            If Not sagaku_password.EOF Then
+                                            If Not sagaku_pair.EOF Then
                                             cmd_update.Parameters("@固定コード").Value = 980903
-                                            cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
-                                            cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
-                                            cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_98").Value)))
-                                            cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
-                                            cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
+                                            cmd_update.Parameters("@残高").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度残高").Value)) + If(IsDBNull(sagaku_pair.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度残高").Value)))
+                                            cmd_update.Parameters("@前年度内部取引_99").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_99").Value)) + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_99").Value)))
+                                            cmd_update.Parameters("@前年度内部取引_98").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_98").Value)) + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_98").Value)))
+                                            cmd_update.Parameters("@前年度内部取引_97").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_97").Value)) + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_97").Value)))
+                                            cmd_update.Parameters("@前年度内部取引_91").Value = (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_91").Value)) + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_91").Value)))
                                             cmd_update.Execute()
                                             End If
                                         Finally
-                                            sagaku_password.Close()
+                                            sagaku_pair.Close()
                                         End Try
 
                                     Else
@@ -346,55 +346,55 @@ Partial Module ModuleZandaka
                     ' Both sides are added, as for 850000/870000.
                     cmd_select_sagaku.Parameters("@収入コード").Value = 120000
                     cmd_select_sagaku.Parameters("@支出コード").Value = 130000
-                    sagaku_password = cmd_select_sagaku.Execute
+                    sagaku_pair = cmd_select_sagaku.Execute
                     Try
-                        If Not sagaku_password.EOF Then
+                        If Not sagaku_pair.EOF Then
 
                             st_zen_zandaka_Cs.Zandaka = st_zen_zandaka_Cs.Zandaka + _
-                                                        (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)) _
-                                                        + If(IsDBNull(sagaku_password.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度残高").Value)))
+                                                        (If(IsDBNull(sagaku_pair.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度残高").Value)) _
+                                                        + If(IsDBNull(sagaku_pair.Fields("支出.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度残高").Value)))
 
                             st_zen_zandaka_Cs.Naibu_99 = st_zen_zandaka_Cs.Naibu_99 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)) _
-                                                        + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_99").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_99").Value)) _
+                                                        + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_99").Value)))
                             st_zen_zandaka_Cs.Naibu_98 = st_zen_zandaka_Cs.Naibu_98 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)) _
-                                                        + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_98").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_98").Value)) _
+                                                        + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_98").Value)))
                             st_zen_zandaka_Cs.Naibu_97 = st_zen_zandaka_Cs.Naibu_97 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)) _
-                                                        + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_97").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_97").Value)) _
+                                                        + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_97").Value)))
                             st_zen_zandaka_Cs.Naibu_91 = st_zen_zandaka_Cs.Naibu_91 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)) _
-                                                        + If(IsDBNull(sagaku_password.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("支出.前年度内部取引_91").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_91").Value)) _
+                                                        + If(IsDBNull(sagaku_pair.Fields("支出.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("支出.前年度内部取引_91").Value)))
 
                         End If
                     Finally
-                        sagaku_password.Close()
+                        sagaku_pair.Close()
                     End Try
 
                     cmd_select_sagaku.Parameters("@事業区分").Value = KeiriKubun.Code.ToString()
                     ' Only the income columns of 140000 are added.
                     cmd_select_sagaku.Parameters("@収入コード").Value = 140000
                     cmd_select_sagaku.Parameters("@支出コード").Value = 140000
-                    sagaku_password = cmd_select_sagaku.Execute
+                    sagaku_pair = cmd_select_sagaku.Execute
                     Try
-                        If Not sagaku_password.EOF Then
+                        If Not sagaku_pair.EOF Then
 
                             st_zen_zandaka_Cs.Zandaka = st_zen_zandaka_Cs.Zandaka + _
-                                                        (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)))
+                                                        (If(IsDBNull(sagaku_pair.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度残高").Value)))
 
                             st_zen_zandaka_Cs.Naibu_99 = st_zen_zandaka_Cs.Naibu_99 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_99").Value)))
                             st_zen_zandaka_Cs.Naibu_98 = st_zen_zandaka_Cs.Naibu_98 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_98").Value)))
                             st_zen_zandaka_Cs.Naibu_97 = st_zen_zandaka_Cs.Naibu_97 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_97").Value)))
                             st_zen_zandaka_Cs.Naibu_91 = st_zen_zandaka_Cs.Naibu_91 + _
-                                                         (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)))
+                                                         (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_91").Value)))
 
                         End If
                     Finally
-                        sagaku_password.Close()
+                        sagaku_pair.Close()
                     End Try
                     ' 990100 gets 990000 plus the 120000, 130000 and 140000 figures. Continuing
                     ' the example: 440 + 5 + 7 + 3 = 455.
@@ -414,23 +414,23 @@ Partial Module ModuleZandaka
                     ' 990200 is not written at all.
                     cmd_select_sagaku.Parameters("@収入コード").Value = 110000
                     cmd_select_sagaku.Parameters("@支出コード").Value = 110000
-                    sagaku_password = cmd_select_sagaku.Execute
+                    sagaku_pair = cmd_select_sagaku.Execute
                     Try
-                        If Not sagaku_password.EOF Then
+                        If Not sagaku_pair.EOF Then
 
                             cmd_update.Parameters("@固定コード").Value = 990200
                             ' Continuing the example with 45 from 110000: 455 + 45 gives 990200 =
                             ' 500.
-                            cmd_update.Parameters("@残高").Value = st_zen_zandaka_Cs.Zandaka + (If(IsDBNull(sagaku_password.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度残高").Value)))
-                            cmd_update.Parameters("@前年度内部取引_99").Value = st_zen_zandaka_Cs.Naibu_99 + (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_99").Value)))
-                            cmd_update.Parameters("@前年度内部取引_98").Value = st_zen_zandaka_Cs.Naibu_98 + (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_98").Value)))
-                            cmd_update.Parameters("@前年度内部取引_97").Value = st_zen_zandaka_Cs.Naibu_97 + (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_97").Value)))
-                            cmd_update.Parameters("@前年度内部取引_91").Value = st_zen_zandaka_Cs.Naibu_91 + (If(IsDBNull(sagaku_password.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_password.Fields("収入.前年度内部取引_91").Value)))
+                            cmd_update.Parameters("@残高").Value = st_zen_zandaka_Cs.Zandaka + (If(IsDBNull(sagaku_pair.Fields("収入.前年度残高").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度残高").Value)))
+                            cmd_update.Parameters("@前年度内部取引_99").Value = st_zen_zandaka_Cs.Naibu_99 + (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_99").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_99").Value)))
+                            cmd_update.Parameters("@前年度内部取引_98").Value = st_zen_zandaka_Cs.Naibu_98 + (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_98").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_98").Value)))
+                            cmd_update.Parameters("@前年度内部取引_97").Value = st_zen_zandaka_Cs.Naibu_97 + (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_97").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_97").Value)))
+                            cmd_update.Parameters("@前年度内部取引_91").Value = st_zen_zandaka_Cs.Naibu_91 + (If(IsDBNull(sagaku_pair.Fields("収入.前年度内部取引_91").Value) = True, 0, CLng(sagaku_pair.Fields("収入.前年度内部取引_91").Value)))
                             cmd_update.Execute()
 
                         End If
                     Finally
-                        sagaku_password.Close()
+                        sagaku_pair.Close()
                     End Try
 
                 End If
