@@ -13,18 +13,18 @@ Partial Friend Class frmSubMenu
         If KeyCode = vbKeyD And Shift = 3 Then
             KeyCode = 0
             HiddenMessage = "shadowskill"
-            HiddenWord = -1
+            HiddenWord = HWORD_CANCEL
             MDIFormMain.StatusBar1.Items(1).Text = "各種 Shift + ?"
             MDIFormMain.StatusBar1.Items(2).Text = "解除キー　Shift+Ctrl+Z"
             System.Windows.Forms.Application.DoEvents()
         ElseIf HiddenMessage = "shadowskill" And KeyCode = vbKeyZ And Shift = 3 Then
             HiddenMessage = ""
-            HiddenWord = -1
+            HiddenWord = HWORD_CANCEL
             MDIFormMain.StatusBar1.Items(1).Text = ""
             MDIFormMain.StatusBar1.Items(2).Text = ""
         ElseIf HiddenMessage = "shadowskill" And KeyCode = vbKeyK And Shift = 1 Then
             MDIFormMain.StatusBar1.Items(1).Text = "裏技： 固定コードの表示 "
-            HiddenWord = 1
+            HiddenWord = HWORD_CODE
 		End If
 	End Sub
 	
@@ -36,7 +36,7 @@ Partial Friend Class frmSubMenu
 
         ' Only mode 6 opens a screen, and only for buttons 0, 1, 2 and 5. The left menu stays
         ' disabled in every case.
-        If SubMenuMode = 6 Then
+        If SubMenuMode = StdMaster Then
             Select Case Index
                 Case 0
                     MDIFormMain.MDIChildShow(New frmMas_Basic, Me.MdiParent)
@@ -76,7 +76,7 @@ Partial Friend Class frmSubMenu
         Next Cnt
 
 
-        If SubMenuMode = 6 Then
+        If SubMenuMode = StdMaster Then
             Me.Text = "初期設定メニュー"
             comButton(0).Text = "法人名登録"
             comButton(0).Image = My.Resources.ico101.ToBitmap
