@@ -231,7 +231,7 @@ Partial Public Class frmPreview
             If SaveFileDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 ' Repaints where the dialog was before SaveAs runs, since it blocks the UI thread.
                 Me.Refresh()
-                ViewerControl1.SaveAs(SaveFileDialog1.FileName, CType(2003, xlsVersion))
+                ViewerControl1.SaveAs(SaveFileDialog1.FileName, xlsVersion.Excel2003)
                 Me.Refresh()
             End If
         End If
