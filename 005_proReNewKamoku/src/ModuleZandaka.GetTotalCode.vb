@@ -80,10 +80,8 @@ Partial Module ModuleZandaka
         Dim Result As Boolean = False
 
         Dim RTotalCode As Integer
-        Dim RTo As Integer = CheckCode
-        Dim RK As Integer = KeiriKubun
 
-        RTotalCode = GetTotalCode(RTo, RK)
+        RTotalCode = GetTotalCode(CheckCode, KeiriKubun)
 
         ' The walk starts at the account's parent group, so CheckCode itself is never compared to
         ' 10000 or 90000. It stops at the first 0, meaning a missing row or a group with no
