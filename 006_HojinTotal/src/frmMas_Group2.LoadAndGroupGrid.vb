@@ -136,7 +136,7 @@ Partial Friend Class frmMas_Group2
 
     Private Function DeleteGroup() As Boolean
         Dim iRowNo As Integer
-        Dim Fails As Microsoft.VisualBasic.MsgBoxResult
+        Dim Ret As Microsoft.VisualBasic.MsgBoxResult
         DeleteGroup = False
         If GroupGrid.CurrentCell Is Nothing Then
             Exit Function
@@ -145,8 +145,8 @@ Partial Friend Class frmMas_Group2
         'グループCodeチェック(マイナスコード)
         If IsNumeric(GroupGrid(0, iRowNo).Value) = True Then
             '確認
-            Fails = MsgBox("「" + Trim(GroupGrid(1, iRowNo).Value) + "」 を削除します。よろしいですか？", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, Me.Text)
-            If Fails <> MsgBoxResult.Yes Then
+            Ret = MsgBox("「" + Trim(GroupGrid(1, iRowNo).Value) + "」 を削除します。よろしいですか？", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, Me.Text)
+            If Ret <> MsgBoxResult.Yes Then
                 Exit Function
             End If
             FrameTop.Enabled = False
