@@ -202,7 +202,7 @@ Partial Friend Class frmIpt_Motocyou
                                 ' GetSengetuZandaka. Example: operating month 2024/06 gives
                                 ' 202406, so a 2024/05 row (202405) is printed with the loaded
                                 ' totals unchanged.
-                                If CInt(DateAndTime.Year(NowDate) * 100) + DateAndTime.Month(NowDate) >= (ModuleZaimu.OperateYear * 100 + ModuleZaimu.OperateMonth) Then
+                                If DateAndTime.Year(NowDate) * 100 + DateAndTime.Month(NowDate) >= (ModuleZaimu.OperateYear * 100 + ModuleZaimu.OperateMonth) Then
                                     Total_L += Kingaku_L
                                     Total_R += Kingaku_R
                                 End If
@@ -241,7 +241,7 @@ Partial Friend Class frmIpt_Motocyou
                                 PrintData.Tekiyo = Nothing
                                 PrintData.SengetuZandaka = SengetuZandaka
 
-                                If CInt(DateAndTime.Year(NowDate) * 100) + DateAndTime.Month(NowDate) >= (ModuleZaimu.OperateYear * 100 + ModuleZaimu.OperateMonth) Then
+                                If DateAndTime.Year(NowDate) * 100 + DateAndTime.Month(NowDate) >= (ModuleZaimu.OperateYear * 100 + ModuleZaimu.OperateMonth) Then
                                     Total_L += Kingaku_L
                                     Total_R += Kingaku_R
                                 End If

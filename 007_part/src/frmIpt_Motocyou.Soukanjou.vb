@@ -86,7 +86,7 @@ Partial Friend Class frmIpt_Motocyou
             ' Compares whole months as year*100+month, e.g. 2024/03 becomes 202403, so the day
             ' parts of FromDate and ToDate do not matter. If FromDate's month is after ToDate's,
             ' no month is processed.
-            While CInt(PrintTargetDate.Year * 100 + PrintTargetDate.Month) <= CInt(ToDate.Year * 100 + ToDate.Month)
+            While PrintTargetDate.Year * 100 + PrintTargetDate.Month <= ToDate.Year * 100 + ToDate.Month
                 If PrintTargetDate.Month >= FinalDay.Month Then '対象月が決算日月以降の場合
                     '決算日月と対象月が当年中
                     KessanDay = PrintTargetDate
@@ -96,7 +96,7 @@ Partial Friend Class frmIpt_Motocyou
                     KessanDay = PrintTargetDate.AddYears(1)
                 End If
 
-                Murt = CInt(PrintTargetDate.Year * 100 + PrintTargetDate.Month)
+                Murt = PrintTargetDate.Year * 100 + PrintTargetDate.Month
 
                 Jpnx2kTitle = "" '和暦
                 If ReportYear = 0 Then
