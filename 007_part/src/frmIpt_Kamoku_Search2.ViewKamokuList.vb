@@ -325,7 +325,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 ' The root's 月次事業_集計先 is numbered one above SyuukeiType. For
                                 ' example, SyuukeiType 0 selects roots with 月次事業_集計先 = 1, and
                                 ' the listed value 5 selects 6.
-                                sb.AppendLine("  M_科目.月次事業_集計先 = " & CInt(SyuukeiType + 1).ToString & "")
+                                sb.AppendLine("  M_科目.月次事業_集計先 = " & (SyuukeiType + 1).ToString & "")
                                 sb.AppendLine("  AND M_科目.事業区分 = " & BusinessType.ToString & "")
                                 sb.AppendLine("ORDER BY")
                                 ' Sorting by display code at each level from 2 to 7 keeps
@@ -556,7 +556,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                         sb.AppendLine("  LEFT JOIN M_科目 AS M_科目_6 ON (M_科目_5.事業区分 = M_科目_6.事業区分) AND (M_科目_5.固定コード = M_科目_6.収支集計先コード))")
                         sb.AppendLine("  LEFT JOIN M_科目 AS M_科目_7 ON (M_科目_6.事業区分 = M_科目_7.事業区分) AND (M_科目_6.固定コード = M_科目_7.収支集計先コード)")
                         sb.AppendLine("WHERE")
-                        sb.AppendLine("  M_科目.月次収支_集計先 = " & CInt(SyuukeiType + 1).ToString & "")
+                        sb.AppendLine("  M_科目.月次収支_集計先 = " & (SyuukeiType + 1).ToString & "")
                         sb.AppendLine("  AND M_科目.事業区分 =" & BusinessType.ToString & "")
                         sb.AppendLine("ORDER BY")
                         sb.AppendLine("  M_科目_2.表示コード,")
@@ -833,7 +833,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                             sb.AppendLine("  M_科目")
                             sb.AppendLine("  LEFT JOIN M_科目 AS M_科目_1 ON (M_科目.事業区分 = M_科目_1.事業区分) AND (M_科目.固定コード = M_科目_1.収支集計先コード)")
                             sb.AppendLine("WHERE")
-                            sb.AppendLine("  M_科目.月次収支_集計先 = " & CInt(SyuukeiType + 1).ToString & "")
+                            sb.AppendLine("  M_科目.月次収支_集計先 = " & (SyuukeiType + 1).ToString & "")
                             sb.AppendLine("  AND M_科目.事業区分 = " & BusinessType.ToString & "")
                             sb.AppendLine("  AND M_科目_1.使用 = True")
                             sb.AppendLine("ORDER BY")
@@ -886,7 +886,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                             sb.AppendLine("WHERE")
                             sb.AppendLine("  M_科目_1.使用 = True")
                             sb.AppendLine("  AND M_科目.事業区分 = " & BusinessType.ToString & "")
-                            sb.AppendLine("  AND M_科目.月次事業_集計先 =  " & CInt(SyuukeiType + 1))
+                            sb.AppendLine("  AND M_科目.月次事業_集計先 =  " & (SyuukeiType + 1))
                             sb.AppendLine("ORDER BY")
                             sb.AppendLine("  M_科目_1.表示コード")
 
