@@ -385,14 +385,14 @@ Partial Public Class frmIpt_MotochouKamoku
 
         ' Column 3 is the icon column. Its image comes from the number in column 2 (COL_IN_OUT),
         ' not from the icon cell's own value.
-        If e.ColumnIndex = 3 Then
+        If e.ColumnIndex = enumGrid.COL_ICONS Then
 
             Try
 
                 ' An unset status is Nothing, which converts to 0 (IconNone), so new rows show no
                 ' icon. Values outside 0 to 4 match no case, and conversion errors are caught, so
                 ' e.Value is left as it was.
-                Select Case CType(dgv(2, e.RowIndex).Value, Integer)
+                Select Case CType(dgv(enumGrid.COL_IN_OUT, e.RowIndex).Value, Integer)
                     Case enumPrintIcon.IconNone
                         e.Value = Nothing
                         Exit Sub

@@ -146,8 +146,8 @@ Partial Friend Class frmIpt_Motocyou
             For Each objRow In gridKamoku(CType(PageIndex, Integer)).gridKamoku.SelectedRows
                 ' A row is marked only when column 1 holds a number above zero. Blank, text and
                 ' zero rows are skipped silently.
-                If IsNumeric(objRow.Cells(1).Value) Then
-                    lngKeisan = CInt(objRow.Cells(1).Value)
+                If IsNumeric(objRow.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value) Then
+                    lngKeisan = CInt(objRow.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value)
                     If lngKeisan > 0 Then
                         gridKamoku(PageIndex).SetPrintIcon(objRow, frmIpt_MotochouKamoku.enumPrintIcon.IconPrint)
                     End If
@@ -198,7 +198,7 @@ Partial Friend Class frmIpt_Motocyou
 		lngIndex = 0
 		' Counts rows whose column 2 equals 1. For example, rows with 1, 0, 1 give 2.
 		For Each objRow In Me.gridKamoku(PageCount).gridKamoku.Rows
-			If CInt(objRow.Cells(2).Value) = 1 Then '印刷チェックあり
+			If CInt(objRow.Cells(frmIpt_MotochouKamoku.enumGrid.COL_IN_OUT).Value) = frmIpt_MotochouKamoku.enumPrintIcon.IconPrint Then '印刷チェックあり
 				lngIndex = lngIndex + 1
 			End If
 		Next 

@@ -189,8 +189,8 @@ Partial Friend Class frmIpt_Motocyou
                                 For j As Integer = 0 To gridKamoku(i).gridKamoku.Rows.Count - 1
                                     With gridKamoku(i).gridKamoku.Rows(j)
                                         If i < 3 Then
-                                            If IsNumeric(.Cells(1).Value) Then
-                                                If .Cells(1).Value.ToString = "0" Then
+                                            If IsNumeric(.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value) Then
+                                                If .Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value.ToString = "0" Then
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
                                                 Else
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconPrint)
@@ -213,10 +213,10 @@ Partial Friend Class frmIpt_Motocyou
                                 For j As Integer = 0 To gridKamoku(i).gridKamoku.Rows.Count - 1
                                     With gridKamoku(i).gridKamoku.Rows(j)
                                         If i < 3 Then
-                                            If IsNumeric(.Cells(1).Value) Then
-                                                If .Cells(1).Value.ToString = "0" Then
+                                            If IsNumeric(.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value) Then
+                                                If .Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value.ToString = "0" Then
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
-                                                ElseIf .Cells(1).Value.ToString = "1" Then
+                                                ElseIf .Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value.ToString = "1" Then
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconPrint)
                                                 Else
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
@@ -239,10 +239,10 @@ Partial Friend Class frmIpt_Motocyou
                                 For j As Integer = 0 To gridKamoku(i).gridKamoku.Rows.Count - 1
                                     With gridKamoku(i).gridKamoku.Rows(j)
                                         If i < 3 Then
-                                            If IsNumeric(.Cells(1).Value) Then
-                                                If .Cells(1).Value.ToString = "0" Then
+                                            If IsNumeric(.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value) Then
+                                                If .Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value.ToString = "0" Then
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
-                                                ElseIf .Cells(1).Value.ToString = "1" Then
+                                                ElseIf .Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value.ToString = "1" Then
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconNone)
                                                 Else
                                                     gridKamoku(i).SetPrintIcon(gridKamoku(i).gridKamoku.Rows(j), frmIpt_MotochouKamoku.enumPrintIcon.IconPrint)

@@ -700,8 +700,8 @@ Partial Friend Class frmIpt_Motocyou
 
             For Each item As DataGridViewRow In gridKamoku(PageIndex).gridKamoku.SelectedRows
 
-                If IsNumeric(item.Cells(1).Value) Then
-                    I_Kamokutype = CInt(item.Cells(1).Value)
+                If IsNumeric(item.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value) Then
+                    I_Kamokutype = CInt(item.Cells(frmIpt_MotochouKamoku.enumGrid.COL_KAMOKU_TYPE).Value)
 
                     If I_Kamokutype > 0 Then
 
