@@ -50,12 +50,12 @@ Partial Public Class frmIpt_MibaraiIkkatu
             ' Offset 1 is the name column directly to the right of the code column.
             dgMibaraiIkkatu.Item(dgMibaraiIkkatu.CurrentCell.ColumnIndex + i, dgMibaraiIkkatu.CurrentCell.RowIndex).Value = DenpyoMeisai.labelKanjyoNameA.Text
 
-            SetTrgGyoshaList(updDgvList, CLng(dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), DenpyoMeisai.labelKoteiCodeA.Text, DenpyoMeisai.textKanjyoCodeA.Text, DenpyoMeisai.labelKanjyoNameA.Text)
+            SetTrgGyoshaList(updDgvList, CLng(dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), DenpyoMeisai.labelKoteiCodeA.Text, DenpyoMeisai.textKanjyoCodeA.Text, DenpyoMeisai.labelKanjyoNameA.Text)
 
             dgMibaraiIkkatu.EndEdit()
             dgMibaraiIkkatu.Focus()
             ' Column 3 (division) is selected after a pick, so entry moves on from the account.
-            dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(3).Selected = True
+            dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.KeiriKubun).Selected = True
 
         End If
 
@@ -74,7 +74,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
 
             ' Columns 3 (division) and 6 (amount) change the totals; column 7 is the memo.
-            If e.ColumnIndex = 1 Or e.ColumnIndex = 4 Then
+            If e.ColumnIndex = IdxDgvCellColumn.GyoshaCode Or e.ColumnIndex = IdxDgvCellColumn.KamokuCode Then
                 '編集モード確定時に行われる
 
                 If e.RowIndex > -1 Then
@@ -90,14 +90,14 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
                 End If
 
-            ElseIf e.ColumnIndex = 6 Or e.ColumnIndex = 3 Then
+            ElseIf e.ColumnIndex = IdxDgvCellColumn.Kingaku Or e.ColumnIndex = IdxDgvCellColumn.KeiriKubun Then
                 '編集モード確定時に行われる
                 If e.RowIndex > -1 Then
 
                     SetSumTotal()
 
                 End If
-            ElseIf e.ColumnIndex = 7 Then
+            ElseIf e.ColumnIndex = IdxDgvCellColumn.Tekiyo Then
 
                 ' 摘要の場合
                 If 0 <= e.ColumnIndex And 0 <= e.RowIndex Then
@@ -136,16 +136,16 @@ Partial Public Class frmIpt_MibaraiIkkatu
             Try
 
                 '行がからでないかどうかのチェック
-                If CType(row.Cells(3).Value, ComboItemClass).Id <> "" Then
+                If CType(row.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id <> "" Then
 
                     ' Rows whose division Id equals BusinessType go to total A, every other
                     ' non-empty division goes to B, and C is their sum. Example: 1,000 in
                     ' BusinessType and 500 elsewhere give A 1,000, B 500, C 1,500.
-                    If row.Cells(6).Value <> "" And CType(row.Cells(3).Value, ComboItemClass).Id = BusinessType Then
+                    If row.Cells(IdxDgvCellColumn.Kingaku).Value <> "" And CType(row.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id = BusinessType Then
 
                         Try
 
-                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(6).Value, String))
+                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(IdxDgvCellColumn.Kingaku).Value, String))
                             totalA = totalA + cellDecimal
 
                         Catch ex As Exception
@@ -154,11 +154,11 @@ Partial Public Class frmIpt_MibaraiIkkatu
                     End If
 
                     '事業金額
-                    If row.Cells(6).Value <> "" And (Not CType(row.Cells(3).Value, ComboItemClass).Id = BusinessType) Then
+                    If row.Cells(IdxDgvCellColumn.Kingaku).Value <> "" And (Not CType(row.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id = BusinessType) Then
 
                         Try
 
-                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(6).Value, String))
+                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(IdxDgvCellColumn.Kingaku).Value, String))
                             totalB = totalB + cellDecimal
 
                         Catch ex As Exception
@@ -167,10 +167,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
                     End If
 
                     '合計金額
-                    If row.Cells(6).Value <> "" Then
+                    If row.Cells(IdxDgvCellColumn.Kingaku).Value <> "" Then
 
                         Try
-                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(6).Value, String))
+                            Dim cellDecimal As Decimal = Decimal.Parse(CType(row.Cells(IdxDgvCellColumn.Kingaku).Value, String))
                             totalC = totalC + cellDecimal
 
                         Catch ex As Exception
@@ -207,7 +207,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             Exit Sub
         End If
         '科目検索ボタンの使用可、不可
-        If e.ColumnIndex = 1 Or e.ColumnIndex = 4 Then
+        If e.ColumnIndex = IdxDgvCellColumn.GyoshaCode Or e.ColumnIndex = IdxDgvCellColumn.KamokuCode Then
             comKamokuSearch.Enabled = True
         End If
 
@@ -244,7 +244,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         dgv.CommitEdit(CType(-1, DataGridViewDataErrorContexts))
 
         'フォーカスの次の位置へ戻した場合に実行しない対策
-        If Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 4 Then
+        If Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuCode Then
 
             ' If focus moved to the search button, the search screen opens instead of checking the
             ' typed code.
@@ -268,7 +268,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 comKamokuSearch_Click(sender, e)
             End If
 
-        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1 Then
+        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode Then
             If Me.ActiveControl.Name <> comKamokuSearch.Name Then
 
                 If dgv.CurrentCell.Value <> "" AndAlso GyosyaKamokuError Is Nothing Then
@@ -284,13 +284,13 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 KamokuKamokuError = dgv.CurrentCell
                 comKamokuSearch_Click(sender, e)
             End If
-        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 3 Then
+        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KeiriKubun Then
 
-        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 0 Then
+        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.RowID Then
 
-        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 6 Then
+        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.Kingaku Then
 
-        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 7 Then
+        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.Tekiyo Then
 
         End If
 
@@ -563,7 +563,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
             Dim i As Integer = 1
             ' 行の追加
-            SetTrgGyoshaList(updDgvList, CLng(dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), trgLblKotei.Text, trgTxtKanjoCode.Text, trgLblKanjoName.Text)
+            SetTrgGyoshaList(updDgvList, CLng(dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), trgLblKotei.Text, trgTxtKanjoCode.Text, trgLblKanjoName.Text)
 
             dgv.CurrentCell.Value = trgTxtKanjoCode.Text
             ' The name goes in the column right of the code, the same layout the search path uses.
@@ -619,7 +619,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Dim i As Integer = 1
 
         ' 行の追加
-        SetTrgKamokuList(updDgvList, CLng(dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), trgLblKotei.Text, trgTxtKanjoCode.Text, trgLblKanjoName.Text)
+        SetTrgKamokuList(updDgvList, CLng(dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), trgLblKotei.Text, trgTxtKanjoCode.Text, trgLblKanjoName.Text)
 
         dgv.CurrentCell.Value = trgTxtKanjoCode.Text
         dgv.Item(dgv.CurrentCell.ColumnIndex + i, dgv.CurrentCell.RowIndex).Value = trgLblKanjoName.Text
@@ -722,7 +722,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             ' is no current cell, starts with an empty division.
             Dim newRowIdx As Integer = dgMibaraiIkkatu.Rows.Count - 1
             ' 事業区分（ＤＢ）をデフォルト表示
-            updData.KeiriKubun = If(CType(dgMibaraiIkkatu.Item(3, newRowIdx).Value, ComboItemClass).ToString <> "", CType(dgMibaraiIkkatu.Item(3, newRowIdx).Value, ComboItemClass), New ComboItemClass("", ""))
+            updData.KeiriKubun = If(CType(dgMibaraiIkkatu.Item(IdxDgvCellColumn.KeiriKubun, newRowIdx).Value, ComboItemClass).ToString <> "", CType(dgMibaraiIkkatu.Item(IdxDgvCellColumn.KeiriKubun, newRowIdx).Value, ComboItemClass), New ComboItemClass("", ""))
 
             newR = dgMibaraiIkkatu.CurrentCell.RowIndex
 

@@ -473,7 +473,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
             ' Printing runs only when the current cell is in the vendor-code column and holds a
             ' value.
-            If dgMibaraiIkkatu.CurrentCell IsNot Nothing AndAlso (dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1) AndAlso dgMibaraiIkkatu.CurrentCell.Value <> "" Then
+            If dgMibaraiIkkatu.CurrentCell IsNot Nothing AndAlso (dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode) AndAlso dgMibaraiIkkatu.CurrentCell.Value <> "" Then
                 Me.PrintShiharaiShokoGyoshaSelect()
             End If
         '-----20130815-------------------------------
@@ -492,7 +492,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Call IniMibaraiPrint(print)
         Dim ck As New MibaraiMeisaiCheckClass
         ' Row ID from column 0 of the current row.
-        _fndRowID = dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
+        _fndRowID = dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
 
         Dim rset As Int64 = GetRstGyoshaKotei(updDgvList)
         ' Asks before printing when a vendor amount is 0. No is the default, and No skips

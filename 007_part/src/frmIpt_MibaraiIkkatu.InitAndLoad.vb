@@ -92,16 +92,16 @@ Partial Public Class frmIpt_MibaraiIkkatu
     '--------------------------------------------------------------------------------
     Private Sub SetReadOnlyColumns(ByVal isReadOnly As Boolean)
         txtCmt.ReadOnly = isReadOnly
-        Me.dgMibaraiIkkatu.Columns(0).ReadOnly = isReadOnly
-        Me.dgMibaraiIkkatu.Columns(1).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.RowID).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.GyoshaCode).ReadOnly = isReadOnly
         ' Columns 2 and 5 stay read-only in every mode. Column 5 gets the account name that
         ' SetKamokuKashikata writes next to the code column.
-        Me.dgMibaraiIkkatu.Columns(2).ReadOnly = True
-        Me.dgMibaraiIkkatu.Columns(3).ReadOnly = isReadOnly
-        Me.dgMibaraiIkkatu.Columns(4).ReadOnly = isReadOnly
-        Me.dgMibaraiIkkatu.Columns(5).ReadOnly = True
-        Me.dgMibaraiIkkatu.Columns(6).ReadOnly = isReadOnly
-        Me.dgMibaraiIkkatu.Columns(7).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.GyoshaMei).ReadOnly = True
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KeiriKubun).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KamokuCode).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KamokuMei).ReadOnly = True
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.Kingaku).ReadOnly = isReadOnly
+        Me.dgMibaraiIkkatu.Columns(IdxDgvCellColumn.Tekiyo).ReadOnly = isReadOnly
     End Sub
     '---------------------------------------------------------------------------------------
     ' Method    : IniNewMeisai
@@ -180,7 +180,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         ' The amount column shows whole numbers with thousands separators, for example 1234567 as
         ' "1,234,567".
-        dgMibaraiIkkatu.Columns(6).DefaultCellStyle.Format = "#,0" '#,0
+        dgMibaraiIkkatu.Columns(IdxDgvCellColumn.Kingaku).DefaultCellStyle.Format = "#,0" '#,0
 
         Dim wkSeq As Integer = 0
         Dim lastMonth As Date
@@ -596,10 +596,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
             DenpyoMeisai.dgvCmbKeiri.CellTemplate = New CustomComboBoxCell()
             DenpyoMeisai.dgvCmbKeiri.ValueType = GetType(ComboItemClass)
 
-            DenpyoMeisai.dgvCmbKeiri.DataPropertyName = DirectCast(dgMibaraiIkkatu.Columns(3), DataGridViewComboBoxColumn).DataPropertyName
-            DenpyoMeisai.dgvCmbKeiri.HeaderText = DirectCast(dgMibaraiIkkatu.Columns(3), DataGridViewComboBoxColumn).HeaderText
-            DenpyoMeisai.dgvCmbKeiri.Width = DirectCast(dgMibaraiIkkatu.Columns(3), DataGridViewComboBoxColumn).Width
-            DenpyoMeisai.dgvCmbKeiri.SortMode = DirectCast(dgMibaraiIkkatu.Columns(3), DataGridViewComboBoxColumn).SortMode
+            DenpyoMeisai.dgvCmbKeiri.DataPropertyName = DirectCast(dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KeiriKubun), DataGridViewComboBoxColumn).DataPropertyName
+            DenpyoMeisai.dgvCmbKeiri.HeaderText = DirectCast(dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KeiriKubun), DataGridViewComboBoxColumn).HeaderText
+            DenpyoMeisai.dgvCmbKeiri.Width = DirectCast(dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KeiriKubun), DataGridViewComboBoxColumn).Width
+            DenpyoMeisai.dgvCmbKeiri.SortMode = DirectCast(dgMibaraiIkkatu.Columns(IdxDgvCellColumn.KeiriKubun), DataGridViewComboBoxColumn).SortMode
 
             Call AddKeiriDgvCmb()
             DenpyoMeisai.dgvCmbKeiri.MaxDropDownItems = ArryTaxType.Count
@@ -681,11 +681,11 @@ Partial Public Class frmIpt_MibaraiIkkatu
     Private Sub SetGdvStr()
         '   科目検索ウインドウ：SEARCH_MODE_KASHI
 
-        If Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 4 And Me.dgMibaraiIkkatu.CurrentCell.RowIndex > -1 Then
+        If Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuCode And Me.dgMibaraiIkkatu.CurrentCell.RowIndex > -1 Then
 
             Call SetKamokuKashikata()
 
-        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1 And Me.dgMibaraiIkkatu.CurrentCell.RowIndex > -1 Then
+        ElseIf Me.dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode And Me.dgMibaraiIkkatu.CurrentCell.RowIndex > -1 Then
 
             Call SetGyoshaKarikata()
 
@@ -716,7 +716,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 dgMibaraiIkkatu.CurrentCell.Value = DenpyoMeisai.textKanjyoCodeB.Text
                 ' Column 0 must hold a row id that CLng can convert, because it identifies the
                 ' entry in updDgvList.
-                SetTrgKamokuList(updDgvList, CLng(dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), DenpyoMeisai.labelKoteiCodeB.Text, DenpyoMeisai.textKanjyoCodeB.Text, DenpyoMeisai.labelKanjyoNameB.Text)
+                SetTrgKamokuList(updDgvList, CLng(dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value), DenpyoMeisai.labelKoteiCodeB.Text, DenpyoMeisai.textKanjyoCodeB.Text, DenpyoMeisai.labelKanjyoNameB.Text)
 
                 ' The account name goes into the column to the right of the code cell, which is
                 ' column 5 when the search starts from column 4.
@@ -726,7 +726,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 dgMibaraiIkkatu.EndEdit()
                 Me.dgMibaraiIkkatu.Focus()
                 ' Selection moves to column 6, the amount, so entry continues there.
-                dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(6).Selected = True
+                dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.Kingaku).Selected = True
             End If
         End If
 

@@ -67,8 +67,8 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Else
             ' The new row inherits the accounting division of the current row, so consecutive
             ' entries keep the same division.
-            If CType(Me.dgMibaraiIkkatu.Item(3, dgMibaraiIkkatu.CurrentCell.RowIndex).Value, ComboItemClass).ToString <> "" Then
-                Dim temp As Object = CType(Me.dgMibaraiIkkatu.Item(3, dgMibaraiIkkatu.CurrentCell.RowIndex).Value, ComboItemClass)
+            If CType(Me.dgMibaraiIkkatu.Item(IdxDgvCellColumn.KeiriKubun, dgMibaraiIkkatu.CurrentCell.RowIndex).Value, ComboItemClass).ToString <> "" Then
+                Dim temp As Object = CType(Me.dgMibaraiIkkatu.Item(IdxDgvCellColumn.KeiriKubun, dgMibaraiIkkatu.CurrentCell.RowIndex).Value, ComboItemClass)
                 resistInfo.KeiriKubun = CType(temp, ComboItemClass)
             Else
                 resistInfo.KeiriKubun = New ComboItemClass("", "")
@@ -102,10 +102,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
         If dgMibaraiIkkatu.CurrentCell.RowIndex < updDgvList.Count Then
 
             With dgMibaraiIkkatu.CurrentRow
-                KLC = DirectCast(.Cells(3).Value, ComboItemClass)
+                KLC = DirectCast(.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass)
 
-                If .Cells(1).Value <> "" And .Cells(4).Value <> "" And _
-                   (KLC.Id <> "") And .Cells(6).Value <> "" Then
+                If .Cells(IdxDgvCellColumn.GyoshaCode).Value <> "" And .Cells(IdxDgvCellColumn.KamokuCode).Value <> "" And _
+                   (KLC.Id <> "") And .Cells(IdxDgvCellColumn.Kingaku).Value <> "" Then
                     update_resist = True
                 End If
             End With
@@ -198,8 +198,8 @@ Partial Public Class frmIpt_MibaraiIkkatu
         ' cannot be removed.
         If Not Me.dgMibaraiIkkatu.CurrentCell Is Nothing AndAlso dgMibaraiIkkatu.CurrentCell.RowIndex < updDgvList.Count - 1 Then
             Dim _messageText As String = (dgMibaraiIkkatu.CurrentCell.RowIndex + 1).ToString & "行目を削除します。よろしいですか？" & vbCr
-            _messageText = _messageText & "業者名：" & dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(2).Value.ToString & vbCrLf
-            _messageText = _messageText & "科目名：" & dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(5).Value.ToString
+            _messageText = _messageText & "業者名：" & dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.GyoshaMei).Value.ToString & vbCrLf
+            _messageText = _messageText & "科目名：" & dgMibaraiIkkatu.Rows(dgMibaraiIkkatu.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.KamokuMei).Value.ToString
 
             Dim delInfo As MibaraiIkkatuEntryClass
             If (MessageBox.Show(Me, _
@@ -211,7 +211,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 Me.dgMibaraiIkkatu.CommitEdit(CType(-1, DataGridViewDataErrorContexts))
                 ' The edit is committed first, then the list entry is located by RowID from hidden
                 ' column 0 rather than by grid position.
-                _fndRowID = dgMibaraiIkkatu.CurrentRow.Cells(0).Value
+                _fndRowID = dgMibaraiIkkatu.CurrentRow.Cells(IdxDgvCellColumn.RowID).Value
                 delInfo = updDgvList.Find(AddressOf FindRowID)
                 updDgvList.Remove(delInfo)
                 dgMibaraiIkkatu.Rows.RemoveAt(dgMibaraiIkkatu.CurrentCell.RowIndex)
@@ -246,10 +246,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
             ' Leaving the note column (7) on the last row appends a row and moves to its vendor
             ' code. Errors here are ignored.
-            If e.ColumnIndex = 7 Then
+            If e.ColumnIndex = IdxDgvCellColumn.Tekiyo Then
                 If cont.Rows.Count - 1 = e.RowIndex Then
                     Call MeisaiAddRow()
-                    Me.dgMibaraiIkkatu.CurrentCell = Me.dgMibaraiIkkatu.Item(1, Me.dgMibaraiIkkatu.Rows.Count - 1)
+                    Me.dgMibaraiIkkatu.CurrentCell = Me.dgMibaraiIkkatu.Item(IdxDgvCellColumn.GyoshaCode, Me.dgMibaraiIkkatu.Rows.Count - 1)
                 End If
             End If
         Catch ex As Exception
@@ -285,14 +285,14 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
             ' Printing needs the cursor on a non-empty vendor code (column 1) or account code
             ' (column 4); the column picks the report.
-            If dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1 Or dgMibaraiIkkatu.CurrentCell.ColumnIndex = 4 Then
+            If dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode Or dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuCode Then
                 If dgMibaraiIkkatu.CurrentCell.Value <> "" Then
-                    _fndRowID = dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
+                    _fndRowID = dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
                     Dim mibPrt As MibaraiPrint = New MibaraiPrint()
                     IniMibaraiPrint(mibPrt)
-                    If dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1 Then
+                    If dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode Then
                         PrintMibaraiGyoshaSelect(mibPrt)
-                    ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = 4 Then
+                    ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuCode Then
                         PrintMibaraiKamokuSelect(mibPrt)
                     End If
                 End If
@@ -318,7 +318,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         ' _fndRowID is refreshed from the current row's hidden RowID before the account lookup
         ' below.
-        _fndRowID = dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
+        _fndRowID = dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
 
         _rstKamoku = GetRstKamokuKotei(updDgvList)
 
@@ -353,7 +353,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         Dim clickFlg As Boolean
 
-        _fndRowID = dgMibaraiIkkatu.Item(0, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
+        _fndRowID = dgMibaraiIkkatu.Item(IdxDgvCellColumn.RowID, dgMibaraiIkkatu.CurrentCell.RowIndex).Value
 
         _rstGyosha = GetRstGyoshaKotei(updDgvList)
 
@@ -711,7 +711,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             tb.SelectionLength = 0
 
             '摘要のみオートコンプリート
-            If dgv.CurrentCell.ColumnIndex = 7 Then
+            If dgv.CurrentCell.ColumnIndex = IdxDgvCellColumn.Tekiyo Then
                 tb.AutoCompleteMode = AutoCompleteMode.SuggestAppend
                 tb.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
                 tb.AutoCompleteCustomSource = autoCompleteSource
@@ -736,19 +736,19 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         ' Vendor and account codes accept only keys that IsNumeric accepts. The helpers return 0
         ' to reject a key.
-        If dgMibaraiIkkatu.CurrentCell.ColumnIndex = 1 Or dgMibaraiIkkatu.CurrentCell.ColumnIndex = 4 Then  '業者・科目
+        If dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaCode Or dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuCode Then  '業者・科目
             Dim _ret As Integer
             _ret = ClassStrings.IsNumeric(Asc(e.KeyChar))
             If _ret = 0 Then
                 e.Handled = True
             End If
-        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = 6 Then
+        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.Kingaku Then
             Dim _ret As Integer
             _ret = ClassStrings.IsDecimal(Asc(e.KeyChar), False)
             If _ret = 0 Then
                 e.Handled = True
             End If
-        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = 7 Then
+        ElseIf dgMibaraiIkkatu.CurrentCell.ColumnIndex = IdxDgvCellColumn.Tekiyo Then
             Dim _ret As Integer
             Dim editBox As TextBox = DirectCast(dgMibaraiIkkatu.EditingControl, TextBox)
             ' Note length is limited through InputMaxLength on the live editing TextBox.
@@ -771,15 +771,15 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Try
             ' RowID (0), vendor name (2) and account name (5) cannot hold the cursor. Selection is
             ' pushed to the matching code column.
-            If cont.CurrentCell.ColumnIndex = 0 Then
+            If cont.CurrentCell.ColumnIndex = IdxDgvCellColumn.RowID Then
                 'RowIDは非表示のため、領域にいたら業者コードへ
-                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(1)
-            ElseIf cont.CurrentCell.ColumnIndex = 2 Then
+                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.GyoshaCode)
+            ElseIf cont.CurrentCell.ColumnIndex = IdxDgvCellColumn.GyoshaMei Then
                 '業者名は表示のみなので、領域にいたら業者コードへ
-                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(1)
-            ElseIf cont.CurrentCell.ColumnIndex = 5 Then
+                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.GyoshaCode)
+            ElseIf cont.CurrentCell.ColumnIndex = IdxDgvCellColumn.KamokuMei Then
                 '科目名は表示のみなので、領域にいたら科目コードへ
-                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(4)
+                cont.CurrentCell = cont.Rows(cont.CurrentCell.RowIndex).Cells(IdxDgvCellColumn.KamokuCode)
             End If
 
         Catch ex As Exception
@@ -800,7 +800,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         End If
 
         '金額に関する書式設定
-        If e.ColumnIndex = 6 Then
+        If e.ColumnIndex = IdxDgvCellColumn.Kingaku Then
             Try
                 Dim _kingaku As Decimal = CDec(e.Value)
                 e.Value = _kingaku.ToString("#,##0")
@@ -826,7 +826,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         dgMibaraiIkkatu.Focus()
         If dgMibaraiIkkatu.Rows.Count > 0 Then
             ' Initial selection is the vendor code of the first row, if any row exists.
-            dgMibaraiIkkatu.Rows(0).Cells(1).Selected = True
+            dgMibaraiIkkatu.Rows(0).Cells(IdxDgvCellColumn.GyoshaCode).Selected = True
         End If
     End Sub
 

@@ -439,10 +439,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
         Dim inputCount As Integer = 0
 
         '--’業者コード
-        If rowData.Cells(1).Value <> "" Then
+        If rowData.Cells(IdxDgvCellColumn.GyoshaCode).Value <> "" Then
             '--’入力されている場合                 
             inputCount += 1
-            If rowData.Cells(2).Value = "" Then
+            If rowData.Cells(IdxDgvCellColumn.GyoshaMei).Value = "" Then
                 retFlg = False
             End If
         Else
@@ -451,10 +451,10 @@ Partial Public Class frmIpt_MibaraiIkkatu
         End If
 
         '--’科目コード
-        If rowData.Cells(4).Value <> "" Then
+        If rowData.Cells(IdxDgvCellColumn.KamokuCode).Value <> "" Then
             '--’入力されている場合                 
             inputCount += 1
-            If rowData.Cells(5).Value = "" Then
+            If rowData.Cells(IdxDgvCellColumn.KamokuMei).Value = "" Then
                 retFlg = False
             End If
         Else
@@ -465,7 +465,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         '--’事業区分
         If retFlg Then
             '--’エラーが発生していない場合&科目区分が入力されている場合
-            If DirectCast(rowData.Cells(3).Value, ComboItemClass).Id = "" Then
+            If DirectCast(rowData.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id = "" Then
                 retFlg = False
             Else
                 inputCount += 1
@@ -476,7 +476,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         If inputCount = 3 Then
             Try
                 'マイナスを登録できるようにする変更のため
-                Dim dammy As Decimal = Decimal.Parse(rowData.Cells(6).Value)
+                Dim dammy As Decimal = Decimal.Parse(rowData.Cells(IdxDgvCellColumn.Kingaku).Value)
             Catch ex As Exception
                 retFlg = False
             End Try
@@ -505,21 +505,21 @@ Partial Public Class frmIpt_MibaraiIkkatu
                 Try
                     If checkGridInput(row) Then
                         ' Cell 0 holds the RowID, which is the key into updDgvList.
-                        _fndRowID = row.Cells(0).Value
+                        _fndRowID = row.Cells(IdxDgvCellColumn.RowID).Value
                         Dim KoteiCodes As stKoteiCode = FindKoteiCode(_fndRowID)
 
                         toShin = New MibaraiIkkatuEntryClass
                         toShin.MiNo = _updMiNo
-                        toShin.RowID = row.Cells(0).Value
+                        toShin.RowID = row.Cells(IdxDgvCellColumn.RowID).Value
                         toShin.KoteiGyoshaCode = KoteiCodes.KoteiGyosyaCode
-                        toShin.GyoshaCode = row.Cells(1).Value
-                        toShin.GyoshaMei = row.Cells(2).Value
-                        toShin.KeiriKubun = row.Cells(3).Value
+                        toShin.GyoshaCode = row.Cells(IdxDgvCellColumn.GyoshaCode).Value
+                        toShin.GyoshaMei = row.Cells(IdxDgvCellColumn.GyoshaMei).Value
+                        toShin.KeiriKubun = row.Cells(IdxDgvCellColumn.KeiriKubun).Value
                         toShin.KoteiKamokuCode = KoteiCodes.KoteiKamokuCode
-                        toShin.KamokuCode = row.Cells(4).Value
-                        toShin.KamokuMei = row.Cells(5).Value
-                        toShin.Kingaku = row.Cells(6).Value
-                        toShin.Tekiyo = If(String.IsNullOrEmpty(row.Cells(7).Value.ToString().Trim()), "", row.Cells(7).Value.ToString().Trim())
+                        toShin.KamokuCode = row.Cells(IdxDgvCellColumn.KamokuCode).Value
+                        toShin.KamokuMei = row.Cells(IdxDgvCellColumn.KamokuMei).Value
+                        toShin.Kingaku = row.Cells(IdxDgvCellColumn.Kingaku).Value
+                        toShin.Tekiyo = If(String.IsNullOrEmpty(row.Cells(IdxDgvCellColumn.Tekiyo).Value.ToString().Trim()), "", row.Cells(IdxDgvCellColumn.Tekiyo).Value.ToString().Trim())
 
                         ' List.Find returns Nothing when no entry matches. The exception that
                         ' follows is caught below and the row is left out of the list.
@@ -600,15 +600,15 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
         'チェック
         strChkStr = ""
-        strChkStr &= rowData.Cells(1).Value     '業者コード
-        strChkStr &= rowData.Cells(2).Value     '業者名
-        strChkStr &= rowData.Cells(4).Value     '科目コード
-        strChkStr &= rowData.Cells(5).Value     '科目名
-        strChkStr &= rowData.Cells(6).Value     '金額
-        strChkStr &= rowData.Cells(7).Value     '摘要
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.GyoshaCode).Value     '業者コード
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.GyoshaMei).Value     '業者名
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.KamokuCode).Value     '科目コード
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.KamokuMei).Value     '科目名
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.Kingaku).Value     '金額
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.Tekiyo).Value     '摘要
         ' Cell 3 must hold a ComboItemClass. Any other value makes DirectCast throw, and Nothing
         ' fails on .Id.
-        strChkStr &= DirectCast(rowData.Cells(3).Value, ComboItemClass).Id     'ID
+        strChkStr &= DirectCast(rowData.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id     'ID
 
         If strChkStr.Trim = "" Then
             '空行とチェックした場合
@@ -637,17 +637,17 @@ Partial Public Class frmIpt_MibaraiIkkatu
         '経過月や月報入力済の月の場合に上記の処理を実施しない
         'チェック
         strChkStr = ""
-        strChkStr &= rowData.Cells(1).Value     '業者コード
-        strChkStr &= rowData.Cells(2).Value     '業者名
-        strChkStr &= rowData.Cells(4).Value     '科目コード
-        strChkStr &= rowData.Cells(5).Value     '科目名
-        strChkStr &= rowData.Cells(6).Value     '金額
-        strChkStr &= rowData.Cells(7).Value     '摘要
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.GyoshaCode).Value     '業者コード
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.GyoshaMei).Value     '業者名
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.KamokuCode).Value     '科目コード
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.KamokuMei).Value     '科目名
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.Kingaku).Value     '金額
+        strChkStr &= rowData.Cells(IdxDgvCellColumn.Tekiyo).Value     '摘要
 
         ' Returns False only when every cell except the division is blank and a division is
         ' chosen.
         If strChkStr.Trim = "" _
-        AndAlso DirectCast(rowData.Cells(3).Value, ComboItemClass).Id <> "" Then
+        AndAlso DirectCast(rowData.Cells(IdxDgvCellColumn.KeiriKubun).Value, ComboItemClass).Id <> "" Then
             '経過月や月報入力済の月の場合に該当
             blnGrEmptyLine = False
         End If

@@ -44,7 +44,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
             resistList = GetListFromDgv(dgMibaraiIkkatu, rowError)
             If rowError >= 0 Then
                 dgMibaraiIkkatu.Focus()
-                dgMibaraiIkkatu.Rows(rowError).Cells(1).Selected = True
+                dgMibaraiIkkatu.Rows(rowError).Cells(IdxDgvCellColumn.GyoshaCode).Selected = True
                 MessageBox.Show(StrConv(CStr(rowError + 1), VbStrConv.Wide) & "行目を確認してください。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
