@@ -15,19 +15,19 @@ Partial Friend Class frmIpt_Kamoku_Search2
         PanelKamokuSelect.Height = 72
         txtSearchStr.Text = ""
 
-        If ViewMode = 0 Then
+        If ViewMode = enumViewMode.FORM_VIEWMODE Then
             PanelTop.Visible = False
         Else
             PanelTop.Visible = True
         End If
         optKamokuType_BS.Checked = True
 
-        If ViewMode = 1 Then
+        If ViewMode = enumViewMode.FORM_VIEWMODE_CHK Then
             comBack.Enabled = True
             chkSikinKamoku.Visible = False
             optKamokuType_CF.Enabled = True
         End If
-        If ViewMode = 0 Then
+        If ViewMode = enumViewMode.FORM_VIEWMODE Then
             comBack.Enabled = False
             If AutoDenpyo = True Then
                 chkSikinKamoku.Visible = True
@@ -39,7 +39,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                 optKamokuType_CF.Enabled = True
             End If
         End If
-        If ViewMode = 0 Then
+        If ViewMode = enumViewMode.FORM_VIEWMODE Then
             Me.Size = New System.Drawing.Size(990, 419)
         Else
             Me.Size = New System.Drawing.Size(990, 462)
@@ -71,7 +71,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
             ' part is not numeric.
             RESULT_KOTEI_CODE = CInt(Trim(Mid(.SelectedItems(0).Name, 6)))
 
-            If ViewMode = 0 Then    '入力モード
+            If ViewMode = enumViewMode.FORM_VIEWMODE Then    '入力モード
                 If IsNumeric(RESULT_KOTEI_CODE) Then
                     InputOnlyMode(RESULT_KOTEI_CODE)
                 Else

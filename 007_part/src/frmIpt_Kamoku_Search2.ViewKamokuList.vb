@@ -37,7 +37,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
         '-----------------------------------------------------------------
         '科目 「一覧形式」
         '-----------------------------------------------------------------
-        If ViewMode = 1 And CInt(SyubetuType) > 1 Then
+        If ViewMode = enumViewMode.FORM_VIEWMODE_CHK And CInt(SyubetuType) > 1 Then
             ' In ViewMode 1 with SyubetuType above 1, the chosen parent title is shown first.
             ' Its key comes from TempKEY, and the ViewMode 1 queries strip the "KEYS_" prefix
             ' from that key to filter by parent. The list was just cleared, so this row is
@@ -66,7 +66,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
             '-----------------------------------------------------------------------------------------------------------------------
             ' KUBUN 0:科目  
             '-----------------------------------------------------------------------------------------------------------------------
-            If ViewMode = 0 Then
+            If ViewMode = enumViewMode.FORM_VIEWMODE Then
 
                 ''--------------------------------------------------------------------------------------
                 ''科目　代入
@@ -663,7 +663,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
             '-----------------------------------------------------------------------------------------------------------------------
             ' 一覧形式
             '-----------------------------------------------------------------------------------------------------------------------
-            If ViewMode = 1 Then
+            If ViewMode = enumViewMode.FORM_VIEWMODE_CHK Then
 
                 '--------------------------------------------------------------------------------------
                 ''科目　代入

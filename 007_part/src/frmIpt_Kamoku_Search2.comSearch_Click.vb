@@ -53,7 +53,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
 				'－－－－－－－  次の科目の検索 －－－－－－－－－－
 				'一般、収支、事業科目で、科目の途中に合致するデータがないか検索
 				
-				If (ViewMode = 1) And (SyubetuType > 1) Then
+				If (ViewMode = enumViewMode.FORM_VIEWMODE_CHK) And (SyubetuType > 1) Then
 					' In ViewMode 1 with SyubetuType above 1, a parent row and a blank row come
 					' first. These rows are not search results, and the parent row becomes the
 					' item selected at the end.
@@ -67,7 +67,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
 				Select Case ViewMode
 					' Searches run only for ViewMode 0. In any other mode, only the rows added
 					' above remain.
-					Case 0
+					Case enumViewMode.FORM_VIEWMODE
 						' A KamokuType outside these three cases leaves the list empty.
 						Select Case KamokuType
 							Case enumKamokuType.KAMOKU_TAISYAKU
