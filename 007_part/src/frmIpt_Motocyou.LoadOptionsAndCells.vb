@@ -167,20 +167,20 @@ Partial Friend Class frmIpt_Motocyou
                 Next
 
                 'ボタン制御
-                comOutput.Enabled = (Index = 3)
-                comUnOutput.Enabled = (Index = 3)
-                comSelectCancel.Enabled = (Index = 3)
+                comOutput.Enabled = (Index = enumPrintSelect.HaniSelect)
+                comUnOutput.Enabled = (Index = enumPrintSelect.HaniSelect)
+                comSelectCancel.Enabled = (Index = enumPrintSelect.HaniSelect)
 
-                lblOutput.Enabled = (Index = 3)
-                lblUnOutput.Enabled = (Index = 3)
-                lblSelectCancel.Enabled = (Index = 3)
+                lblOutput.Enabled = (Index = enumPrintSelect.HaniSelect)
+                lblUnOutput.Enabled = (Index = enumPrintSelect.HaniSelect)
+                lblSelectCancel.Enabled = (Index = enumPrintSelect.HaniSelect)
 
                 ' Modes 0 to 2 set the print mark from column 1 of the first three grids. Mode 0
                 ' marks every numeric value except "0", mode 1 marks only "1", and mode 2 marks
                 ' numeric values other than "0" and "1". The fourth grid is always cleared. A row
                 ' whose column 1 is not numeric keeps its previous mark.
                 Select Case Index
-                    Case 0
+                    Case enumPrintSelect.AllSelect
                         For i As Integer = 0 To 3
                             ' Redraw is switched off per grid and restored in Finally, so an
                             ' exception cannot leave the grid frozen.
@@ -206,7 +206,7 @@ Partial Friend Class frmIpt_Motocyou
                                 gridKamoku(i).gridKamoku.Refresh()
                             End Try
                         Next
-                    Case 1
+                    Case enumPrintSelect.SouKanjoSelect
                         For i As Integer = 0 To 3
                             Call SetRedraw(gridKamoku(i).gridKamoku.Handle, 0)
                             Try
@@ -232,7 +232,7 @@ Partial Friend Class frmIpt_Motocyou
                                 gridKamoku(i).gridKamoku.Refresh()
                             End Try
                         Next
-                    Case 2
+                    Case enumPrintSelect.HojoKanjoSelect
                         For i As Integer = 0 To 3
                             Call SetRedraw(gridKamoku(i).gridKamoku.Handle, 0)
                             Try
@@ -258,11 +258,11 @@ Partial Friend Class frmIpt_Motocyou
                                 gridKamoku(i).gridKamoku.Refresh()
                             End Try
                         Next
-                    Case 3
+                    Case enumPrintSelect.HaniSelect
                         For i As Integer = 0 To 3
                             Call ClearPrintFlag(gridKamoku(i))
                         Next
-                    Case 4
+                    Case enumPrintSelect.KamokuSelect
                         For i As Integer = 0 To 3
                             Call ClearPrintFlag(gridKamoku(i))
                         Next
