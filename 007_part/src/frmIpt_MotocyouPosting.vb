@@ -662,13 +662,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 ' From here the derived statement lines are rebuilt from the totals just updated.
                 ' Each line is found or added and then overwritten, not added to, so the same
                 ' totals always give the same line values.
-                mstSQL = "固定コード = " & 980001
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SYUNYU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980002
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYO_SISYUTU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -676,7 +676,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_JIGYOU_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -702,13 +702,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 ' The four amounts are cleared before each pair of rows is read. Otherwise a
                 ' missing row would carry over the previous pair's values.
                 OSA = 0 : OEA = 0 : FSA = 0 : FEA = 0
-                mstSQL = "固定コード = " & 980101
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SYUNYU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980102
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SISYUTU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -716,7 +716,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980100
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SISETU_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -736,13 +736,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 OSA = 0 : OEA = 0 : FSA = 0 : FEA = 0
-                mstSQL = "固定コード = " & 980201
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SYUNYU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980202
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SISYUTU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -750,7 +750,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980200
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_SONOTA_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -769,7 +769,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 TempTax3.Tax91 = If(IsDBNull(rsTotal.Fields("内部取引_91").Value), 0, rsTotal.Fields("内部取引_91").Value)
                 rsTotal.Update()
 
-                mstSQL = "固定コード = " & 980300
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_YOBI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     SubKari = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -781,7 +781,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980400
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -810,7 +810,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 ' earlier value stays.
                 If GappeiKari <> 0 Or GappeiKasi <> 0 Then
                     MaxID = MaxID + 1
-                    mstSQL = "固定コード = " & 990310
+                    mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_GAPPEI
                     rsTotal = ADOFindFirst(rsTotal, mstSQL)
                     If True = rsTotal.EOF Then
                         rsTotal.AddNew()
@@ -824,7 +824,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                     rsTotal.Update()
                 End If
 
-                mstSQL = "固定コード = " & 980401
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_ZENKIMATU_ZANDAKA
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     ZenkiKari = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -836,7 +836,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980402
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_SIKIN.KAMOKU_TOUKIMATU_ZANDAKA
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -856,13 +856,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 OSA = 0 : OEA = 0 : FSA = 0 : FEA = 0
-                mstSQL = "固定コード = " & 980501
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_SYUEKI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980502
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_HIYOU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -870,7 +870,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980500
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_KATUDOU_ZOUGEN_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -893,13 +893,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 OSA = 0 : OEA = 0 : FSA = 0 : FEA = 0
-                mstSQL = "固定コード = " & 980601
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_GAI_SYUKEI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980602
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_GAI_HIYOU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -907,7 +907,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980600
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SREVICE_GAI_ZOUGEN_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -927,13 +927,13 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 OSA = 0 : OEA = 0 : FSA = 0 : FEA = 0
-                mstSQL = "固定コード = " & 980801
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOKUBETU_SYUKEI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     OSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
                     OEA = If(IsDBNull(rsTotal.Fields("貸方計").Value), 0, rsTotal.Fields("貸方計").Value)
                 End If
-                mstSQL = "固定コード = " & 980802
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOKUBETU_HIYOU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     FSA = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -941,7 +941,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 End If
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980800
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOKUBETU_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -961,7 +961,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980700
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_KAIJYO_ZOUGEN_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -980,7 +980,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 980900
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOUKI_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -1023,7 +1023,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 TouKimatuTax.Tax98 = 0
                 TouKimatuTax.Tax97 = 0
                 TouKimatuTax.Tax91 = 0
-                mstSQL = "固定コード = " & 980903
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOUKIMATU_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -1053,7 +1053,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax85.Tax98 = 0
                 Tax85.Tax97 = 0
                 Tax85.Tax91 = 0
-                mstSQL = "固定コード = " & 850000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_KIHONKIN_TORIKUZUSI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari85 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1070,7 +1070,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax86.Tax98 = 0
                 Tax86.Tax97 = 0
                 Tax86.Tax91 = 0
-                mstSQL = "固定コード = " & 860000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_KIHONKIN_KUMIIRE
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari86 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1087,7 +1087,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax85.Tax98 = 0
                 Tax85.Tax97 = 0
                 Tax85.Tax91 = 0
-                mstSQL = "固定コード = " & 870000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SONOTA_TUMITATE_TORIKUZUSI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari87 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1104,7 +1104,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax88.Tax98 = 0
                 Tax88.Tax97 = 0
                 Tax88.Tax91 = 0
-                mstSQL = "固定コード = " & 880000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SONOTA_TUMITATE_TUMITATE
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari88 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1119,7 +1119,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax9903.Tax98 = 0
                 Tax9903.Tax97 = 0
                 Tax9903.Tax91 = 0
-                mstSQL = "固定コード = " & 990300
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_GAPPEI_UKEIRE
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari9903 = Kari9903 + If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1137,7 +1137,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 JikiTax.Tax98 = 0
                 JikiTax.Tax97 = 0
                 JikiTax.Tax91 = 0
-                mstSQL = "固定コード = " & 981000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_JIKI_KURIKOSI_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     JikiKari = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1150,7 +1150,7 @@ Partial Friend Class frmIpt_MotocyouPosting
 
                 ' The 990000 line is a copy of the 981000 row. When 981000 is missing, it is set
                 ' to zeros.
-                mstSQL = "固定コード = " & 990000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JIKI_KURIKOSI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -1175,7 +1175,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 UtiTax.Tax97 = 0
                 UtiTax.Tax91 = 0
                 ' This reads back the 980900 row written above, so it must stay after that update.
-                mstSQL = "固定コード = " & 980900
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOUKI_SAGAKU
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     UtiKari = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1186,7 +1186,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                     UtiTax.Tax91 = If(IsDBNull(rsTotal.Fields("内部取引_91").Value), 0, rsTotal.Fields("内部取引_91").Value)
                 End If
 
-                mstSQL = "固定コード = " & 990002
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_UTI_TOUKI_KURIKOSI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -1209,7 +1209,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 Tax11.Tax98 = 0
                 Tax11.Tax97 = 0
                 Tax11.Tax91 = 0
-                mstSQL = "固定コード = " & 110000
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_GOUKEI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If rsTotal.EOF = False Then
                     Kari11 = If(IsDBNull(rsTotal.Fields("借方計").Value), 0, rsTotal.Fields("借方計").Value)
@@ -1244,7 +1244,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                     End If
                 Next
 
-                mstSQL = "固定コード = " & 990100
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN_GOKEI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     MaxID = MaxID + 1
@@ -1263,7 +1263,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                 rsTotal.Update()
 
                 MaxID = MaxID + 1
-                mstSQL = "固定コード = " & 990200
+                mstSQL = "固定コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_JUNSISAN_GOKEI
                 rsTotal = ADOFindFirst(rsTotal, mstSQL)
                 If True = rsTotal.EOF Then
                     rsTotal.AddNew()
@@ -1455,32 +1455,32 @@ Partial Friend Class frmIpt_MotocyouPosting
         ' scan every row. It needs the client cursor set above.
         rs.Fields("固定コード").Properties("Optimize").Value = True
         Try
-            rs.Filter = "固定コード = " & 980501
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_SYUEKI
             If rs.EOF = False Then
                 OSA(1) = rs.Fields("式借方計").Value
                 OEA(1) = rs.Fields("式貸方計").Value
             End If
-            rs.Filter = "固定コード = " & 980502
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_HIYOU
             If rs.EOF = False Then
                 OSA(2) = rs.Fields("式借方計").Value
                 OEA(2) = rs.Fields("式貸方計").Value
             End If
-            rs.Filter = "固定コード = " & 980601
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_GAI_SYUKEI
             If rs.EOF = False Then
                 OSA(3) = rs.Fields("式借方計").Value
                 OEA(3) = rs.Fields("式貸方計").Value
             End If
-            rs.Filter = "固定コード = " & 980602
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_SERVICE_GAI_HIYOU
             If rs.EOF = False Then
                 OSA(4) = rs.Fields("式借方計").Value
                 OEA(4) = rs.Fields("式貸方計").Value
             End If
-            rs.Filter = "固定コード = " & 980801
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOKUBETU_SYUKEI
             If rs.EOF = False Then
                 OSA(5) = rs.Fields("式借方計").Value
                 OEA(5) = rs.Fields("式貸方計").Value
             End If
-            rs.Filter = "固定コード = " & 980802
+            rs.Filter = "固定コード = " & ClassKamoku.KAMOKU_JIGYOU.KAMOKU_TOKUBETU_HIYOU
             If rs.EOF = False Then
                 OSA(6) = rs.Fields("式借方計").Value
                 OEA(6) = rs.Fields("式貸方計").Value
@@ -1573,7 +1573,7 @@ Partial Friend Class frmIpt_MotocyouPosting
             sb.AppendLine("  T_集計")
             sb.AppendLine("WHERE")
             sb.AppendLine("  T_集計.事業区分 = " & BusinessType.ToString)
-            sb.AppendLine("  AND T_集計.固定コード  = " & 990100)
+            sb.AppendLine("  AND T_集計.固定コード  = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN_GOKEI)
             rsSub = New ADODB.Recordset
             rsSub.Open(sb.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockPessimistic)
             Try
@@ -1585,7 +1585,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                     rsSub.Fields("事業区分").Value = BusinessType
                 End If
 
-                rs.Filter = "集計先コード = " & 990100
+                rs.Filter = "集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN_GOKEI
                 If rs.EOF = False Then
                     rsSub.Fields("借方計").Value = rs.Fields("借方累計の合計").Value
                     rsSub.Fields("貸方計").Value = rs.Fields("貸方累計の合計").Value
@@ -1610,7 +1610,7 @@ Partial Friend Class frmIpt_MotocyouPosting
             sb.AppendLine("  T_集計")
             sb.AppendLine("WHERE")
             sb.AppendLine("  T_集計.事業区分 = " & BusinessType.ToString)
-            sb.AppendLine("  AND T_集計.固定コード  = " & 990200)
+            sb.AppendLine("  AND T_集計.固定コード  = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_JUNSISAN_GOKEI)
             rsSub = New ADODB.Recordset
             rsSub.Open(sb.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockPessimistic)
             Try
@@ -1622,7 +1622,7 @@ Partial Friend Class frmIpt_MotocyouPosting
                     rsSub.Fields("事業区分").Value = BusinessType
                 End If
 
-                rs.Filter = "集計先コード = " & 990200
+                rs.Filter = "集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_JUNSISAN_GOKEI
                 If rs.EOF = False Then
                     rsSub.Fields("借方累計").Value = rs.Fields("借方累計の合計").Value
                     rsSub.Fields("貸方累計").Value = rs.Fields("貸方累計の合計").Value
