@@ -313,7 +313,7 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
-            SQL.AppendLine("  AND M_科目.固定コード = " & 999997)
+            SQL.AppendLine("  AND M_科目.固定コード = " & ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN)
 
             RS1 = New ADODB.Recordset
             RS1.Open(SQL.ToString, DB, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
@@ -526,8 +526,8 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("  RPT_日計表伝票 INNER JOIN M_科目 ON RPT_日計表伝票.固定コード = M_科目.固定コード")
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType.ToString)
-            SQL.AppendLine("  AND M_科目.固定コード >= " & 10000)
-            SQL.AppendLine("  AND M_科目.固定コード < " & 90000)
+            SQL.AppendLine("  AND M_科目.固定コード >= " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN)
+            SQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("ORDER BY")
             SQL.AppendLine("  RPT_日計表伝票.ID")
@@ -568,8 +568,8 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("  RPT_日計表伝票 INNER JOIN M_科目 ON RPT_日計表伝票.固定コード = M_科目.固定コード")
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType.ToString)
-            SQL.AppendLine("  AND M_科目.固定コード >= " & 90000)
-            SQL.AppendLine("  AND M_科目.固定コード < " & 120000)
+            SQL.AppendLine("  AND M_科目.固定コード >= " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI)
+            SQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("ORDER BY")
             SQL.AppendLine("  RPT_日計表伝票.ID")
@@ -605,8 +605,8 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("  RPT_日計表伝票 INNER JOIN M_科目 ON RPT_日計表伝票.固定コード = M_科目.固定コード")
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType)
-            SQL.AppendLine("  AND M_科目.固定コード >= " & 120000)
-            SQL.AppendLine("  AND M_科目.固定コード < " & 300000)
+            SQL.AppendLine("  AND M_科目.固定コード >= " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN)
+            SQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU_END)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("ORDER BY")
             SQL.AppendLine("  RPT_日計表伝票.ID")
@@ -670,8 +670,8 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("  RPT_日計表伝票 INNER JOIN M_科目 ON RPT_日計表伝票.固定コード = M_科目.固定コード")
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType.ToString)
-            SQL.AppendLine("  AND M_科目.固定コード >= " & 10000)
-            SQL.AppendLine("  AND M_科目.固定コード < " & 90000)
+            SQL.AppendLine("  AND M_科目.固定コード >= " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN)
+            SQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("ORDER BY")
             SQL.AppendLine("  RPT_日計表伝票.ID")
@@ -716,8 +716,8 @@ Partial Friend Class frmIpt_Check
             SQL.AppendLine("  RPT_日計表伝票 INNER JOIN M_科目 ON RPT_日計表伝票.固定コード = M_科目.固定コード")
             SQL.AppendLine("WHERE")
             SQL.AppendLine("  M_科目.事業区分 = " & ModuleZaimu.BusinessType.ToString)
-            SQL.AppendLine("  AND M_科目.固定コード >= " & 90000)
-            SQL.AppendLine("  AND M_科目.固定コード < " & 120000)
+            SQL.AppendLine("  AND M_科目.固定コード >= " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI)
+            SQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN)
             SQL.AppendLine("  AND RPT_日計表伝票.事業区分 = " & ModuleZaimu.BusinessType.ToString)
             SQL.AppendLine("ORDER BY")
             SQL.AppendLine("  RPT_日計表伝票.ID")
@@ -1024,7 +1024,7 @@ Partial Friend Class frmIpt_Check
         Do Until rtn = 0
             ' Only these two parent codes count. A chain that passes through neither leaves the
             ' result False.
-            If rtn = 10000 Or rtn = 90000 Then
+            If rtn = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_RYUDOU Or rtn = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_RYUDOU Then
                 RyudoKamoku = True
                 Exit Do
                 '

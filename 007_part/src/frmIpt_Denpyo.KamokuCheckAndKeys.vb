@@ -76,7 +76,7 @@ Partial Friend Class frmIpt_Denpyo
 			GetKamokuType = 4
 		Else
 			'施設または本部
-			If ShushiIndex < 300000 Then
+			If ShushiIndex < ClassKamoku.KAMOKU_TAISYAKU_END Then
 				If (RS.Fields("固定コード").Value > ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN And RS.Fields("固定コード").Value < ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_GOUKEI) Or (RS.Fields("固定コード").Value > ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI And RS.Fields("固定コード").Value < ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_KOTEI) Then
 					GetKamokuType = 1
 				Else

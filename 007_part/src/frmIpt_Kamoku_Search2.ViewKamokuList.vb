@@ -93,7 +93,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
                                 ' Only codes below 80000 belong to this section. Codes from
                                 ' 80000 to 90000 match none of the balance-sheet ranges.
-                                sb.AppendLine("  AND M_科目.固定コード < " & 80000 & "")
+                                sb.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_GOUKEI & "")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.親レコード = False")
                                 sb.AppendLine("ORDER BY")
@@ -111,11 +111,11 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 ' Both bounds are exclusive. A 固定コード of exactly 90000 or
                                 ' 120000 falls in no section here, because 120000 is also
                                 ' excluded by the > 120000 test of the net assets section.
-                                sb.AppendLine("  AND (M_科目.固定コード > " & 90000 & " AND M_科目.固定コード < " & 120000 & ")")
+                                sb.AppendLine("  AND (M_科目.固定コード > " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI & " AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN & ")")
                                 ' Titles totalled into 90200 are excluded here and are listed
                                 ' by the kana search section instead (集計先コード = 90200). The two
                                 ' sections therefore never show the same title.
-                                sb.AppendLine("  AND M_科目.集計先コード <> " & 90200 & "")
+                                sb.AppendLine("  AND M_科目.集計先コード <> " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI & "")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.親レコード = False")
                                 sb.AppendLine("ORDER BY")
@@ -131,7 +131,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
                                 ' Exclusive range, so 300000 itself is not included.
-                                sb.AppendLine("  AND (M_科目.固定コード > " & 120000 & " AND M_科目.固定コード < " & 300000 & ")")
+                                sb.AppendLine("  AND (M_科目.固定コード > " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN & " AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU_END & ")")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.親レコード = False")
                                 sb.AppendLine("ORDER BY")
@@ -148,9 +148,9 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  事業区分 = " & BusinessType.ToString & "")
                                 ' Lists exactly the three fixed codes 999997, 999998 and
                                 ' 999999. No range applies to this section.
-                                sb.AppendLine("  AND (固定コード = " & 999997 & "")
-                                sb.AppendLine("  OR 固定コード = " & 999998 & "")
-                                sb.AppendLine("  OR 固定コード = " & 999999 & ")")
+                                sb.AppendLine("  AND (固定コード = " & ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN & "")
+                                sb.AppendLine("  OR 固定コード = " & ClassKamoku.KAMOKU_SONOTA.FUGUGOU_SYOGUTI & "")
+                                sb.AppendLine("  OR 固定コード = " & ClassKamoku.KAMOKU_SONOTA.KAMOKU_SYOGUTI & ")")
                                 sb.AppendLine("  AND 使用 = True")
                                 sb.AppendLine("  AND 親レコード = False")
                                 sb.AppendLine("ORDER BY")
@@ -198,7 +198,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
                                 ' This section shows only the titles totalled into 90200,
                                 ' which the liabilities section leaves out.
-                                sb.AppendLine("  AND M_科目.集計先コード = " & 90200 & "")
+                                sb.AppendLine("  AND M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI & "")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.親レコード = False")
                                 '全てでは無い場合
@@ -694,7 +694,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目")
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
-                                sb.AppendLine("  AND M_科目.固定コード < " & 80000 & "")
+                                sb.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_GOUKEI & "")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 ' Unlike ViewMode 0, this mode does not filter on 親レコード, so
                                 ' parent titles appear. The loop marks them with "→".
@@ -709,8 +709,8 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目")
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
-                                sb.AppendLine("  AND (M_科目.固定コード > " & 90000 & "")
-                                sb.AppendLine("  AND M_科目.固定コード < " & 120000 & ")")
+                                sb.AppendLine("  AND (M_科目.固定コード > " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI & "")
+                                sb.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN & ")")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.種別 = " & SyubetuType)
 
@@ -723,8 +723,8 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目")
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
-                                sb.AppendLine("  AND (M_科目.固定コード > " & 120000 & "")
-                                sb.AppendLine("  AND M_科目.固定コード < " & 300000 & ")")
+                                sb.AppendLine("  AND (M_科目.固定コード > " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_JUNSISAN & "")
+                                sb.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU_END & ")")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 sb.AppendLine("  AND M_科目.種別 = " & SyubetuType)
 
@@ -737,9 +737,9 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目")
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  事業区分 = " & BusinessType.ToString & "")
-                                sb.AppendLine("  AND (固定コード = " & 999997 & "")
-                                sb.AppendLine("  OR 固定コード = " & 999998 & "")
-                                sb.AppendLine("  OR 固定コード = " & 999999 & ")")
+                                sb.AppendLine("  AND (固定コード = " & ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN & "")
+                                sb.AppendLine("  OR 固定コード = " & ClassKamoku.KAMOKU_SONOTA.FUGUGOU_SYOGUTI & "")
+                                sb.AppendLine("  OR 固定コード = " & ClassKamoku.KAMOKU_SONOTA.KAMOKU_SYOGUTI & ")")
                                 sb.AppendLine("  AND 使用 = True")
                                 sb.AppendLine("  AND 種別 = " & SyubetuType)
 
@@ -779,7 +779,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
                                 sb.AppendLine("  M_科目")
                                 sb.AppendLine("WHERE")
                                 sb.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString & "")
-                                sb.AppendLine("  AND M_科目.集計先コード = " & 90200 & "")
+                                sb.AppendLine("  AND M_科目.集計先コード = " & ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI & "")
                                 sb.AppendLine("  AND M_科目.使用 = True")
                                 ' The kana section still leaves out parent titles, and it
                                 ' sorts by フリガナ instead of 表示コード.

@@ -78,7 +78,7 @@ Partial Friend Class frmIpt_Kamoku_Search2
 								sbSQL.AppendLine("  M_科目")
 								sbSQL.AppendLine("WHERE")
 								sbSQL.AppendLine("  M_科目.事業区分 = " & BusinessType.ToString)
-								sbSQL.AppendLine("  AND M_科目.固定コード < " & 300000)
+								sbSQL.AppendLine("  AND M_科目.固定コード < " & ClassKamoku.KAMOKU_TAISYAKU_END)
 								sbSQL.AppendLine("  AND M_科目.使用 = True")
 								sbSQL.AppendLine("  AND M_科目.親レコード = False")
 								sbSQL.AppendLine("ORDER BY")

@@ -669,7 +669,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
         ' account that matches no branch returns 0.
         If RS.Fields("固定コード").Value = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Then
             kubun = 4
-        ElseIf syukei_saki < 300000 Then
+        ElseIf syukei_saki < ClassKamoku.KAMOKU_TAISYAKU_END Then
             ' Type 1 covers fixed codes strictly inside the asset range or the liability range;
             ' other accounts under 300000 are type 2.
             If (RS.Fields("固定コード").Value > ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN And RS.Fields("固定コード").Value < ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_GOUKEI) Or _

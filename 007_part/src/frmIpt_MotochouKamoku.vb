@@ -329,7 +329,7 @@ Partial Public Class frmIpt_MotochouKamoku
             m_SQL.AppendLine("  事業区分 = " & BusinessType.ToString)
             ' Only rows with fixed code 999999 for the current business type, and marked in use,
             ' are listed.
-            m_SQL.AppendLine("  AND 固定コード = " & 999999)
+            m_SQL.AppendLine("  AND 固定コード = " & ClassKamoku.KAMOKU_SONOTA.KAMOKU_SYOGUTI)
             m_SQL.AppendLine("  AND 使用 = True")
             m_SQL.AppendLine("ORDER BY")
             m_SQL.AppendLine("  M_科目.表示コード")
