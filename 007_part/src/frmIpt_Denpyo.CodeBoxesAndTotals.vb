@@ -483,7 +483,7 @@ Partial Friend Class frmIpt_Denpyo
         If IsNumeric(KoteiCode_L) = True And IsNumeric(KoteiCode_R) = True Then
             DenRow = CInt(DenpyoMeisai(Row_i).labelNumber.Text)
             If DenRow <= 0 Then Exit Function
-            If KoteiCode_L = 999997 Or KoteiCode_R = 999997 Then
+            If KoteiCode_L = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Or KoteiCode_R = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Then
                 SpecialCNT = SpecialCNT + 1
             Else
                 ' DenRow is the 1-based label number, so StrData(SS) is the row after the current

@@ -70,11 +70,11 @@ Partial Friend Class frmIpt_Denpyo
         CheckCS = False
         ' If both codes are 999997, the second If runs last and wY becomes 999997 itself, so
         ' 999997 is the code looked up.
-        If KamokuCode_L = 999997 Or KamokuCode_R = 999997 Then
-            If KamokuCode_L = 999997 Then
+        If KamokuCode_L = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Or KamokuCode_R = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Then
+            If KamokuCode_L = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Then
                 wY = KamokuCode_R
             End If
-            If KamokuCode_R = 999997 Then
+            If KamokuCode_R = ClassKamoku.KAMOKU_SONOTA.SIHARAI_SIKIN Then
                 wY = KamokuCode_L
             End If
 

@@ -40,7 +40,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
             i = 1
 
-            If CDbl(DenpyoMeisai.labelKoteiCodeA.Text) <> 90899 Then
+            If CDbl(DenpyoMeisai.labelKoteiCodeA.Text) <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU Then
                 ' Same naming rule as on manual entry: the 未払い/未払 text is removed except for fixed
                 ' code 90899.
                 DenpyoMeisai.labelKanjyoNameA.Text = If(DenpyoMeisai.labelKanjyoNameA.Text.StartsWith("未払い"), DenpyoMeisai.labelKanjyoNameA.Text.Replace("未払い", "").Trim, DenpyoMeisai.labelKanjyoNameA.Text.Replace("未払", "").Trim)
@@ -464,7 +464,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
                                 DenpyoMeisai.labelKoteiCodeB.Text = RS.Fields("固定コード").Value.ToString
                                 '未払い科目の場合は「未払い」を表示しない
-                                If CDbl(DenpyoMeisai.labelKoteiCodeB.Text) <> 90899 Then
+                                If CDbl(DenpyoMeisai.labelKoteiCodeB.Text) <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU Then
                                     ' For any fixed code other than 90899 the prefix is stripped.
                                     ' Example: "未払い給料" becomes "給料", and "未払金" becomes "金".
                                     ' Replace removes every occurrence, not only a leading one.

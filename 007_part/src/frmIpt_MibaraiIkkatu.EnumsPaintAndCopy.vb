@@ -415,7 +415,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                         ' Except for this fixed code, the vendor name is the account name with
                         ' "未払い" or "未払" removed. Replace removes every occurrence, not only a
                         ' leading one. For example, "未払い 給食" becomes "給食".
-                        If (mibaraiIkkatuEntry.KoteiGyoshaCode <> 90899) Then    '福祉事業のみ
+                        If (mibaraiIkkatuEntry.KoteiGyoshaCode <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU) Then    '福祉事業のみ
                             mibaraiIkkatuEntry.GyoshaMei = If(rs.Fields("M_科目_L.科目名").Value.ToString.StartsWith("未払い"), _
                                                         rs.Fields("M_科目_L.科目名").Value.ToString.Replace("未払い", "").Trim, _
                                                         rs.Fields("M_科目_L.科目名").Value.ToString.Replace("未払", "").Trim)

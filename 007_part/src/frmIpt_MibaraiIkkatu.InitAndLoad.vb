@@ -406,7 +406,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
                                 ' The credit fixed code must be numeric for CDbl. Rows with code
                                 ' 90899 keep the account name unchanged; all other rows drop the
                                 ' 未払い/未払 wording.
-                                If CDbl(rowAddNewIni.KoteiGyoshaCode) <> 90899 Then
+                                If CDbl(rowAddNewIni.KoteiGyoshaCode) <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU Then
                                     ' "未払い" is tested before "未払" because removing only "未払" would
                                     ' leave a stray "い". Replace removes every occurrence, not
                                     ' just a leading one.
@@ -538,7 +538,7 @@ Partial Public Class frmIpt_MibaraiIkkatu
 
                         rowAddNewIni.KoteiGyoshaCode = CType(objRecordset.Fields("貸方固定コード").Value, String)
                         rowAddNewIni.GyoshaCode = CType(objRecordset.Fields("貸方科目コード").Value, String)
-                        If CDbl(rowAddNewIni.KoteiGyoshaCode) <> 90899 Then
+                        If CDbl(rowAddNewIni.KoteiGyoshaCode) <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU Then
                             If objRecordset.Fields("M_科目_L.科目名").Value.ToString.StartsWith("未払い") Then
                                 rowAddNewIni.GyoshaMei = objRecordset.Fields("M_科目_L.科目名").Value.ToString.Replace("未払い", "").Trim
                             Else

@@ -140,7 +140,7 @@ Partial Public Class frmIpt_MotochouKamoku
                 itmKamoku = CType(stData, stKamoku)
                 ' Rows with fixed code 990002 are left out of the balance-sheet list only. The
                 ' funds and activities lists keep every row.
-                If itmKamoku.KoteiCode <> 990002 Then
+                If itmKamoku.KoteiCode <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_UTI_TOUKI_KURIKOSI Then
                     iRowIndex = gridKamoku.Rows.Add()
                     gridKamoku.Rows(iRowIndex).Cells(enumGrid.COL_KOTEI_CODE).Value = itmKamoku.KoteiCode
                     gridKamoku.Rows(iRowIndex).Cells(enumGrid.COL_KAMOKU_TYPE).Value = itmKamoku.Syubetu

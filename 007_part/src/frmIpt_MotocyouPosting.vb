@@ -265,18 +265,17 @@ Partial Friend Class frmIpt_MotocyouPosting
             rs = New ADODB.Recordset
             rs.Open(sb.ToString, DB, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockReadOnly)
             Try
-                ' Both filters work on the one keyset recordset already read. A missing row falls
-                ' back to the fixed number, and a non-numeric 固定コード falls back to the named
-                ' constant.
+                ' Both filters work on the one keyset recordset already read. A missing row or a
+                ' non-numeric 固定コード falls back to the named constant.
                 rs.Filter = "Code = 1"
                 If rs.EOF = True Then
-                    KeyCode = 90200
+                    KeyCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI
                 Else
                     KeyCode = If(IsNumeric(rs.Fields("固定コード").Value), rs.Fields("固定コード").Value, ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI)
                 End If
                 rs.Filter = "Code = 2"
                 If rs.EOF = True Then
-                    OtherCode = 90899
+                    OtherCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU
                 Else
                     OtherCode = If(IsNumeric(rs.Fields("固定コード").Value), rs.Fields("固定コード").Value, ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU)
                 End If
