@@ -602,13 +602,13 @@ Friend Class frmMon_Bank_4
 
                 ' Only month and day are written, for example 25 June becomes "0625". The year is
                 ' dropped.
-                .振込指定日 = LSet(CStr(TD.Month.ToString("00") & TD.Day.ToString("00")), .振込指定日.Length)
-                .委託者取引銀行コード = LSet(CStr(txtBankCode.Text), .委託者取引銀行コード.Length)
+                .振込指定日 = LSet(TD.Month.ToString("00") & TD.Day.ToString("00"), .振込指定日.Length)
+                .委託者取引銀行コード = LSet(txtBankCode.Text, .委託者取引銀行コード.Length)
                 ' Bank and branch names go out as spaces. The typed names are only kept in the
                 ' settings file.
-                .委託者取引銀行名 = LSet(CStr(" "), .委託者取引銀行名.Length)
-                .委託者取引支店コード = LSet(CStr(txtOfficeCode.Text), .委託者取引支店コード.Length)
-                .委託者取引支店名 = LSet(CStr(" "), .委託者取引支店名.Length)
+                .委託者取引銀行名 = LSet(" ", .委託者取引銀行名.Length)
+                .委託者取引支店コード = LSet(txtOfficeCode.Text, .委託者取引支店コード.Length)
+                .委託者取引支店名 = LSet(" ", .委託者取引支店名.Length)
                 ' Radio index 0, 1 and 2 map to codes 1, 2 and 4.
                 If optAccountType(0).Checked Then
                     .預金種目 = CStr(YOKIN_SYUMOKU.FUTU_YOKIN)
