@@ -3453,7 +3453,7 @@ Public Class CrossTabulation
         Call SetSumHeadInfo(jiKeiri)
 
         XlsReport.Cell("**計タイトル").Value = CType("総計", String)
-        XlsReport.Cell("**処理年月").Value = CType(dispShoriNengetuStr, String)
+        XlsReport.Cell("**処理年月").Value = dispShoriNengetuStr
         ' The page number is right-aligned in three characters, e.g. "No.  2".
         XlsReport.Cell("**No").Value = "No." & String.Format("{0}", Page.ToString.PadLeft(3, " "c))
 
@@ -3504,7 +3504,7 @@ Public Class CrossTabulation
         Call SetSumHeadInfo(XlsReport, jiKeiri)
 
         XlsReport.Cell("**計タイトル").Value = CType("総計", String)
-        XlsReport.Cell("**処理年月").Value = CType(dispShoriNengetuStr, String)
+        XlsReport.Cell("**処理年月").Value = dispShoriNengetuStr
         XlsReport.Cell("**No").Value = "No." & String.Format("{0}", Page.ToString.PadLeft(3, " "c))
 
         Return XlsReport.ErrorNo
@@ -3544,7 +3544,7 @@ Public Class CrossTabulation
         XlsReport.Cell("**合計").Attr.Format = "#,##0"
         XlsReport.Cell("**合計").Value = allSumKingaku
         XlsReport.Cell("**計タイトル").Value = CType("総計", String)
-        XlsReport.Cell("**処理年月").Value = CType(dispShoriNengetuStr, String)
+        XlsReport.Cell("**処理年月").Value = dispShoriNengetuStr
         XlsReport.Cell("**No").Value = "No." & String.Format("{0}", Page.ToString.PadLeft(3, " "c))
 
         Return XlsReport.ErrorNo
@@ -3608,7 +3608,7 @@ Public Class CrossTabulation
         XlsReport.Cell("**合計").Attr.Format = "#,##0"
         XlsReport.Cell("**合計").Value = allSumKingaku
         XlsReport.Cell("**計タイトル").Value = CType("総計", String)
-        XlsReport.Cell("**処理年月").Value = CType(dispShoriNengetuStr, String)
+        XlsReport.Cell("**処理年月").Value = dispShoriNengetuStr
         XlsReport.Cell("**No").Value = "No." & String.Format("{0}", Page.ToString.PadLeft(3, " "c))
 
         Return XlsReport.ErrorNo
@@ -3623,8 +3623,8 @@ Public Class CrossTabulation
     Private Sub SetSumHeadInfo(ByVal jiKeiri As String)
         ' Writes the own division name and "<name>以外" for all the others. This overload writes to
         ' the XlsReport field.
-        XlsReport.Cell("**自経理名").Value = CType(jiKeiri, String)
-        XlsReport.Cell("**自経理以外").Value = CType(jiKeiri & "以外", String)
+        XlsReport.Cell("**自経理名").Value = jiKeiri
+        XlsReport.Cell("**自経理以外").Value = jiKeiri & "以外"
     End Sub
 
     ''' <summary>
@@ -3634,8 +3634,8 @@ Public Class CrossTabulation
     ''' <param name="jiKeiri"></param>
     ''' <remarks></remarks>
     Private Sub SetSumHeadInfo(ByVal XlsReport As AdvanceSoftware.VBReport7.Xlsx.XlsxReport, ByVal jiKeiri As String)
-        XlsReport.Cell("**自経理名").Value = CType(jiKeiri, String)
-        XlsReport.Cell("**自経理以外").Value = CType(jiKeiri & "以外", String)
+        XlsReport.Cell("**自経理名").Value = jiKeiri
+        XlsReport.Cell("**自経理以外").Value = jiKeiri & "以外"
     End Sub
 #End Region
 

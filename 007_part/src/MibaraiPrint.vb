@@ -970,10 +970,10 @@ Partial Public Class MibaraiPrint
 
         If printType = enumPrintListType.Gyosya Then
             XlsReport.Page.Start("一括未払入力（業者）", "1")
-            XlsReport.Cell("**タイトル").Value = CStr(titleCmt) & "月分　月次一括未払（業者）"
+            XlsReport.Cell("**タイトル").Value = titleCmt & "月分　月次一括未払（業者）"
         Else
             XlsReport.Page.Start("一括未払入力（科目）", "1")
-            XlsReport.Cell("**タイトル").Value = CStr(titleCmt) & "月分　月次一括未払（科目）"
+            XlsReport.Cell("**タイトル").Value = titleCmt & "月分　月次一括未払（科目）"
         End If
         XlsReport.Cell("**経理区分").Value = KeiriKubunName
         XlsReport.Cell("**処理年月").Value = DateTime.Now.ToString("yyyy.MM.dd")
@@ -1001,7 +1001,7 @@ Partial Public Class MibaraiPrint
             Else
                 XlsReport.Page.Repeat(1, 76)
             End If
-            XlsReport.Cell("**タイトル").Value = CStr(titleCmt) & "月分　月次一括未払（業者）"
+            XlsReport.Cell("**タイトル").Value = titleCmt & "月分　月次一括未払（業者）"
         Else
             If Page = 1 Then
                 XlsReport.Page.Start("一括未払入力（科目）", "1")
@@ -1009,7 +1009,7 @@ Partial Public Class MibaraiPrint
             Else
                 XlsReport.Page.Repeat(1, 76)
             End If
-            XlsReport.Cell("**タイトル").Value = CStr(titleCmt) & "月分　月次一括未払（科目）"
+            XlsReport.Cell("**タイトル").Value = titleCmt & "月分　月次一括未払（科目）"
         End If
         XlsReport.Cell("**経理区分").Value = KeiriKubunName
         ' This prints the date of printing as yyyy.MM.dd, not the operating month.

@@ -258,7 +258,7 @@ Module ModuleDateTime
             'まだお誕生日が来てない時は-1補正
             myadd = 1
         End If
-        Return nowyear - CInt(birthyear) - myadd
+        Return nowyear - birthyear - myadd
     End Function
 
     Public Function GetLastDate(ByRef nDate As Object) As Object

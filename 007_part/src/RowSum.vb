@@ -233,7 +233,7 @@ Public Class RowSum
         Dim dateStr As String
         ' March 5 gives " 3月 5日" and December 25 gives "12月25日". The "##" format has no effect
         ' because the arguments are already strings, so only PadLeft sets the width.
-        dateStr = String.Format("{0:##}月{1:##}日", CType(Date.Parse(CStr(dt)), Date).Month.ToString.PadLeft(PadSizeType.Month), CType(Date.Parse(CStr(dt)), Date).Day.ToString.PadLeft(PadSizeType.Month))
+        dateStr = String.Format("{0:##}月{1:##}日", Date.Parse(CStr(dt)).Month.ToString.PadLeft(PadSizeType.Month), Date.Parse(CStr(dt)).Day.ToString.PadLeft(PadSizeType.Month))
         Return dateStr
     End Function
 

@@ -1475,7 +1475,7 @@ Friend Class frmAlz_Change
             Next
             FieldList.Add(Fld)
 
-            ForTargetDate = CDate(ForTargetDate).AddMonths(1)
+            ForTargetDate = ForTargetDate.AddMonths(1)
 
             I = I + 1
         Loop
@@ -1534,7 +1534,7 @@ Friend Class frmAlz_Change
 
             FieldList.Add(Fld)
 
-            ForTargetDate = CDate(ForTargetDate).AddMonths(1)
+            ForTargetDate = ForTargetDate.AddMonths(1)
 
             I = I + 1
         Loop
