@@ -56,9 +56,7 @@ Public Class ClassBankFurikomi
 	''' <returns>未払金の振込額合計</returns>
 	Public Function SetFurikomi() As Integer
 
-		Dim FurikomiTotal As Integer = 0
-
-		Return FurikomiTotal
+		Return 0
 
 	End Function
 

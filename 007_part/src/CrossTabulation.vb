@@ -547,10 +547,8 @@ Public Class CrossTabulation
     ''' <remarks></remarks>
     Private Function HasJiKeiri(Of T)(ByVal keiri As String, ByVal lst As List(Of T)) As Boolean
         ' Sets _findKeiri, which FindKeiri reads.
-        Dim isHasJi As Boolean
         _findKeiri = keiri
-        isHasJi = lst.Exists(AddressOf FindKeiri(Of T))
-        Return isHasJi
+        Return lst.Exists(AddressOf FindKeiri(Of T))
     End Function
 
     ''' <summary>
@@ -1050,8 +1048,7 @@ Public Class CrossTabulation
                     '* 追加した経理区分が最後に表示されないよう並べ替える
                     '**************************************************************************************
                     _colKeiriKubunArryList.Sort()
-                    Dim branchIndexTmp As Integer = _colKeiriKubunArryList.IndexOf(CType(BusinessType, String))
-                    branchIndex = branchIndexTmp
+                    branchIndex = _colKeiriKubunArryList.IndexOf(CType(BusinessType, String))
                     ' The amount inserted at the own column is this No's payable total, read
                     ' through Item(0). This needs the positive-total row from above and throws
                     ' ArgumentOutOfRangeException without it.
@@ -1483,11 +1480,9 @@ Public Class CrossTabulation
     ''' <param name="lst">見つけたいレコードが含まれているリスト</param>
     ''' <remarks></remarks>
     Private Function FndAlKeiri(Of T)(ByVal findStr As String, ByVal lst As List(Of T)) As List(Of T)
-        Dim keiResult As List(Of T)
         ' Overwrites _findKeiri. The returned list is new, but it holds the same objects.
         _findKeiri = findStr
-        keiResult = lst.FindAll(AddressOf FindKeiri(Of T))
-        Return keiResult
+        Return lst.FindAll(AddressOf FindKeiri(Of T))
     End Function
 
     '*******************************************************************

@@ -15,9 +15,7 @@ Module ModulePublic
         ' placeholders, while "/" becomes the current culture's date separator.
         StrFmt = value.ToString("{0}{1}/MM/dd")
         Dim jc As New JapaneseCalendar()
-        Dim ret As String = ""
-        ret = String.Format(StrFmt, GengoName(jc.GetEra(value) - 1), jc.GetYear(value))
-        Return ret
+        Return String.Format(StrFmt, GengoName(jc.GetEra(value) - 1), jc.GetYear(value))
     End Function
 
     '/*********************************************************************/

@@ -788,9 +788,7 @@ Partial Friend Class frmMon_Bank_0
   ''' Shift_JIS, a full-width character counts as 2.
   ''' </summary>
   Private Function LenMbcs(ByVal str_Renamed As String)
-    Dim FunctionReturnValue As Object
-    FunctionReturnValue = System.Text.Encoding.GetEncoding("Shift_Jis").GetBytes(str_Renamed).Length
-    Return FunctionReturnValue
+    Return System.Text.Encoding.GetEncoding("Shift_Jis").GetBytes(str_Renamed).Length
   End Function
 
   Private Sub frmMon_Bank_0_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -122,11 +122,8 @@ Partial Friend Class frmMon_Meisai
     End Sub
 
     Private Function CheckMonth() As Integer
-        Dim lYearMonth As Integer
-
         ' Callers treat a negative result as no usable month and stop.
-        lYearMonth = ClassComboMonth.GetComboYearMonth(cmbMonth)
-        Return lYearMonth
+        Return ClassComboMonth.GetComboYearMonth(cmbMonth)
     End Function
 
     Private Sub txtMonth_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs)

@@ -691,9 +691,7 @@ Partial Friend Class frmSysBackup
 
     '読込
     Private Function Load_Kamoku() As String
-        Dim FN As String = ""
-
-        Return FN
+        Return ""
     End Function
 
     Private Sub frmSysBackup_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
