@@ -3065,9 +3065,9 @@ Public Class CrossTabulation
                                 If crossTabuCase = CrossTabuType.GyoshaPrint Then
                                     kamokuMei = rowData.RowKamokuMei_L
                                     ' The supplier summary strips 未払い or 未払 from account names,
-                                    ' except for fixed code 90899. 未払い is tested first so that its
+                                    ' except for KAMOKU_FUSAI_SONOTA_JIGYOU. 未払い is tested first so that its
                                     ' い is not left behind.
-                                    If rowData.RowKoteiCode_L <> 90899 Then
+                                    If rowData.RowKoteiCode_L <> ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_JIGYOU Then
                                         If rowData.RowKamokuMei_L.IndexOf("未払い") >= 0 Then
                                             kamokuMei = rowData.RowKamokuMei_L.Replace("未払い", "").Trim
                                         ElseIf rowData.RowKamokuMei_L.IndexOf("未払") >= 0 Then

@@ -195,9 +195,9 @@ Partial Module ModuleReCalculation
                                     stMibarai_work.MotochoID = RSMibarai.Fields("ID").Value
                                     stMibarai_work.Kingaku = RSMibarai.Fields("借方金額").Value
 
-                                    ' Collects debits whose debit account rolls up to 90200 and
-                                    ' whose credit account rolls up to KAMOKU_FUSAI_MIBARAI.
-                                    If CInt(RSMibarai.Fields("借方集計先").Value) = 90200 AndAlso RSMibarai.Fields("貸方集計先").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI Then
+                                    ' Collects debits whose debit and credit accounts both roll up to
+                                    ' KAMOKU_FUSAI_MIBARAI.
+                                    If CInt(RSMibarai.Fields("借方集計先").Value) = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI AndAlso RSMibarai.Fields("貸方集計先").Value = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI Then
                                         stMibaraiMibarai_work.MotochouNo = RSMibarai.Fields("ID").Value
                                         stMibaraiMibarai_work.DenpyoDate = RSMibarai.Fields("伝票日付").Value
                                         stMibaraiMibarai_work.KarikataCode = RSMibarai.Fields("借方科目").Value

@@ -866,7 +866,7 @@ Partial Friend Class frmMon_Bank_0
         RS_M.Close()
       End Try
 
-      If MibaraiCode = 0 Then MibaraiCode = 90200
+      If MibaraiCode = 0 Then MibaraiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI
 
       OtherMibaraiCode = 0
 

@@ -87,11 +87,11 @@ Friend Class frmMon_Bank_2
             Try
 
                 If rsKamoku.EOF = False Then
-                    ' The target payable code comes from settings row Code = 1. A null value falls
-                    ' back to KAMOKU_FUSAI_MIBARAI, and a missing row falls back to 90200.
+                    ' The target payable code comes from settings row Code = 1. A null value and a
+                    ' missing row both fall back to KAMOKU_FUSAI_MIBARAI.
                     KariKamokuCode = CInt(If(IsDBNull(rsKamoku.Fields("固定コード").Value), CObj(ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI), rsKamoku.Fields("固定コード").Value))
                 Else
-                    KariKamokuCode = 90200
+                    KariKamokuCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI
                 End If
 
             Finally

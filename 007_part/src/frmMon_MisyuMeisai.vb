@@ -619,15 +619,15 @@ Partial Friend Class frmMon_MisyuMeisai
 				Select Case BottonIndex
                     Case enumPrintSelect.MISYU_PRINT  '-- 未収金
                         If Index = 0 Then
-                            PrintKoteiCode = 10400
+                            PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_MISYU
                             ' GetKamokuCodeSet gives -1 when nothing usable is registered, so the
                             ' <= 0 test falls back to a fixed code.
                             SonotaKoteiCode = GetKamokuCodeSet(12)
                             If SonotaKoteiCode <= 0 Then
-                                SonotaKoteiCode = 10402
+                                SonotaKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_SONOTA_MISYU
                             End If
                         Else
-                            PrintKoteiCode = 10300
+                            PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_JIGYOU_MISYU
                             ' This variant has no fixed fallback here, so an unregistered code
                             ' stays -1.
                             SonotaKoteiCode = GetKamokuCodeSet(13)
@@ -642,9 +642,9 @@ Partial Friend Class frmMon_MisyuMeisai
                         PrintKoteiCode = GetKamokuCodeSet(1)
                         ' GetKamokuCodeSet never returns 0, so this < 0 test behaves like the <= 0
                         ' tests elsewhere.
-                        If PrintKoteiCode < 0 Then PrintKoteiCode = 90200
+                        If PrintKoteiCode < 0 Then PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI
                         SonotaKoteiCode = GetKamokuCodeSet(2)
-                        If SonotaKoteiCode < 0 Then SonotaKoteiCode = 90900
+                        If SonotaKoteiCode < 0 Then SonotaKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_MIBARAI
 
                         '-- データの構築
                         If Not BildData(PrintKoteiCode, SonotaKoteiCode) Then
@@ -654,13 +654,13 @@ Partial Friend Class frmMon_MisyuMeisai
 
                     Case enumPrintSelect.AZUKARI_PRINT  '-- 預り金
                         If Index = 0 Then
-                            PrintKoteiCode = 91900
+                            PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_AZUKARI
                             SonotaKoteiCode = GetKamokuCodeSet(11)
                             If SonotaKoteiCode <= 0 Then
-                                SonotaKoteiCode = 91970
+                                SonotaKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_AZUKARI
                             End If
                         Else
-                            PrintKoteiCode = 92000
+                            PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SYOKUIN_AZUKARI
                             SonotaKoteiCode = GetKamokuCodeSet(14)
                         End If
                         '-- データの構築
@@ -689,7 +689,7 @@ Partial Friend Class frmMon_MisyuMeisai
 
                             If Index = 0 Then
                                 PrintKoteiCode = GetKamokuCodeSet(12)
-                                If PrintKoteiCode <= 0 Then PrintKoteiCode = 10402
+                                If PrintKoteiCode <= 0 Then PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_SISAN_SONOTA_MISYU
                             Else
                                 PrintKoteiCode = GetKamokuCodeSet(13)
                                 If PrintKoteiCode <= 0 Then
@@ -718,7 +718,7 @@ Partial Friend Class frmMon_MisyuMeisai
                         EndKingaku_Zan = 0
 
                         PrintKoteiCode = GetKamokuCodeSet(2)
-                        If PrintKoteiCode <= 0 Then PrintKoteiCode = 90900
+                        If PrintKoteiCode <= 0 Then PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_MIBARAI
 
                         'データの構築
                         targetDate = CDate(CInt(SyoriMonth / 100) & "/" & SyoriMonth Mod 100 & "/1")
@@ -734,7 +734,7 @@ Partial Friend Class frmMon_MisyuMeisai
                             PrintKoteiCode = GetKamokuCodeSet(11)
                             If PrintKoteiCode <= 0 Then
                                 '預り金科目はまだその他科目がないから
-                                PrintKoteiCode = 91970
+                                PrintKoteiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_SONOTA_AZUKARI
                             End If
                         Else
                             PrintKoteiCode = GetKamokuCodeSet(14)
