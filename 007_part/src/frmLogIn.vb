@@ -140,7 +140,7 @@ Friend Class frmLogIn
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         Dim NyuukinPath As String
-        Dim HEYfailed As Boolean
+        Dim PathFound As Boolean
 
         If KeyCode = Keys.F12 And Shift = 1 Then
             'INIファイルの存在を確認し
@@ -150,8 +150,8 @@ Friend Class frmLogIn
 
             frmGetData.ShowDialog()
 
-            HEYfailed = False
-            While HEYfailed = False
+            PathFound = False
+            While PathFound = False
                 If File.Exists(GetDataPath & "\Zaimu.INI") = False Then
                     If GetDataCancel Then Exit Sub
                     MsgBox("指定されたフォルダ内のデータベース、又は初期化ファイルは認識できませんでした。", MsgBoxStyle.Critical, Text)
@@ -161,7 +161,7 @@ Friend Class frmLogIn
                     Data_Folder = GetDataPath
                     SaveSetting(ExeName, "FILES", "DATA_FOLDER", Data_Folder)
                     SetDatabase()
-                    HEYfailed = True
+                    PathFound = True
                     Exit While
                 End If
             End While
@@ -179,8 +179,8 @@ Friend Class frmLogIn
 
             frmGetData.ShowDialog()
 
-            HEYfailed = False
-            While HEYfailed = False
+            PathFound = False
+            While PathFound = False
                 If File.Exists(GetDataPath & "\Zaimu.INI") = False Then
                     If GetDataCancel Then Exit Sub
                     MsgBox("指定されたフォルダ内のデータベース、又は初期化ファイルは認識できませんでした。", MsgBoxStyle.Critical, Text)
@@ -197,7 +197,7 @@ Friend Class frmLogIn
                     Else
                         BankMasterPath = NyuukinPath
 
-                        HEYfailed = True
+                        PathFound = True
                         Exit While
                     End If
                 End If
