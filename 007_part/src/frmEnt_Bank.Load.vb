@@ -130,7 +130,7 @@ Partial Friend Class frmEnt_Bank
 
     End If
 
-    ' ViewShiharaiSaki names 90200 and 90899 itself in its account query, so changing these
+    ' ViewShiharaiSaki names KAMOKU_FUSAI_MIBARAI and 90899 itself in its account query, so changing these
     ' fields alone does not change which accounts are listed.
     Me.MibaraiCode = ClassKamoku.KAMOKU_TAISYAKU.KAMOKU_FUSAI_MIBARAI '未払金勘定コード
     Me.SonotaCode = 90899 '未払金その他勘定コード
