@@ -17,16 +17,22 @@ export MONO_IOMAP=all
 export HOME=$(mktemp -d)
 # Mono now and then keeps the runner alive after the summary (a thread left by a form): once the results are
 # written, the runner gets a few seconds to exit and is then stopped.
-rm -f tests/bin/results.xml
-setsid timeout 1500 xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml > tests/bin/results.txt 2>&1 &
-pid=$!
-while kill -0 $pid 2>/dev/null; do
-  if [ -s tests/bin/results.xml ] && grep -q "TEST EXECUTION SUMMARY" tests/bin/results.txt; then
-    sleep 10; kill -- -$pid 2>/dev/null; break
-  fi
-  sleep 2
+# Mono has been seen, rarely, to crash natively part-way through the run (CI, in 元帳転記's page chain), leaving no results:
+# the run is then made once more, so that a crash of the runtime is not read as a failing test.
+for attempt in 1 2; do
+  rm -f tests/bin/results.xml
+  setsid timeout 1500 xvfb-run -a mono "$runner" tests/bin/Debug/Tests.dll -noshadow -parallel none -xml tests/bin/results.xml > tests/bin/results.txt 2>&1 &
+  pid=$!
+  while kill -0 $pid 2>/dev/null; do
+    if [ -s tests/bin/results.xml ] && grep -q "TEST EXECUTION SUMMARY" tests/bin/results.txt; then
+      sleep 10; kill -- -$pid 2>/dev/null; break
+    fi
+    sleep 2
+  done
+  wait $pid 2>/dev/null
+  [ -s tests/bin/results.xml ] && break
+  echo "The test runner ended without results (attempt $attempt):"; tail -n 40 tests/bin/results.txt
 done
-wait $pid 2>/dev/null
 grep -E "\[FAIL\]|Total:" tests/bin/results.txt
 python3 - <<'PY'
 import xml.etree.ElementTree as E
