@@ -289,15 +289,10 @@ Public Class ClassLoging
                 If (rs.State <> ADODB.ObjectStateEnum.adStateClosed) Then rs.Close()
                 If (isConnect) Then
                     LOG_DB.Close()
-                    isConnect = False
                 End If
             End Try
 
         End With
-
-        If (isConnect) Then
-            LOG_DB.Close()
-        End If
 
         Return result
 
@@ -342,15 +337,10 @@ Public Class ClassLoging
                 If (rs.State <> ADODB.ObjectStateEnum.adStateClosed) Then rs.Close()
                 If (isConnect) Then
                     LOG_DB.Close()
-                    isConnect = False
                 End If
             End Try
 
         End With
-
-        If (isConnect) Then
-            LOG_DB.Close()
-        End If
 
         Return loginCount
 
