@@ -274,8 +274,6 @@ Partial Module ModuleReCalculation
                                         End If
                                     End If
                                 End If
-                                ' Keeps the current row's date.
-                                dtDate = RSMibarai.Fields("伝票日付").Value
                                 RSMibarai.MoveNext()
                             Loop Until RSMibarai.EOF = True
                             System.Windows.Forms.Application.DoEvents()
