@@ -585,7 +585,6 @@ Public Class CrossTabulation
         Dim kashiIdxMibList As RowSum
 
 
-        colKeiriKubunSum = 0
         i = 0
 
 
@@ -1057,13 +1056,12 @@ Public Class CrossTabulation
                     '追加した区分の位置に金額も追加する
                     oldSumList.Insert(branchIndex, mibaraiUriMaSortListRowCount.Item(0).RowKingaku)
                     '******************************************************************
-                    '* 改めて _colSumArryAllMiNo を初期化,再セット
+                    '* _colSumArryAllMiNo のこの未払№の要素を差し替える
                     '******************************************************************
-                    _colSumArryAllMiNo.RemoveAt(CInt(miNoIdx))
                     ' From here this No's entry in _colSumArryAllMiNo is a List(Of Decimal): its
                     ' column totals with the payable total inserted at the own column.
                     ' CreateKamokuPrintData reads index 0.
-                    _colSumArryAllMiNo.Insert(CInt(miNoIdx), oldSumList)
+                    _colSumArryAllMiNo(CInt(miNoIdx)) = oldSumList
                 End If
                 '***************************************************************************
                 '* 未払№順に並び替え済みのリストを追加
@@ -3286,6 +3284,7 @@ Public Class CrossTabulation
         Dim page As Integer = 1
         Dim pageRow As List(Of ColSum) = New List(Of ColSum)
         Dim findKeiriList As List(Of ColSum)
+        Dim idx As Integer
 
 
         For Each idxKeiriName As String In keiriList
@@ -3316,23 +3315,19 @@ Public Class CrossTabulation
             '*******************************************************
             If pageRow.Count > 0 Then
                 result.Add(pageRow)
+                ' The row page count is the highest last page among the keys. Example: 3 keys of
+                ' 120 rows at 51 per page end at page 3, so 3 row pages.
+                idx = Max(idx, page)
             End If
         Next
         '***********************************************************
         ' 同じページ番号のデータを経理順に繋げる
         '***********************************************************
         Dim onePageRow As New ArrayList
-        Dim idx As Integer
         Dim page1tmp As List(Of ColSum)
         page1tmp = New List(Of ColSum)
 
         If result.Count > 0 Then
-            ' The row page count is the highest page number among the chunks. Example: 3 keys of
-            ' 120 rows at 51 per page give chunks up to page 3, so 3 row pages.
-            idx = 0
-            For Each chunk As List(Of ColSum) In result
-                idx = Max(idx, CInt(chunk(0).PageNo))
-            Next
             For mdPage As Integer = 1 To idx
                 page1tmp = New List(Of ColSum)
                 For Each pageRowItem As List(Of ColSum) In result
