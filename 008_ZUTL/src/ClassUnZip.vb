@@ -95,9 +95,7 @@ Public Class ClassUnZip
                                         streamWriter.Write(data, 0, size)
                                     End If
                                 End While
-                                streamWriter.Close()
                             End Using
-                            zStream.Close()
                         End Using
 
                         FileList.Add(CType(strFileName, System.Object))
