@@ -319,16 +319,10 @@ Module ModuleZaimuShare
 
     Dim WORK_PATH_NAME As String
     Dim WORK_POINT As Short
-    Dim WORK_CHR As Short
 
     WORK_PATH_NAME = PathName
-    WORK_CHR = 0
 
-    Do
-      WORK_CHR = InStr(WORK_POINT + 1, WORK_PATH_NAME, "\")
-      If WORK_CHR = 0 Then Exit Do
-      WORK_POINT = WORK_CHR
-    Loop
+    WORK_POINT = InStrRev(WORK_PATH_NAME, "\")
     If WORK_POINT > 0 Then PathName = Left(WORK_PATH_NAME, WORK_POINT - 1)
 
   End Sub
