@@ -1447,13 +1447,7 @@ Partial Friend Class frmMon_MisyuMeisai
             'プログレスバーの設定
             ProgressBar1.Maximum = RS.RecordCount + 1
 
-            Dim MaxRS As New ADODB.Recordset
-            MaxRS.Open("SELECT MAX(ID) AS MaxID FROM RPT_月次貸借対照表", DB, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
-            Try
-                RecCount = IIf(IsDBNull(MaxRS.Fields("MaxID").Value), 0, MaxRS.Fields("MaxID").Value) + 1
-            Finally
-                MaxRS.Close()
-            End Try
+            RecCount = GetMaxID("RPT_月次貸借対照表", "ID")
 
             While Not RS.EOF
                 Select Case RS.Fields("種別").Value
