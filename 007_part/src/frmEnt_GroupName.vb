@@ -672,11 +672,11 @@ Partial Friend Class frmEnt_GroupName
                         ' one from ",,", makes CShort throw, and the Finally block still closes
                         ' the recordset.
                         WorkCode = CShort(FipDataStr)
-                        ' ADO Find searches forward from the current record and leaves the
-                        ' recordset at EOF when nothing matches. The keyset cursor opened above
-                        ' allows Find to be used.
-                        Call RS.MoveFirst()
-                        Call RS.Find("Code = " & WorkCode)
+                        ' ADOFindFirst leaves the recordset at EOF when nothing matches. The rows
+                        ' are ordered by Code, so it finds the first row of the code wherever the
+                        ' previous search left the cursor. The keyset cursor opened above allows
+                        ' Find to be used.
+                        RS = ADOFindFirst(RS, "Code = " & WorkCode)
                         If RS.EOF = False Then
                             A_DataStr(FipCount1) = CShort(FipDataStr)
                             A_BusinessName(FipCount1) = IIf(IsDBNull(RS.Fields("区分名").Value) = True, "", RS.Fields("区分名").Value)

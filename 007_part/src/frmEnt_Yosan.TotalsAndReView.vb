@@ -30,9 +30,10 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTotal(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTotal = New Decimal
             If KoteiCode <> 0 Then
-                ' ADO Find searches forward from the first record. When nothing matches, the
-                ' cursor is left at EOF.
-                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
+                ' The sums are grouped by 収支集計先コード, so each code has at most one row and
+                ' ADOFindFirst finds it wherever the cursor is. When nothing matches, the cursor
+                ' is left at EOF.
+                RS = ADOFindFirst(RS, "収支集計先コード=" & KoteiCode)
                 If RS.EOF = False Then
                     GetKamokuTotal = If(IsDBNull(RS.Fields("予算額の合計").Value), 0, CDec(RS.Fields("予算額の合計").Value))
                 End If
@@ -45,7 +46,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax99(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax99 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
+                RS = ADOFindFirst(RS, "収支集計先コード=" & KoteiCode)
                 If RS.EOF = False Then
                     GetKamokuTax99 = If(IsDBNull(RS.Fields("内部取引_99の合計").Value), 0, CDec(RS.Fields("内部取引_99の合計").Value))
                 End If
@@ -58,7 +59,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax98(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax98 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
+                RS = ADOFindFirst(RS, "収支集計先コード=" & KoteiCode)
                 If RS.EOF = False Then
                     GetKamokuTax98 = If(IsDBNull(RS.Fields("内部取引_98の合計").Value), 0, CDec(RS.Fields("内部取引_98の合計").Value))
                 End If
@@ -71,7 +72,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax97(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax97 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
+                RS = ADOFindFirst(RS, "収支集計先コード=" & KoteiCode)
                 If RS.EOF = False Then
                     GetKamokuTax97 = If(IsDBNull(RS.Fields("内部取引_97の合計").Value), 0, CDec(RS.Fields("内部取引_97の合計").Value))
                 End If
@@ -84,7 +85,7 @@ Partial Friend Class frmEnt_Yosan
         Private Function GetKamokuTax91(ByRef RS As ADODB.Recordset, ByRef KoteiCode As Integer) As Decimal
             GetKamokuTax91 = New Decimal
             If KoteiCode <> 0 Then
-                RS.Find("収支集計先コード=" & KoteiCode, 0, SearchDirectionEnum.adSearchForward, BookmarkEnum.adBookmarkFirst)
+                RS = ADOFindFirst(RS, "収支集計先コード=" & KoteiCode)
                 If RS.EOF = False Then
                     GetKamokuTax91 = If(IsDBNull(RS.Fields("内部取引_91の合計").Value), 0, CDec(RS.Fields("内部取引_91の合計").Value))
                 End If
