@@ -1074,7 +1074,6 @@ Partial Friend Class frmEnt_Keiri
 
         Dim UpFlg As Boolean = False
         Dim OtherYear As Boolean = False
-        Dim NextYearAdded As Boolean = False
         Dim IsKamokuKihon As Boolean = False
 
         Dim SQL As New StringBuilder
@@ -1176,7 +1175,6 @@ Partial Friend Class frmEnt_Keiri
 
                 Dim i As Short
                 For i = 0 To UBound(Key)
-                    NextYearAdded = False
 
                     '翌年度のサービス区分が作成されていない場合は翌年度のサービス区分を作成する
                     SQL = New StringBuilder
@@ -1222,8 +1220,6 @@ Partial Friend Class frmEnt_Keiri
                                 rsn("決算処理中").Value = False
                                 rsn("就労科目使用").Value = RS("就労科目使用").Value
                                 rsn.Update()
-
-                                NextYearAdded = True
 
                             Finally
                                 RS.Close()
@@ -1298,16 +1294,14 @@ Partial Friend Class frmEnt_Keiri
                     ' pointed at TempMdbName here and put back to mdbName in the Finally. Nothing
                     ' else in this loop may rely on DB meaning the current year while it is
                     ' switched.
-                    If NextYearAdded Then
+                    DB.Close()
+                    Call DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + TempMdbName)
+                    Try
+                        Call AddRecord(Value(i), Key(i), IsKamokuKihon)
+                    Finally
                         DB.Close()
-                        Call DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + TempMdbName)
-                        Try
-                            Call AddRecord(Value(i), Key(i), IsKamokuKihon)
-                        Finally
-                            DB.Close()
-                            Call DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + mdbName)
-                        End Try
-                    End If
+                        Call DBOpen(DB, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + mdbName)
+                    End Try
                 Next i
             Finally
                 TmpDB.Close()
