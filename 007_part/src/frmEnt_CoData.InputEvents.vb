@@ -432,13 +432,7 @@ Partial Friend Class frmEnt_CoData
 			e.Handled = True
 			Exit Sub
 		End If
-		' The Enter keystroke does not reach this check, because the handler returns above.
-		If KeyAscii = System.Windows.Forms.Keys.Return Then
-			System.Windows.Forms.SendKeys.Send("{Tab}")
-			KeyAscii = 0
-		Else
-			KeyAscii = ClassStrings.InputMaxLength(eventSender, KeyAscii)
-		End If
+		KeyAscii = ClassStrings.InputMaxLength(eventSender, KeyAscii)
 		e.KeyChar = Chr(KeyAscii)
 		If KeyAscii = 0 Then
 			e.Handled = True
