@@ -559,12 +559,11 @@ Partial Friend Class frmEnt_KamokuList
                                             ' ここまで来たら出力する
                                             Dim Kotei As String = rsKamoku.Fields("固定コード").Value
                                             ' The lookups below move rsKamoku to other accounts,
-                                            ' so the outer account's position is saved here and
-                                            ' restored after the inner loop. Without the restore,
-                                            ' the MoveNext below would continue from the last
-                                            ' account looked up instead of the next one in 固定コード
-                                            ' order.
-                                            Dim b As Object = rsKamoku.Bookmark
+                                            ' so the outer account's position, saved in rowMark at
+                                            ' the top of the loop, is restored after the inner
+                                            ' loop. Without the restore, the MoveNext below would
+                                            ' continue from the last account looked up instead of
+                                            ' the next one in 固定コード order.
                                             While Not rsAuto.EOF
 
                                                 ' Each of the four sides starts empty, so a null
@@ -632,7 +631,7 @@ Partial Friend Class frmEnt_KamokuList
                                                 rsAuto.MoveNext()
 
                                             End While
-                                            rsKamoku.Bookmark = b
+                                            rsKamoku.Bookmark = rowMark
                                         End If
 
                                 End If
