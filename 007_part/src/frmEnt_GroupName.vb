@@ -649,7 +649,6 @@ Partial Friend Class frmEnt_GroupName
             If RS.EOF = False Then
                 If FipData <> "" Then
                     FipCount2 = 1
-                    FipCount1 = 0
                     ' Splits the text on commas one token at a time. For example, "3,12,5" yields
                     ' 3, 12 and 5, and a trailing comma adds no token.
                     Do Until FipCount2 > VB.Len(FipData)
@@ -678,15 +677,13 @@ Partial Friend Class frmEnt_GroupName
                         ' Find to be used.
                         RS = ADOFindFirst(RS, "Code = " & WorkCode)
                         If RS.EOF = False Then
-                            A_DataStr(FipCount1) = CShort(FipDataStr)
-                            A_BusinessName(FipCount1) = IIf(IsDBNull(RS.Fields("区分名").Value) = True, "", RS.Fields("区分名").Value)
+                            ' Count, the number of names stored so far, is the next free slot,
+                            ' so a code that is not found leaves no gap.
+                            A_DataStr(Count) = CShort(FipDataStr)
+                            A_BusinessName(Count) = IIf(IsDBNull(RS.Fields("区分名").Value) = True, "", RS.Fields("区分名").Value)
                             Count = Count + 1
 
                         End If
-
-                        ' Moves to the next slot only when the token's code was found, so the
-                        ' filled slots stay in step with Count.
-                        FipCount1 = Count
                     Loop
                 End If
             End If
