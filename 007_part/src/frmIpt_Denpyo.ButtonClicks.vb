@@ -329,10 +329,6 @@ Partial Friend Class frmIpt_Denpyo
                 Call DispData(Convert.ToInt32(txtNumber.Text))
                 Exit Sub
             ElseIf w_ret = DialogResult.No Then
-                If MenuButton.Parameter = 0 Then
-                    '決裁済の場合
-                    Exit Sub
-                End If
                 Exit Sub
             End If
         End If
