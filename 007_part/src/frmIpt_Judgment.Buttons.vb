@@ -273,7 +273,6 @@ Partial Friend Class frmIpt_Judgment
                     comAddNew_Click(comAddNew, New System.EventArgs())
                 End If
             Next
-            NowMultiJudg = False
             ClearDenpyou()
             ClearStrData()
             EditLook(True)
@@ -299,7 +298,6 @@ Partial Friend Class frmIpt_Judgment
                     comAddNew_Click(comAddNew, New System.EventArgs())
                 End If
             Next i
-            NowMultiJudg = False
             ClearDenpyou()
             ClearStrData()
             EditLook(True)
