@@ -706,7 +706,7 @@ Friend Class frmAlz_Change
 
                 ' Row shading goes by Votes: 99 uses one colour, any other nonzero value another,
                 ' and 0 leaves the row unshaded.
-                If rowCount < 52 AndAlso kamoku.Votes <> 0 AndAlso printsRow Then
+                If kamoku.Votes <> 0 AndAlso printsRow Then
                     If kamoku.Votes = 99 Then
                         BorderColor = CType(1879048214, AdvanceSoftware.VBReport7.xlColor)
 
@@ -815,9 +815,7 @@ Friend Class frmAlz_Change
 
                 Else
 
-                    ' CheckKingakuAllZero returns True when some amount is nonzero. In used-only
-                    ' mode, a row prints if it has any amount or PrintFlag is set.
-                    If (CheckKingakuAllZero(kingaku) Or kamoku.PrintFlag) Then
+                    If printsRow Then
                         XlsReport.Cell("**科目名", 0, rowCount).Value = ClassKamoku.SpaceKamokuName(kamoku.Syubetu, kamoku.PrintKamokuName)
                         If kamoku.KoteiCode > 0 Then
                             If PrintKingaku(0) = True Then
