@@ -1111,22 +1111,8 @@ SkipCheck:
                         Me.Cursor = Cursors.Default
                     End Try
                 End If
-            ElseIf Not System.IO.File.Exists(ModuleZaimu.TempMdbName) Then
-                ''##31 次年度データ作成がまだならば
-                If frmSys_InitializNextDB.MakeTempDB() = ErrorFlag.Ok Then
-                    If DBSelectStatus <> enumDBSelect.NextDB Then
-                        DBSelectStatus = enumDBSelect.NextDB
-                        DB.Close()
-
-                        Me.Cursor = Cursors.WaitCursor
-                        Try
-                            MDIForm1.ConnectionDatabase(ModuleZaimu.enumDBSelect.NextDB)
-                        Finally
-                            Me.Cursor = Cursors.Default
-                        End Try
-                    End If
-                End If
-            ElseIf DBSelectStatus <> enumDBSelect.NextDB Then
+            ElseIf (System.IO.File.Exists(ModuleZaimu.TempMdbName) OrElse frmSys_InitializNextDB.MakeTempDB() = ErrorFlag.Ok) AndAlso DBSelectStatus <> enumDBSelect.NextDB Then
+                ''##31 次年度データ作成がまだならば上の条件で先に作成し、作成できた場合のみ切り替える
                 DBSelectStatus = enumDBSelect.NextDB
                 DB.Close()
 
