@@ -802,8 +802,6 @@ Partial Public Class frmMon_Exchange
                 ProgressBar1.Value = 0
 
                 capitalSyukei = New ClassKamokuBS(BusinessType, ClassKamoku.KamokuListMode.None)
-                rs_assets.Close()
-                rs_assets = GetujiQuery(yyyymm, ClassKamoku.KamokuType.KamokuBS)
                 For Each s In capitalSyukei.List
                     Try
 
