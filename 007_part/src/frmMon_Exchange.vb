@@ -478,18 +478,11 @@ Partial Public Class frmMon_Exchange
         For i = 0 To KamokuList.Count - 1
             Try
                 o = KamokuList(i)
+                ' An item with no Kingaku entry prints as all zeros.
                 k = New stKingaku
                 If Not o.Kingaku Is Nothing Then
                     If o.Kingaku.Count > 0 Then
                         k = o.Kingaku(0)
-                    Else
-                        ' An item with an empty Kingaku list prints as all zeros.
-                        k.Karikata_L = 0
-                        k.Kashikata_R = 0
-                        k.Zandaka = 0
-                        k.Naibu_99 = 0
-                        k.Naibu_98 = 0
-                        k.Naibu_97 = 0
                     End If
                 End If
 

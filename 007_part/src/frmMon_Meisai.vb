@@ -807,11 +807,6 @@ Partial Friend Class frmMon_Meisai
                         If stKa.Kingaku.Count > 0 Then
                             'ADD 2005.07.25 貸借の場合金額配列番号は常に０で良い
                             Kingaku = stKa.Kingaku.Item(0)
-                        Else
-                            Kingaku.Zengetu = 0
-                            Kingaku.Karikata = 0
-                            Kingaku.Kashikata = 0
-                            Kingaku.Zandaka = 0
                         End If
                     End If
 
