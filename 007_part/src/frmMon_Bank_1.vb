@@ -492,11 +492,6 @@ Friend Class frmMon_Bank_1
 
 				End Try
 
-				' RS_FURIKOMI_1 is opened only in all-categories mode, so it is closed only then.
-				If OptionAllKeiri.Checked = True Then
-					RS_FURIKOMI_1.Close()
-				End If
-
 			Finally
 
 				If RS_FURIKOMI_2 IsNot Nothing AndAlso RS_FURIKOMI_2.State <> ObjectStateEnum.adStateClosed Then
