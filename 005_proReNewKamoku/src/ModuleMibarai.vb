@@ -256,10 +256,6 @@ Module ModuleMibarai
                                             End If
                                         End If
 
-                                        ' Date of the row just handled. Rows with the same date
-                                        ' are treated as one day.
-                                        MaeMotochouDate = CDate(.Fields("伝票日付").Value)
-
                                         .MoveNext()
 
                                     Loop Until .EOF
