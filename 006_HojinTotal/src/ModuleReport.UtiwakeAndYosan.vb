@@ -471,7 +471,7 @@ Partial Module ModuleReport
 
 		'施設、科目等で絞込
 		If UBound(KeiriInfo(1).SisetuKeiri) > 0 Then
-			If PrintType = -1 Or PrintType = -4 Or PrintType = -5 Or (PrintType >= 1 And PrintType < 9) Or (PrintType >= 13 And PrintType < 18) Then
+			If Not CheckYosanPrintType() Then
 				strSQL.AppendLine(" AND (")
 			Else
 				strSQL.AppendLine("(")
