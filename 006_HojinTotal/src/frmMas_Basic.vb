@@ -331,8 +331,6 @@ Partial Friend Class frmMas_Basic
                 End If
             ElseIf result = System.Windows.Forms.DialogResult.Cancel Then
                 Cancel = True
-                eventArgs.Cancel = Cancel
-                Exit Sub
             End If
         End If
 
