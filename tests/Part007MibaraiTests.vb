@@ -79,18 +79,6 @@ Public Class Part007MibaraiTests
         entry.Dispose()
     End Sub
 
-    ''' <summary>Answers each message box with OK while the test runs (stop the timer after).</summary>
-    Private Shared Function AnswerOK() As Timer
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
-                                   mb.DialogResult = DialogResult.OK
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     ''' <summary>Types text into column col of the grid's first line and leaves the cell with Tab, as a user does.</summary>
     Private Shared Sub TypeCell(grid As DataGridView, col As Integer, text As String)
         grid.CurrentCell = grid(col, 0)
@@ -104,11 +92,11 @@ Public Class Part007MibaraiTests
         ' 2201 (未払山田商店) typed into line 1's 科目ｺｰﾄﾞ, then Tab: the form says it is a vendor (OK closes it).
         Dim entry As New 社福財務.frmIpt_MibaraiIkkatu
         entry.Show()
-        Dim t As Timer = AnswerOK()
         Dim grid As DataGridView = CType(entry.Controls.Find("dgMibaraiIkkatu", True)(0), DataGridView)
-        grid.Focus()
-        TypeCell(grid, 4, "2201")
-        t.Stop()
+        Part007JudgmentTests.Answered(Sub()
+                                          grid.Focus()
+                                          TypeCell(grid, 4, "2201")
+                                      End Sub)
         ' The refused account is neither named in the line nor kept as its expense.
         Assert.Equal("", grid(5, 0).Value)
         Dim lines = CType(GetType(社福財務.frmIpt_MibaraiIkkatu).GetField("updDgvList", Hidden).GetValue(entry), List(Of 社福財務.MibaraiIkkatuEntryClass))
@@ -122,16 +110,16 @@ Public Class Part007MibaraiTests
         ' A new batch of one line, 山田商店 (2201) / 消耗器具備品費支出 (6210) -5,000, saved with 登録 (OK closes the message).
         Dim entry As New 社福財務.frmIpt_MibaraiIkkatu
         entry.Show()
-        Dim t As Timer = AnswerOK()
         Dim grid As DataGridView = CType(entry.Controls.Find("dgMibaraiIkkatu", True)(0), DataGridView)
-        grid.Focus()
-        TypeCell(grid, 1, "2201")
-        TypeCell(grid, 4, "6210")
-        TypeCell(grid, 6, "-5000")
-        grid(3, 0).Value = New 社福財務.ComboItemClass("1", "本部")
-        entry.Controls.Find("lblTotalC", True)(0).Text = "-5000"
-        CType(entry.Controls.Find("comEntry", True)(0), Button).PerformClick()
-        t.Stop()
+        Part007JudgmentTests.Answered(Sub()
+                                          grid.Focus()
+                                          TypeCell(grid, 1, "2201")
+                                          TypeCell(grid, 4, "6210")
+                                          TypeCell(grid, 6, "-5000")
+                                          grid(3, 0).Value = New 社福財務.ComboItemClass("1", "本部")
+                                          entry.Controls.Find("lblTotalC", True)(0).Text = "-5000"
+                                          CType(entry.Controls.Find("comEntry", True)(0), Button).PerformClick()
+                                      End Sub)
         entry.Dispose()
         ' 山田商店's total would be below zero: nothing is saved.
         Assert.Equal("", Rows("SELECT 未払No, 貸方金額 FROM M_月次一括未払入力明細"))

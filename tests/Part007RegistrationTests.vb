@@ -59,19 +59,11 @@ Public Class Part007RegistrationTests
         Ctl(Of TextBox)(f, "txtTitleName").Text = "デイ"
         Ctl(Of TextBox)(f, "txtTitleName").Modified = True
         ' Every box is answered Yes (OK): 登録をして終了 with no 区分名 is refused and keeps the form open.
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each mb As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "MessageBoxForm").ToArray()
-                                   mb.DialogResult = DialogResult.Yes
-                               Next
-                           End Sub
-        t.Start()
-        Ctl(Of Button)(f, "comClose").PerformClick()
+        Part007JudgmentTests.Answered(Sub() Ctl(Of Button)(f, "comClose").PerformClick())
         Assert.False(f.IsDisposed)
         Ctl(Of TextBox)(f, "txtKeiriName").Text = "デイサービス"
         Ctl(Of TextBox)(f, "txtStartYear").Text = "2026"
-        Ctl(Of Button)(f, "comClose").PerformClick()
-        t.Stop()
+        Part007JudgmentTests.Answered(Sub() Ctl(Of Button)(f, "comClose").PerformClick())
         Assert.True(f.IsDisposed)
     End Sub
 
