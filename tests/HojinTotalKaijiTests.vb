@@ -56,14 +56,7 @@ Public Class HojinTotalKaijiTests
     ' Before any データ取込 M_残高 is empty: the form still opens.
     <Fact>
     Public Sub FormOpensBeforeAnyBalanceIsImported()
-        Dim root As String = IO.Path.GetDirectoryName(GetType(HojinTotalKaijiTests).Assembly.Location)
-        Do Until IO.Directory.Exists(IO.Path.Combine(root, "006_HojinTotal", "data"))
-            root = IO.Path.GetDirectoryName(root)
-        Loop
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".mdb")
-        Sqlite("-bail """ & file & """ "".read '" & root & "/006_HojinTotal/data/schema.sql'""")
-        HojinTotal.ModuleApplication.DB = New ADODB.Connection
-        HojinTotal.ModuleApplication.DB.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file)
+        HojinTotalTests.OpenShippedDatabase()
         HojinTotal.ModuleApplication.DB.Execute("INSERT INTO M_基本情報 (Code, 法人名, 法人番号) VALUES (1, '福祉会', '1234567890123')")
         Using f As New HojinTotal.frmKaijiSave
             f.Show()

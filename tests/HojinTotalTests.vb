@@ -10,7 +10,7 @@ Public Class HojinTotalTests
     End Function
 
     ' Makes the file and opens it as 006's one connection (ModuleApplication.DB).
-    Private Shared Function OpenShippedDatabase() As String
+    Friend Shared Function OpenShippedDatabase() As String
         Dim dir As String = IO.Path.GetDirectoryName(GetType(HojinTotalTests).Assembly.Location)
         Do Until IO.Directory.Exists(IO.Path.Combine(dir, "006_HojinTotal", "data"))
             dir = IO.Path.GetDirectoryName(dir)
