@@ -55,6 +55,15 @@ Public Class Part005Tests
     End Sub
 
     <Fact>
+    Public Sub MonthCloseWithoutAProgressBarKeepsTheTaxCategoriesInTheHistory()
+        ' 005's month close on 現金, whose April totals in T_集計 hold 200 of 課税売上_11.
+        Part007JudgmentTests.NewData()
+        社福財務.DB.Execute("INSERT INTO T_集計 (ID, Year, Month, 事業区分, 固定コード, 借方計, 貸方計, 課税売上_11) VALUES (1, 2026, 4, 1, 10111, 300, 100, 200)")
+        proReNew_Kamoku.ModuleZandaka.SetZandaka(2026, 4, 1)
+        Assert.Equal("200|200", Part007JudgmentTests.Rows("SELECT m.課税売上_11, h.課税売上_11 FROM M_科目金額 m, H_残高 h WHERE m.固定コード = 10111 AND m.事業区分 = 1 AND h.固定コード = 10111 AND h.事業区分 = 1"))
+    End Sub
+
+    <Fact>
     Public Sub KamokuFileComparedWithTheLastImport()
         Dim work As String = Part007Tests.NewDataFolder()
         Dim file As String = IO.Path.Combine(work, "KamokuData.txt")

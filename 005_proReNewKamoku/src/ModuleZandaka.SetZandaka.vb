@@ -7,8 +7,8 @@ Partial Module ModuleZandaka
     ''' <summary>
     ''' Closes one month for every account of division KeiriKubun. It appends one H_残高 row per
     ''' account for TargetYear and TargetMonth, rolls the month's totals and tax-category sums into
-    ''' M_科目金額, then clears that division's T_集計 rows. TargetProBar is set before the loop and after
-    ''' each account.
+    ''' M_科目金額, then clears that division's T_集計 rows. TargetProBar, when given, is set before the
+    ''' loop and after each account.
     ''' </summary>
     Public Sub SetZandaka(ByVal TargetYear As Integer, ByVal TargetMonth As Integer, ByVal KeiriKubun As Integer, Optional ByRef TargetProBar As System.Windows.Forms.ProgressBar = Nothing)
 
@@ -77,8 +77,10 @@ Partial Module ModuleZandaka
         R_KamokuRec.MoveLast()
         R_KamokuRec.MoveFirst()
 
-        TargetProBar.Maximum = R_KamokuRec.RecordCount
-        TargetProBar.Value = 0
+        If Not TargetProBar Is Nothing Then
+            TargetProBar.Maximum = R_KamokuRec.RecordCount
+            TargetProBar.Value = 0
+        End If
 
         '月内残高クエリーを開く 仮払消費税を消してしまう現象
         '現在残高があるために現在残高クエリーを開いた時に月内残高のデータも連動して更新される
@@ -238,8 +240,10 @@ Partial Module ModuleZandaka
                                             (CDec(IIf(IsDBNull(R_ZandakaA.Fields("不課税_05").Value), 0, R_ZandakaA.Fields("不課税_05").Value)) + CDec(IIf(IsDBNull(R_ZandakaRec.Fields("不課税_05").Value), 0, R_ZandakaRec.Fields("不課税_05").Value)))})
                         Else
                             ' The array order must match NewZandakaFieldList: 固定コード, division,
-                            ' then the same values in the same order as the Update above.
-                            R_ZandakaRec.AddNew(NewZandakaFieldList, _
+                            ' then the same values in the same order as the Update above. The new
+                            ' row is current first, so its stored values read as Null, that is 0.
+                            R_ZandakaRec.AddNew()
+                            R_ZandakaRec.Update(NewZandakaFieldList, _
                                 New Object() _
                                         {R_KamokuRec.Fields("固定コード").Value, _
                                          KeiriKubun, _
@@ -270,6 +274,29 @@ Partial Module ModuleZandaka
                                             (CDec(IIf(IsDBNull(R_ZandakaA.Fields("課税収入_116").Value), 0, R_ZandakaA.Fields("課税収入_116").Value)) + CDec(IIf(IsDBNull(R_ZandakaRec.Fields("課税収入_116").Value), 0, R_ZandakaRec.Fields("課税収入_116").Value))), _
                                             (CDec(IIf(IsDBNull(R_ZandakaA.Fields("不課税_05").Value), 0, R_ZandakaA.Fields("不課税_05").Value)) + CDec(IIf(IsDBNull(R_ZandakaRec.Fields("不課税_05").Value), 0, R_ZandakaRec.Fields("不課税_05").Value)))})
                         End If
+
+                        ' The history row gets the same category totals as M_科目金額 now holds.
+                        uchiwake.Total_01 = R_ZandakaRec.Fields("課税支出に係る特定収入_01").Value
+                        uchiwake.Total_02 = R_ZandakaRec.Fields("使金不特定の特定収入_02").Value
+                        uchiwake.Total_03 = R_ZandakaRec.Fields("特定収入以外の収入_03").Value
+                        uchiwake.Total_11 = R_ZandakaRec.Fields("課税売上_11").Value
+                        uchiwake.Total_31 = R_ZandakaRec.Fields("非課税売上_31").Value
+                        uchiwake.Total_51 = R_ZandakaRec.Fields("課税売上に係る課税仕入_51").Value
+                        uchiwake.Total_61 = R_ZandakaRec.Fields("非課税売上に係る課税仕入_61").Value
+                        uchiwake.Total_71 = R_ZandakaRec.Fields("共通課税仕入_71").Value
+                        uchiwake.Total_81 = R_ZandakaRec.Fields("課税支出外_81").Value
+                        uchiwake.Total_90 = R_ZandakaRec.Fields("課税区分が未確定取引_90").Value
+                        uchiwake.Total_99 = R_ZandakaRec.Fields("内部取引_99").Value
+                        uchiwake.Total_98 = R_ZandakaRec.Fields("内部取引_98").Value
+                        uchiwake.Total_97 = R_ZandakaRec.Fields("内部取引_97").Value
+                        uchiwake.Total_91 = R_ZandakaRec.Fields("内部取引_91").Value
+                        uchiwake.Total_111 = R_ZandakaRec.Fields("課税収入_111").Value
+                        uchiwake.Total_112 = R_ZandakaRec.Fields("課税収入_112").Value
+                        uchiwake.Total_113 = R_ZandakaRec.Fields("課税収入_113").Value
+                        uchiwake.Total_114 = R_ZandakaRec.Fields("課税収入_114").Value
+                        uchiwake.Total_115 = R_ZandakaRec.Fields("課税収入_115").Value
+                        uchiwake.Total_116 = R_ZandakaRec.Fields("課税収入_116").Value
+                        uchiwake.Total_05 = R_ZandakaRec.Fields("不課税_05").Value
 
                     Else
                         R_Zandaka.Fields("借方累計").Value = 0
@@ -309,8 +336,8 @@ Partial Module ModuleZandaka
                     cnt = cnt + 1
 
                     ' The check keeps Value within Maximum; cnt reaches RecordCount on the last
-                    ' account.
-                    If TargetProBar.Value < TargetProBar.Maximum Then
+                    ' account. Without a bar nothing is shown.
+                    If Not TargetProBar Is Nothing AndAlso TargetProBar.Value < TargetProBar.Maximum Then
                         TargetProBar.Value = cnt
                     End If
                     ' This processes pending window messages so the bar repaints. Other UI events
@@ -318,15 +345,16 @@ Partial Module ModuleZandaka
                     System.Windows.Forms.Application.DoEvents()
 
                 Catch ex As Exception
-                    ' Any error ends the whole run. The Finally block still closes all four
-                    ' recordsets, but the T_集計 delete after it is skipped. The aggregation rows
-                    ' stay, and accounts already processed keep what was written for them.
-                    Exit Sub
+                    ' Any error ends the whole run and reaches the caller. The Finally block still
+                    ' closes all four recordsets, but the T_集計 delete after it is skipped. The
+                    ' aggregation rows stay, and accounts already processed keep what was written
+                    ' for them.
+                    Throw
                 End Try
 
             Loop
         Finally
-            ' This runs on normal completion and after the Exit Sub in the handler alike.
+            ' This runs on normal completion and after the Throw in the handler alike.
             R_KamokuRec.Close()
             R_ZandakaRec.Close()
             R_ZandakaA.Close()

@@ -1862,10 +1862,11 @@ Partial Module ModuleZaimu
         RS_Kamoku.MoveLast()
         RS_Kamoku.MoveFirst()
 
-        ' TargetProBar is optional in the signature but is used without a Nothing check, so
-        ' callers must pass one.
-        TargetProBar.Maximum = RS_Kamoku.RecordCount
-        TargetProBar.Value = 0
+        ' TargetProBar is optional; without one no progress is shown.
+        If Not TargetProBar Is Nothing Then
+            TargetProBar.Maximum = RS_Kamoku.RecordCount
+            TargetProBar.Value = 0
+        End If
 
         SQL = New StringBuilder
 
@@ -2362,7 +2363,7 @@ Partial Module ModuleZaimu
                     TargetCount = TargetCount + 1
 
                     ' Keeps Value within Maximum; TargetCount never exceeds RecordCount.
-                    If TargetProBar.Value < TargetProBar.Maximum Then
+                    If Not TargetProBar Is Nothing AndAlso TargetProBar.Value < TargetProBar.Maximum Then
                         TargetProBar.Value = TargetCount
                     End If
 
