@@ -176,11 +176,6 @@ Partial Public Class frmRptReady
                     ' extra label used by some reports. Slot 0 is never set here.
                     ReDim BaseInfo.repTitle(8)
 
-                    ' AccountingPrint is consumed here. Its value has already been folded into the
-                    ' sign of repSyuukeiType, and clearing it means the next run starts with the
-                    ' flag off.
-                    AccountingPrint = False
-
                     Select Case TotalType
                         ' Each case sets PrintType and PrintFormat as a pair. PrintFormat picks
                         ' the renderer family in the Select after aggregation, and PrintType picks
@@ -1867,10 +1862,13 @@ Partial Public Class frmRptReady
                         End Select
                     Finally
                         ' This runs on every path out of the Try, whether printing finished, a Set
-                        ' call returned False, or no group rows were found.
+                        ' call returned False, or no group rows were found. AccountingPrint is
+                        ' consumed once its last reader above has run, so the next run starts with
+                        ' the flag off.
                         frmProgress.Close()
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                         Me.Refresh()
+                        AccountingPrint = False
 
                     End Try
 
