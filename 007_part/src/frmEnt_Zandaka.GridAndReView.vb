@@ -213,12 +213,11 @@ Partial Friend Class frmEnt_Zandaka
 
     End Sub
 
-    Private Sub GridMaskHandler(ByRef ColorID As Integer)
+    Private Sub GridMaskHandler(ByRef ColorID As Integer, ByRef TargetRow As Integer)
 
         Dim ColorVal As Double
         Dim WCell As DataGridViewCell
         Dim WRow As DataGridViewRow
-        Dim Index As Integer
 
         ' A ColorID outside 0–3 leaves ColorVal at 0, which FromOle reads as black.
         Select Case ColorID
@@ -232,7 +231,7 @@ Partial Friend Class frmEnt_Zandaka
                 ColorVal = &H8000000E
         End Select
 
-        WRow = Me.gridZandaka.Rows(Index)
+        WRow = Me.gridZandaka.Rows(TargetRow)
         For Each WCell In WRow.Cells
             WCell.Style.BackColor = System.Drawing.ColorTranslator.FromOle(CInt(ColorVal))
         Next
