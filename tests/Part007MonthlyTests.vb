@@ -28,7 +28,7 @@ Public Class Part007MonthlyTests
 
     ''' <summary>Shows the form and clicks the named buttons (after a ComboBox's name, the next name is the index it takes);
     ''' returns what the clicks showed: each report in frmPreview as the text of its pages, each message box's text.</summary>
-    Private Shared Function Click(f As Form, ParamArray names() As String) As List(Of String)
+    Friend Shared Function Click(f As Form, ParamArray names() As String) As List(Of String)
         Dim shown As New List(Of String)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
@@ -141,6 +141,11 @@ Public Class Part007MonthlyTests
         Assert.Equal({"55000", "0"}, {Cell(r(0), "**課税_10", "収　入　合　計"), Cell(r(0), "**課税_8", "収　入　合　計")})
         Assert.Equal("11000", Cell(r(1), "**A課税支出_10", "支　出　合　計"))
         Assert.Equal("55000", Cell(r(2), "**課税", "居宅介護料収入"))
+        ' User type 9 lists every account; each rate keeps its own column there too.
+        社福財務.UserType = 9
+        r = Click(New 社福財務.frmMon_Tax, "cmbShisyutu")
+        社福財務.UserType = 0
+        Assert.Equal({"0", "11000", "0"}, {"_8", "_10", "_K8"}.Select(Function(c) Cell(r(0), "**A課税支出" & c, "消耗器具備品費支出")).ToArray())
         社福財務.SelectedTaxCode = 2
         r = Click(New 社福財務.frmMon_Tax, "comSyunyu")
         社福財務.SelectedTaxCode = 0

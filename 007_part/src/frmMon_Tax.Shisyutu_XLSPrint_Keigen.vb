@@ -193,14 +193,14 @@ Partial Friend Class frmMon_Tax
 								XlsReport.Cell("**課税以外", 0, PrintRowCount).Value = stc.KazeiIgai
 								'分類表は固定
 								XlsReport.Cell("**A課税支出_8", 0, PrintRowCount).Value = stc.Kazei1 + stc.Kazei1_10.Zei_8
-								XlsReport.Cell("**A課税支出_10", 0, PrintRowCount).Value = stc.Kazei1 '顧客指定のため消費税１０％の計算をしない。
-								XlsReport.Cell("**A課税支出_K8", 0, PrintRowCount).Value = stc.Kazei1 '顧客指定のため消費税１０％の計算をしない。
+								XlsReport.Cell("**A課税支出_10", 0, PrintRowCount).Value = stc.Kazei1_10.Zei_10
+								XlsReport.Cell("**A課税支出_K8", 0, PrintRowCount).Value = stc.Kazei1_10.Zei_K8
 								XlsReport.Cell("**B非課税支出_8", 0, PrintRowCount).Value = stc.kazei2 + stc.Kazei2_10.Zei_8
-								XlsReport.Cell("**B非課税支出_10", 0, PrintRowCount).Value = stc.kazei2 '顧客指定のため消費税１０％の計算をしない。
-								XlsReport.Cell("**B非課税支出_K8", 0, PrintRowCount).Value = stc.kazei2 '顧客指定のため消費税１０％の計算をしない。
+								XlsReport.Cell("**B非課税支出_10", 0, PrintRowCount).Value = stc.Kazei2_10.Zei_10
+								XlsReport.Cell("**B非課税支出_K8", 0, PrintRowCount).Value = stc.Kazei2_10.Zei_K8
 								XlsReport.Cell("**C共通支出_8", 0, PrintRowCount).Value = stc.kazei3 + stc.Kazei3_10.Zei_8
-								XlsReport.Cell("**C共通支出_10", 0, PrintRowCount).Value = stc.kazei3 '顧客指定のため消費税１０％の計算をしない。
-								XlsReport.Cell("**C共通支出_K8", 0, PrintRowCount).Value = stc.kazei3 '顧客指定のため消費税１０％の計算をしない。
+								XlsReport.Cell("**C共通支出_10", 0, PrintRowCount).Value = stc.Kazei3_10.Zei_10
+								XlsReport.Cell("**C共通支出_K8", 0, PrintRowCount).Value = stc.Kazei3_10.Zei_K8
 								XlsReport.Cell("**合計", 0, PrintRowCount).Value = stc.kazeiTotal + stc.KazeiTotal_10.Zei_8 + stc.KazeiTotal_10.Zei_10 + stc.KazeiTotal_10.Zei_K8
 							Else
 								'会計情報
