@@ -251,8 +251,8 @@ Public Class ClassLoging
                              Optional ByVal optValue_1 As Integer = -1, _
                              Optional ByVal optValue_2 As Integer = -1) As Boolean
 
-        ' True when at least one row matches. A row counts only when both its computer name and
-        ' its user name differ from this workstation's.
+        ' True when at least one row matches. A row counts unless both its computer name and its
+        ' user name are this workstation's.
         Dim isConnect As Boolean = False
         Dim result As Boolean = False
 
@@ -269,8 +269,8 @@ Public Class ClassLoging
             .AppendLine("  R_LOG")
             .AppendLine("WHERE")
             .AppendLine("  LOG_NO = " & LogNo.ToString)
-            .AppendLine("  AND COMPUTER_NAME <> '" & _computerName & "'")
-            .AppendLine("  AND USER_NAME <> '" & _userName & "'")
+            .AppendLine("  AND (COMPUTER_NAME <> '" & _computerName & "'")
+            .AppendLine("  OR USER_NAME <> '" & _userName & "')")
             If optValue_1 > 0 Then .AppendLine("  AND OPTION_1 = " & optValue_1.ToString)
             If optValue_2 > 0 Then .AppendLine("  AND OPTION_2 = " & optValue_2.ToString)
 
