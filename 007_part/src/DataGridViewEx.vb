@@ -26,8 +26,9 @@ Public Class DataGridViewEx
         End If
 
         ' KeyData still carries modifier bits, so Shift+Tab, Ctrl+Enter and similar combinations
-        ' never equal these values and go straight to the base handling.
-        If KeyData <> Keys.Enter And KeyData <> Keys.Tab And Not cursorKey(KeyData) Then
+        ' never equal these values and go straight to the base handling, as does any key while
+        ' there is no current cell.
+        If (KeyData <> Keys.Enter And KeyData <> Keys.Tab And Not cursorKey(KeyData)) OrElse CurrentCell Is Nothing Then
             Return MyBase.ProcessDialogKey(KeyData)
         End If
 
@@ -77,7 +78,7 @@ Public Class DataGridViewEx
 
         start = (Rows.Count - 1) * Columns.Count
 
-        If e.KeyCode <> Keys.Enter And e.KeyCode <> Keys.Tab And Not cursorKey(e.KeyCode) Then
+        If (e.KeyCode <> Keys.Enter And e.KeyCode <> Keys.Tab And Not cursorKey(e.KeyCode)) OrElse CurrentCell Is Nothing Then
             Return False
         End If
 
