@@ -377,9 +377,10 @@ Module ModuleXlsReport
                     r1.Update()
 
                 Catch ex As Exception
-                    ' An error on one account is written to the console and that account gets no
-                    ' row. jn still advances, so IDs and page numbers can have gaps.
+                    ' An error on one account is written to the console and stops the list, so
+                    ' the caller never goes on with an incomplete RPT_日計表伝票.
                     Console.Write(ex.Message)
+                    Throw
                 End Try
                 rR.MoveNext()
                 jn += 1
