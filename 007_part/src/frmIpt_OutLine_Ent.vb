@@ -236,9 +236,10 @@ Partial Friend Class frmIpt_OutLine_Ent
         SQL.AppendLine("FROM")
         SQL.AppendLine("  (M_摘要")
         ' Both joins are LEFT JOINs, so phrases without a matching category or account still
-        ' print. Their NULL names print as "全て…" in XlsPrint.
+        ' print. Their NULL names print as "全て…" in XlsPrint. As in the grid, a phrase for every
+        ' category (事業区分 NULL) finds its account under 事業区分 1.
         SQL.AppendLine("  LEFT JOIN M_施設経理区分 ON M_摘要.事業区分 = M_施設経理区分.Code)")
-        SQL.AppendLine("  LEFT JOIN M_科目 ON (M_摘要.適用科目 = M_科目.固定コード) AND (M_摘要.事業区分 = M_科目.事業区分)")
+        SQL.AppendLine("  LEFT JOIN M_科目 ON (M_摘要.適用科目 = M_科目.固定コード) AND (IIf(IsNull(M_摘要.事業区分), 1, M_摘要.事業区分) = M_科目.事業区分)")
         SQL.AppendLine("ORDER BY")
         SQL.AppendLine("  M_摘要.コード")
 
