@@ -294,6 +294,10 @@ Partial Friend Class frmData_Input
 						End Try
 					End If
 				Next Item
+			Catch
+				' An error that stops the import undoes everything since BeginTrans.
+				DB.RollbackTrans()
+				Throw
 			Finally
 				frmProgress.Close()
 				Me.Enabled = True
