@@ -163,4 +163,27 @@ Public Class Part007JudgmentTests
         Assert.Equal("1|家賃;2|電話代", Rows("SELECT コード, 摘要 FROM M_摘要 ORDER BY コード"))
     End Sub
 
+    <Fact>
+    Public Sub PhraseListPrintsTheAccountOfAPhraseForEveryCategory()
+        NewData()
+        ' 家賃 for 現金 in every category (事業区分 Null), as the grid shows it.
+        社福財務.DB.Execute("INSERT INTO M_摘要 (コード, 摘要, カナ分類, 適用科目) VALUES (1, '家賃', 'ﾔ', 10111)")
+        Dim r As String = Part007MonthlyTests.Click(New 社福財務.frmIpt_OutLine_Ent, "comPrint")(0)
+        Assert.Contains("**対照科目名" & vbTab & "現金" & vbCrLf & "**事業区分名" & vbTab & "全ての区分", r)
+    End Sub
+
+    <Fact>
+    Public Sub JudgmentOpensReadOnlyWhileItsUserHasItOnAnotherComputer()
+        NewData()
+        社福財務.DB.Execute("INSERT INTO R_LOG (LOG_NO, COMPUTER_NAME, USER_NAME, OPTION_1) VALUES (3, 'OTHER-PC', '" & Environment.UserName.Replace("'", "''") & "', 1)")
+        Dim f As New 社福財務.frmIpt_Judgment
+        Dim texts As List(Of String) = Answered(Sub()
+                                                    f.Show()
+                                                    Application.DoEvents()
+                                                End Sub)
+        Assert.Contains(texts, Function(t) t.Contains("他のコンピュータで使用中"))
+        Assert.False(f.comToroku.Enabled)
+        f.Close()
+    End Sub
+
 End Class
